@@ -1,0 +1,76 @@
+Imports System
+Imports System.Web
+Imports Spacejock
+Imports yW5Lib
+Imports BelroZa
+Imports SJVars
+''' <summary>
+''' Builds an HTML table of every project location, with its details in one cell and its image in
+''' the next.
+''' </summary>
+Public Class clsPrintLocationList
+
+    Public Event PrintProgress(ByVal ProgressString As String)
+
+    Public Sub PrintLocationList(ByVal cProject As yW5Lib.clsProject)
+        ' Resume Next logs each error and carries on from the following statement, so one failing
+        ' location doesn't stop the report and NormalMouse is still reached.
+        On Error GoTo Err_Handler
+        Dim cLoc As yW5Lib.clsLocation
+
+        SJVars.clsShared.cSubs.BusyMouse()
+
+        Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Location List for " & cProject.Title)
+        cReport.AddTitle()
+        cReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
+        cReport.AddBR(2)
+        cReport.SetTableBorder(1)
+
+        cReport.OpenTable("cellpadding=5")
+
+        cReport.OpenRow("")
+        cReport.AddCell("<b>Details</b>", cReport.Class_Header)
+        cReport.AddCell("<b>Image</b>", cReport.Class_Header)
+        cReport.CloseRow()
+
+        For Each cLoc In cProject.Locations
+            cReport.OpenRow("")
+            cReport.OpenCell("")
+            cReport.AddText(cReport.Bold(cLoc.Title), True)
+            ' If there is an AKA, its text carries the line break; otherwise AddBR gives it.
+            ' Either way the title ends with exactly one break.
+            If cLoc.AKA <> "" Then
+                cReport.AddText(" (AKA: " & cLoc.AKA & ")<br />", True)
+            Else
+                cReport.AddBR(1)
+            End If
+
+            cReport.AddText("Desc: " & cLoc.DescText & "<br />", True)
+            cReport.AddText("Notes: " & cLoc.Notes & "<br />", True)
+            cReport.AddText("Tags: " & cLoc.Tags & "<br />", True)
+            cReport.CloseCell()
+            cReport.OpenCell("")
+            cReport.AddText("", True)
+            cReport.AddImage(cProject.ImagesFolder, cLoc.ImageFile)
+            cReport.CloseCell()
+            cReport.CloseRow()
+        Next
+
+        cReport.CloseTable()
+
+        cReport.AddFooter(Spacejock.App.Title)
+
+        cReport.Show()
+        RaiseEvent PrintProgress("Printing Complete")
+
+        SJVars.clsShared.cSubs.NormalMouse()
+Exit_Sub:
+Exit Sub
+
+Err_Handler:
+        clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod())
+
+        Resume Next
+    End Sub
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ctxRC As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents ctxCut As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxCopy As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxPaste As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxCutAsTitle As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxCutAsDesc As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsbSepDict As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxAddToDict As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxDictLookup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxThesLookup As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ctxFGColour As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ctxBGColour As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ListCharAll As System.Windows.Forms.ListView
+    Public WithEvents __ListChar_1_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Public WithEvents __ListChar_1_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cmdPrev As System.Windows.Forms.Button
+    Friend WithEvents cmdSaveAndExit As System.Windows.Forms.Button
+    Friend WithEvents cmdSave As System.Windows.Forms.Button
+    Friend WithEvents cmdNext As System.Windows.Forms.Button
+    Friend WithEvents TabControl2 As System.Windows.Forms.TabControl
+    Friend WithEvents TabContent As System.Windows.Forms.TabPage
+    Friend WithEvents TabCharacters As System.Windows.Forms.TabPage
+    Friend WithEvents TabDetails As System.Windows.Forms.TabPage
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lblFullName As System.Windows.Forms.Label
+    Friend WithEvents lblViewpointChar As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents txtCharNotes As System.Windows.Forms.RichTextBox
+    Public WithEvents txtCharDesc As System.Windows.Forms.RichTextBox
+    Friend WithEvents tabImage As System.Windows.Forms.TabPage
+    Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+    Public WithEvents txtImageFile As System.Windows.Forms.TextBox
+    Public WithEvents cmdSelectImage As System.Windows.Forms.Button
+    Public WithEvents Image2 As System.Windows.Forms.PictureBox
+    Public WithEvents lblImageData As System.Windows.Forms.Label
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SetFontColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetBackgroundColourToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColorDialog1 As System.Windows.Forms.ColorDialog
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents OpenDictionaryFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetParagraphIndentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents UseRightctrlForDBCSEntryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

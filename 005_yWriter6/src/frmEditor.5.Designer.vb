@@ -1,0 +1,51 @@
+Partial Class frmEditor
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FullScreenEditorToolStripMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HideFontBarToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FullScreenEditorWithMarginsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSelectedCharID As System.Windows.Forms.Label
+    Friend WithEvents ManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsbReadAloud As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbStopReading As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSetupSpeech As System.Windows.Forms.ToolStripButton
+    Public WithEvents fraSpecificDateTime As System.Windows.Forms.GroupBox
+    Friend WithEvents lblSpecificTime As System.Windows.Forms.Label
+    Friend WithEvents lblSpecificDate As System.Windows.Forms.Label
+    Friend WithEvents cmdSwitchDateMode1 As System.Windows.Forms.Button
+    Friend WithEvents cmdSwitchDateMode2 As System.Windows.Forms.Button
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents ClearImageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AllowTABInEditorWindowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ClearSelectedHighlightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtTags As System.Windows.Forms.TextBox
+    Friend WithEvents TabNotes As System.Windows.Forms.TabPage
+    Public WithEvents txtNotes As System.Windows.Forms.RichTextBox
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmHighlight As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ClearSelectedHighlightToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TableLayoutPanel6 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TimerFillFontCombo As System.Windows.Forms.Timer
+    Friend WithEvents UndoCtrlZToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RedoCtrlYToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel7 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents ListLocAll As System.Windows.Forms.ListView
+    Public WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Public WithEvents ListLocUsed As System.Windows.Forms.ListView
+    Public WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TabItems As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel9 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents ListItemsAll As System.Windows.Forms.ListView
+    Public WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+End Class

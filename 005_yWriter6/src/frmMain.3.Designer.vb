@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabControlScene As System.Windows.Forms.TabControl
+    Friend WithEvents tabSceneDescription As System.Windows.Forms.TabPage
+    Friend WithEvents tabSceneContent As System.Windows.Forms.TabPage
+    Friend WithEvents tabSceneCharacters As System.Windows.Forms.TabPage
+    Friend WithEvents tabSceneLocations As System.Windows.Forms.TabPage
+    Friend WithEvents tabSceneItems As System.Windows.Forms.TabPage
+    Friend WithEvents tabSceneGoals As System.Windows.Forms.TabPage
+    Friend WithEvents tabSceneNotes As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutGoals As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TabControlMain As System.Windows.Forms.TabControl
+    Friend WithEvents TabChapterScenes As System.Windows.Forms.TabPage
+    Friend WithEvents tabProjectNotes As System.Windows.Forms.TabPage
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents ListChapters As System.Windows.Forms.ListView
+    Friend WithEvents _ListChapters_ColumnHeader_1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _ListChapters_ColumnHeader_2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _ListChapters_ColumnHeader_3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents _ListChapters_ColumnHeader_4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents Splitter2 As System.Windows.Forms.Splitter
+    Friend WithEvents Splitter3 As System.Windows.Forms.Splitter
+    Friend WithEvents ctxAllListsRC As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctxAddToAllSel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxRemoveFromAllSel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxListsRC As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctxEditListItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxRemoveFromScene As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxSetVP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents tssStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssWordcount As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssVersion As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tssPrintProgress As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToggleChapterOtherToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxScenes As ContextMenuStrip
+    Friend WithEvents ctxAddNewScene As ToolStripMenuItem
+    Friend WithEvents ctxEditSelected As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ctxSetStatus As ToolStripMenuItem
+    Friend WithEvents ctxToggleUsed As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ctxRemoveSelected As ToolStripMenuItem
+    Friend WithEvents mnuSetStatus As ToolStripMenuItem
+    Friend WithEvents mnuUsedUnused As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents CombineSelectedChaptersToolStripMenuItem As ToolStripMenuItem
+End Class

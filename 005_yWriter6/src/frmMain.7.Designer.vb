@@ -1,0 +1,49 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents AllScenesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator33 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MarkAsStartOfMainMatterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tssProgress As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents IxvoVikOnTwitterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsbCreateScenesAndChaptersFromScene As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ApplyOutlineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ForceWordcountToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenContainingFolderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents colFiledate As System.Windows.Forms.ColumnHeader
+    Friend WithEvents DuplicateThisSceneToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator34 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmExportRTFChapters As ToolStripMenuItem
+    Friend WithEvents RegisterToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator35 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator36 As ToolStripSeparator
+    Friend WithEvents GlobalVariablesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ProjectVariablesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator37 As ToolStripSeparator
+    Friend WithEvents ConfigureSMTPServerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BackupToEmailToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ConfigureRecipientEmailToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToEbooktoChaptersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExternalLinksToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator31 As ToolStripSeparator
+    Friend WithEvents EditCustomExportersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator38 As ToolStripSeparator
+    Friend WithEvents ConfigureAlternativeBackupFolderToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CollaborationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents RequestCopyOfProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents sepCollab As ToolStripSeparator
+    Friend WithEvents tsbCollab As ToolStripSplitButton
+    Friend WithEvents tsbApplyCollabChanges As ToolStripMenuItem
+    Friend WithEvents tsbDeleteCollabChanges As ToolStripMenuItem
+    Friend WithEvents StartServerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ConnectToServerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator39 As ToolStripSeparator
+    Friend WithEvents StopServerToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator40 As ToolStripSeparator
+    Friend WithEvents Version6FilesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SaveAsYw6ProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ImportWIPToV6 As ToolStripMenuItem
+    Friend WithEvents CreateEmptyV6 As ToolStripMenuItem
+    Friend WithEvents WhatIsThisMenuForToolStripMenuItem As ToolStripMenuItem
+End Class
