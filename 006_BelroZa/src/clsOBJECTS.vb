@@ -18,7 +18,7 @@ Public Class clsOBJECTS
 	''' Use the singular on a Plural class to get a class object
 	''' </summary>
 	Public Function ItemByID(ByVal ID As Integer) As clsOBJECT
-		Return Me.Item(ID)
+		Return Me.ByID(ID)
 	End Function
 	Public Function ItemByIndex(ByVal Index As Integer) As clsOBJECT
 		Return Me.ByIndex(Index)
