@@ -192,7 +192,7 @@ Partial Public Class clsProject
         If LoadOK Then
             ' A wrong or cancelled password fails the load as a user cancel, not as an error.
             If UsePassword Then
-                Dim Frm As New Spacejock.frmPasswordEntry(Password)
+                Dim Frm As New Lorbeto.frmPasswordEntry(Password)
                 Frm.ShowDialog()
                 If Frm.PasswordOk = False Then
                     LoadOK = False

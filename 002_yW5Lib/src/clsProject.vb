@@ -3,7 +3,7 @@ Option Strict On
 Imports System.Xml
 Imports System.IO
 Imports SJZip
-Imports Spacejock
+Imports Lorbeto
 Imports BelroZa
 Imports BelroZa.XMLClasses
 Imports SJVars

@@ -30,9 +30,9 @@ Public Class clsProjectIO
     End Function
 
     Public Function PasswordOk(ByVal Password As String) As Boolean
-        Dim frmPass As Spacejock.frmPasswordEntry
+        Dim frmPass As Lorbeto.frmPasswordEntry
 
-        frmPass = New Spacejock.frmPasswordEntry(Password)
+        frmPass = New Lorbeto.frmPasswordEntry(Password)
 
         ' The dialog is modal, so PasswordOk is read only after it closes.
         frmPass.ShowDialog()

@@ -8,11 +8,11 @@ Imports BelroZa.XMLClasses
 ''' </summary>
 Public Class clsExportToEbook
 
-    Dim RTFToText As New Spacejock.clsRTF(cLog, cSettings)
+    Dim RTFToText As New Lorbeto.clsRTF(cLog, cSettings)
     Private cPreserve As New yW5Lib.clsPreserveHTM
     Private RunCalibre As Boolean = False
     Private ExporterName As String = ""
-    Private cExporter As Spacejock.clsSettings
+    Private cExporter As Lorbeto.clsSettings
     Private cProject As yW5Lib.clsProject
 
     Public Event Progress(ProgressString As String, Count As Long, Total As Long)
@@ -286,14 +286,14 @@ Public Class clsExportToEbook
                 cLog.AddAction("In ConvertToEpub, neither Mobi nor Epub were selected. Nothing to do.", "", "")
                 Return False
             End If
-            Dim RTFToText As New Spacejock.clsRTF(cLog, cSettings)
+            Dim RTFToText As New Lorbeto.clsRTF(cLog, cSettings)
             Dim Exporter As String = clsEpub.CreateFilenameFromExportName(ExporterName)
             ' Each format gets its own temporary HTML beside the input, e.g. Book.html gives
             ' Book_mobi.html and Book_epub.html.
             Dim OutFileMobi As String = cFile.FileWithoutExt(InputFile) & "_mobi." & cFile.ExtOnly(InputFile)
             Dim OutFileEpub As String = cFile.FileWithoutExt(InputFile) & "_epub." & cFile.ExtOnly(InputFile)
 
-            cExporter = New Spacejock.clsSettings(cLog)
+            cExporter = New Lorbeto.clsSettings(cLog)
 
             cExporter.LoadSettings(Exporter)
 

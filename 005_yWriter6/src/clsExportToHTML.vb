@@ -20,7 +20,7 @@ Public Class clsExportToHTML
 
             Dim intChapterIDs As New BelroZa.XMLClasses.clsCollection(Of Integer)
 
-            Dim cRTF = New Spacejock.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings)
+            Dim cRTF = New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings)
             Dim frmChapters As frmPickChapters = New frmPickChapters(cProject)
             frmChapters.ShowDialog()
             If frmChapters.Cancelled = True Then

@@ -1,5 +1,5 @@
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 Imports System.Reflection
 Imports SJVars.clsShared
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports yW5Lib
 Imports SJVars
-Imports Spacejock
+Imports Lorbeto
 Public Class clsPrintDailyWritingTarget
   Public Event PrintProgress(ByVal ProgressString As String)
 
@@ -61,7 +61,7 @@ Public Class clsPrintDailyWritingTarget
       Report.CloseRow()
     Next
     Report.CloseTable()
-    Report.AddFooter(Spacejock.App.Title)
+    Report.AddFooter(Lorbeto.App.Title)
     Report.Show()
     RaiseEvent PrintProgress("Printing Complete")
     clsShared.cSubs.NormalMouse()

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports yW5Lib
 Imports BelroZa
 Imports SJVars
-Imports Spacejock
+Imports Lorbeto
 Public Class clsPrintFullSynopsis
   Public Event PrintProgress(ByVal ProgressString As String)
 
@@ -74,7 +74,7 @@ Public Class clsPrintFullSynopsis
       End If
     Next
     cReport.CloseTable()
-    cReport.AddFooter(Spacejock.App.Title)
+    cReport.AddFooter(Lorbeto.App.Title)
     cReport.Show()
     RaiseEvent PrintProgress("Printing Complete")
     clsShared.cSubs.NormalMouse()

@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports BelroZa
 Imports SJVars
@@ -21,7 +21,7 @@ Public Class clsPrintItemList
 
         SJVars.clsShared.cSubs.BusyMouse()
 
-        Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Item List for " & cProject.Title)
+        Dim cReport As New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Item List for " & cProject.Title)
         cReport.AddTitle()
         cReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         cReport.AddBR(2)
@@ -59,7 +59,7 @@ Public Class clsPrintItemList
 
         cReport.CloseTable()
 
-        cReport.AddFooter(Spacejock.App.Title)
+        cReport.AddFooter(Lorbeto.App.Title)
 
         cReport.Show()
         RaiseEvent PrintProgress("Printing Complete")

@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports BelroZa
 Imports yW5Lib
 Imports SJVars
@@ -35,7 +35,7 @@ Public Class clsPrintItemPerTag
 
         SJVars.clsShared.cSubs.BusyMouse()
 
-        Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Items per Tag")
+        Dim cReport As New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Items per Tag")
         cReport.AddTitle()
         cReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         cReport.AddBR(2)
@@ -66,7 +66,7 @@ Public Class clsPrintItemPerTag
 
         cReport.CloseTable()
 
-        cReport.AddFooter(Spacejock.App.Title)
+        cReport.AddFooter(Lorbeto.App.Title)
 
         cReport.Show()
         RaiseEvent PrintProgress("Printing Complete")

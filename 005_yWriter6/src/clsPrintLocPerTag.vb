@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports SJVars
 ''' <summary>
@@ -34,7 +34,7 @@ Public Class clsPrintLocPerTag
 
         SJVars.clsShared.cSubs.BusyMouse()
 
-        Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Locations per Tag")
+        Dim cReport As New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Locations per Tag")
         cReport.AddTitle()
         cReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         cReport.AddBR(2)
@@ -65,7 +65,7 @@ Public Class clsPrintLocPerTag
 
         cReport.CloseTable()
 
-        cReport.AddFooter(Spacejock.App.Title)
+        cReport.AddFooter(Lorbeto.App.Title)
 
         cReport.Show()
         RaiseEvent PrintProgress("Printing Complete")

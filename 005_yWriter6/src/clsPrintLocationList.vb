@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports BelroZa
 Imports SJVars
@@ -20,7 +20,7 @@ Public Class clsPrintLocationList
 
         SJVars.clsShared.cSubs.BusyMouse()
 
-        Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Location List for " & cProject.Title)
+        Dim cReport As New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Location List for " & cProject.Title)
         cReport.AddTitle()
         cReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         cReport.AddBR(2)
@@ -58,7 +58,7 @@ Public Class clsPrintLocationList
 
         cReport.CloseTable()
 
-        cReport.AddFooter(Spacejock.App.Title)
+        cReport.AddFooter(Lorbeto.App.Title)
 
         cReport.Show()
         RaiseEvent PrintProgress("Printing Complete")

@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports SJVars
 
@@ -32,7 +32,7 @@ Public Class clsPrintNotes
 
         SJVars.clsShared.cSubs.BusyMouse()
 
-        Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Project Notes")
+        Dim cReport As New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Project Notes")
         cReport.AddTitle()
         cReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         cReport.AddBR(2)
@@ -58,7 +58,7 @@ Public Class clsPrintNotes
 
         cReport.CloseTable()
 
-        cReport.AddFooter(Spacejock.App.Title)
+        cReport.AddFooter(Lorbeto.App.Title)
 
         cReport.Show()
         RaiseEvent PrintProgress("Printing Complete")

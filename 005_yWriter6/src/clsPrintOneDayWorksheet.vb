@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports SJVars
 Public Class clsPrintOneDayWorksheet
@@ -48,7 +48,7 @@ Public Class clsPrintOneDayWorksheet
         SJVars.clsShared.cSubs.BusyMouse()
         Try
 
-            Dim cReport As New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "One day writing worksheet")
+            Dim cReport As New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "One day writing worksheet")
             cReport.AddTitle()
             cReport.AddBR(2)
             cReport.SetTableBorder(1)
@@ -83,7 +83,7 @@ Public Class clsPrintOneDayWorksheet
 
             cReport.CloseTable()
 
-            cReport.AddFooter(Spacejock.App.Title)
+            cReport.AddFooter(Lorbeto.App.Title)
 
             cReport.Show()
             RaiseEvent PrintProgress("Printing Complete")

@@ -1,6 +1,6 @@
 Imports System
 Imports System.Web
-Imports Spacejock
+Imports Lorbeto
 Imports yW5Lib
 Imports SJVars
 Public Class clsPrintProject

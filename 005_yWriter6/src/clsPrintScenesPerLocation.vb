@@ -15,14 +15,14 @@ Public Class clsPrintScenesPerLocation
     Public Sub PrintScenesPerLocation(ByVal cProject As clsProject)
         On Error GoTo ErrorHandler
 
-        Dim xReport As Spacejock.clsReport
+        Dim xReport As Lorbeto.clsReport
         Dim cScene As clsScene
         Dim cChapter As clsChapter
 
         clsShared.cSubs.BusyMouse()
 
         ' Set up report object
-        xReport = New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Scenes per Location")
+        xReport = New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Scenes per Location")
         xReport.AddTitle()
         xReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         xReport.AddBR(2)
@@ -57,7 +57,7 @@ Public Class clsPrintScenesPerLocation
         Next
 
         xReport.CloseTable()
-        xReport.AddFooter(Spacejock.App.Title)
+        xReport.AddFooter(Lorbeto.App.Title)
 
         xReport.Show()
 

@@ -15,7 +15,7 @@ Public Class clsPrintScenesPerTag
     Public Sub PrintScenesPerTag(ByVal cProject As clsProject)
         On Error GoTo ErrorHandler
 
-        Dim xReport As Spacejock.clsReport
+        Dim xReport As Lorbeto.clsReport
         Dim cScene As clsScene
         Dim cChapter As clsChapter
 
@@ -38,7 +38,7 @@ Public Class clsPrintScenesPerTag
         clsShared.cSubs.BusyMouse()
 
         ' Set up report object
-        xReport = New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Scenes per Tag")
+        xReport = New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Scenes per Tag")
         xReport.AddTitle()
         xReport.AddCentered(cProject.Title & " by " & cProject.AuthorName)
         xReport.AddBR(2)
@@ -78,7 +78,7 @@ Public Class clsPrintScenesPerTag
         Next
 
         xReport.CloseTable()
-        xReport.AddFooter(Spacejock.App.Title)
+        xReport.AddFooter(Lorbeto.App.Title)
 
         xReport.Show()
 

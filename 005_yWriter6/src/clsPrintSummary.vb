@@ -19,7 +19,7 @@ Public Class clsPrintSummary
         Dim cChapter As clsChapter
         Dim cScene As clsScene
         Dim [cChar] As clsCharacter
-        Dim xReport As Spacejock.clsReport
+        Dim xReport As Lorbeto.clsReport
         Dim chID As Integer
         Dim lastchapter As String
         Dim colChapterIDs As XMLClasses.clsCollection(Of Integer)
@@ -38,7 +38,7 @@ Public Class clsPrintSummary
         If xFrm.Cancelled Then Exit Sub
         colChapterIDs = xFrm.PickedIDs
 
-        xReport = New Spacejock.clsReport(clsShared.cLog, clsShared.cSettings, "Summary of " & cProject.Title)
+        xReport = New Lorbeto.clsReport(clsShared.cLog, clsShared.cSettings, "Summary of " & cProject.Title)
 
         lastchapter = ""
 
@@ -115,7 +115,7 @@ Public Class clsPrintSummary
         clsShared.cSubs.NormalMouse()
 
         xReport.CloseTable()
-        xReport.AddFooter(Spacejock.App.Title)
+        xReport.AddFooter(Lorbeto.App.Title)
 
         ' Show report
         xReport.Show()

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports SJVars
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 
 Public Class clsPrintWorkSchedule
 
@@ -233,7 +233,7 @@ Public Class clsPrintWorkSchedule
         xReport.CloseRow()
 
         xReport.CloseTable()
-        xReport.AddFooter(Spacejock.App.Title)
+        xReport.AddFooter(Lorbeto.App.Title)
         xReport.Show()
 
         RaiseEvent PrintProgress("Printing Complete")

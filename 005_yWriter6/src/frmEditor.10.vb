@@ -1,5 +1,5 @@
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars.clsShared
 
 Partial Friend Class frmEditor
@@ -261,7 +261,7 @@ Partial Friend Class frmEditor
             ' Any failure here replaces Find with a new frmFind instance.
             Find.ResetControls(HideReplace, HideReplace)
         Catch ex As Exception
-            Find = New Spacejock.frmFind(cLog)
+            Find = New Lorbeto.frmFind(cLog)
         End Try
     End Sub
 

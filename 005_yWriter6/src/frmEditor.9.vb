@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Imports yWriter6.frmEditor
 Imports System.ComponentModel
 Imports System.Drawing.Printing
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars
 Imports TaldeFen
 
@@ -668,7 +668,7 @@ Partial Friend Class frmEditor
         Catch ex As Exception
             cLog.AddAction(ex, MethodBase.GetCurrentMethod)
             Try
-                Find = New Spacejock.frmFind(cLog) 'Re-initialize
+                Find = New Lorbeto.frmFind(cLog) 'Re-initialize
                 ResetFind(HideReplace)
                 Find.Show()
                 Find.BringToFront()

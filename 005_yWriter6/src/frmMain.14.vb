@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars.clsShared
 Imports yW5Lib.clsLang
 Imports yW5Lib.clsDefaults

@@ -6,7 +6,7 @@ Imports System.Runtime.InteropServices
 Imports System.Web
 Imports System.Windows.Forms.VisualStyles
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.DatePicker
-Imports Spacejock
+Imports Lorbeto
 Imports SJSpell
 Imports SJSpeech
 Imports BelroZa
@@ -211,7 +211,7 @@ Partial Friend Class frmMain
     Private Sub CreateProjectSplash()
         Try
             If Splash Is Nothing Then
-                Splash = New Spacejock.frmSplash(My.Resources.yWriter6SplashNew)
+                Splash = New Lorbeto.frmSplash(My.Resources.yWriter6SplashNew)
             End If
             Splash.Show()
             ' The splash is forced to paint before project loading blocks the UI thread.
@@ -598,7 +598,7 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
     Private Sub ManualGermanHTMLToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ManualGermanHTMLToolStripMenuItem.Click
         Try
             Dim HelpFile As String
-            HelpFile = Path.Combine(Spacejock.App.Path, "help")
+            HelpFile = Path.Combine(Lorbeto.App.Path, "help")
             HelpFile = Path.Combine(HelpFile, "index_ger.htm")
             ' A missing help file or any other error is silently ignored.
             cHelp.ShowHelp(HelpFile)

@@ -7,8 +7,8 @@ Imports SJSpell.clsSpell
 Imports SJVars.clsShared
 Imports TaldeFen.clsMail
 Imports FTPUpload.clsFTPUpload
-Imports Spacejock
-Imports Spacejock.clsRTF
+Imports Lorbeto
+Imports Lorbeto.clsRTF
 Imports BelroZa.XMLClasses
 
 Imports yW5Lib

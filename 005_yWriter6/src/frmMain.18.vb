@@ -1,6 +1,6 @@
 Imports System.IO
-Imports Spacejock
-Imports Spacejock.App
+Imports Lorbeto
+Imports Lorbeto.App
 Imports TaldeFen
 Imports SJVars.clsShared
 
@@ -139,7 +139,7 @@ Partial Friend Class frmMain
   End Sub
 
   Private Sub RegisterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegisterToolStripMenuItem.Click
-    Dim frmReg As New Spacejock.frmReg(cLog, cSettings, "YW6", ProgName)
+    Dim frmReg As New Lorbeto.frmReg(cLog, cSettings, "YW6", ProgName)
     frmReg.ShowDialog()
     CheckReg()
     If Registered = True Then

@@ -8,7 +8,7 @@ Imports SJSpeech
 Imports BelroZa.XMLClasses
 Imports yW5Lib
 Imports SpellChecker.Net
-Imports Spacejock
+Imports Lorbeto
 Imports SJSpell
 Imports WelvoTix
 Imports SJVars.clsShared

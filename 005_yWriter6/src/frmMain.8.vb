@@ -1,6 +1,6 @@
 Imports yW5Lib
 Imports SJVars
-Imports Spacejock
+Imports Lorbeto
 
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form

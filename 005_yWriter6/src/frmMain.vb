@@ -137,7 +137,7 @@ Partial Friend Class frmMain
     ''' <summary>
     ''' Not WithEvents, so events of this form can only be caught through AddHandler.
     ''' </summary>
-    Private Splash As Spacejock.frmSplash
+    Private Splash As Lorbeto.frmSplash
 
     ''' <summary>
     ''' The drag flags are Boolean and start False. Each one is set on its own, so the field itself

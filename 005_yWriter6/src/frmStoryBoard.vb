@@ -3,7 +3,7 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Text
 Imports System.Drawing.Printing
 Imports System.Reflection
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars.clsShared
 
 ''' <summary>
@@ -669,17 +669,17 @@ Friend Class frmStoryBoard
 
             For I = 1 To cProject.CharCount
 
-                colColours.Add(Spacejock.cColours.BlueInk)
-                colColours.Add(Spacejock.cColours.DarkRedInk)
-                colColours.Add(Spacejock.cColours.PurpleInk)
-                colColours.Add(Spacejock.cColours.DarkGreenInk)
-                colColours.Add(Spacejock.cColours.OrangeInk)
-                colColours.Add(Spacejock.cColours.PinkInk)
-                colColours.Add(Spacejock.cColours.GreenInk)
-                colColours.Add(Spacejock.cColours.BrownInk)
-                colColours.Add(Spacejock.cColours.YellowInk)
-                colColours.Add(Spacejock.cColours.LightBlueInk)
-                colColours.Add(Spacejock.cColours.RedInk)
+                colColours.Add(Lorbeto.cColours.BlueInk)
+                colColours.Add(Lorbeto.cColours.DarkRedInk)
+                colColours.Add(Lorbeto.cColours.PurpleInk)
+                colColours.Add(Lorbeto.cColours.DarkGreenInk)
+                colColours.Add(Lorbeto.cColours.OrangeInk)
+                colColours.Add(Lorbeto.cColours.PinkInk)
+                colColours.Add(Lorbeto.cColours.GreenInk)
+                colColours.Add(Lorbeto.cColours.BrownInk)
+                colColours.Add(Lorbeto.cColours.YellowInk)
+                colColours.Add(Lorbeto.cColours.LightBlueInk)
+                colColours.Add(Lorbeto.cColours.RedInk)
                 If colColours.Count > cProject.CharCount Then
                     Exit For
                 End If

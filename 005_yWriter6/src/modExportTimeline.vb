@@ -102,7 +102,7 @@ Module modExportTimeline
 
         swToFile.Close()
         SJVars.clsShared.cFile.RunFile(sFilename)
-        Spacejock.cDelay.Delay(2)
+        Lorbeto.cDelay.Delay(2)
         SJVars.clsShared.cSubs.NormalMouse()
 
         Exit Sub

@@ -1,6 +1,6 @@
 Imports System.Reflection
 Imports SJVars
-Imports Spacejock
+Imports Lorbeto
 
 ''' <summary>
 ''' Holds the spell checker shared across the application.

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 Imports SJVars.clsShared
 
 Module modSubs

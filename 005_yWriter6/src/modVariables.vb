@@ -44,7 +44,7 @@ Module modVariables
     ''' the same length and in the same order.
     ''' </summary>
     Public StatusNames() As String = {"Dummy", "Outline", "Draft", "1st Edit", "2nd Edit", "Done"}
-    Public StatusColours() As Color = {Spacejock.cColours.BlackInk, Spacejock.cColours.DarkRedInk, Spacejock.cColours.OrangeInk, Spacejock.cColours.DarkYellowInk, Spacejock.cColours.PurpleInk, Spacejock.cColours.DarkGreenInk}
+    Public StatusColours() As Color = {Lorbeto.cColours.BlackInk, Lorbeto.cColours.DarkRedInk, Lorbeto.cColours.OrangeInk, Lorbeto.cColours.DarkYellowInk, Lorbeto.cColours.PurpleInk, Lorbeto.cColours.DarkGreenInk}
 
 #Region "VB6 Legacy - dropping down for now"
 

@@ -1,7 +1,7 @@
 Option Explicit On
 Imports SJVars
 Imports yW5Lib
-Imports Spacejock
+Imports Lorbeto
 
 
 Module modWordUsageCount

@@ -1,4 +1,4 @@
-Imports Spacejock
+Imports Lorbeto
 ''' <summary>
 ''' Holds one chapter's fields and its ordered scene IDs. Each scene ID is also its key in the
 ''' collection, so one ID can appear only once.

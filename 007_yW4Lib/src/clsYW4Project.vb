@@ -501,7 +501,7 @@ SubErr:
     ''' already read from the XML wins over the file. An empty file is erased, and the setting is
     ''' deleted only when running in the IDE.
     ''' </summary>
-    Private Sub LoadBackwardCompatData(ByVal cData As Spacejock.clsSettings)
+    Private Sub LoadBackwardCompatData(ByVal cData As Lorbeto.clsSettings)
         Dim sPath As String
         'Project desc
         If Not cData.sGet("DescFile", "") = "" Then

@@ -1,5 +1,5 @@
 Imports SJVars.clsShared
-Imports Spacejock
+Imports Lorbeto
 Imports System.IO
 Imports BelroZa.XMLClasses
 ''' <summary>
