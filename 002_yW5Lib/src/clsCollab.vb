@@ -249,7 +249,7 @@ Public Class clsCollab
 
         If colFiles.Count > 0 Then
             '// Quick-save the project
-            cProject.QuickSaveYW5(False)
+            cProject.QuickSave()
             For Each objKey As String In colFiles
                 '// Apply one at a time?
                 objKey = IO.Path.Combine(CollabFolder, objKey)
@@ -284,11 +284,11 @@ Public Class clsCollab
                 UpdateStored(cProject.FileWithPath)
                 ' Scene text is saved before the quick-save and backup so the backup below holds
                 ' the current text.
-                cProject.Scenes.SaveScenesText(cProject.ProjectPath)
+                cProject.Scenes.SaveScenesTextV5(cProject.ProjectPath)
                 '// Quick-save the project
-                cProject.QuickSaveYW5(True)
+                cProject.CriticalSave()
                 '// Backup the current version to the Common folder
-                cProject.BackupProject(True, IO.Path.Combine(CollabFolder, "Common"), "[JD] " & Now.Ticks & " Project Backup.zip")
+                Call New clsProjectIO().BackupProject(cProject, True, IO.Path.Combine(CollabFolder, "Common"), "[JD] " & Now.Ticks & " Project Backup.zip")
                 ' RTF files are copied first, then the .yw5 file is overwritten, and only then is
                 ' the project reloaded from that file.
                 cFile.CopyFolder(IO.Path.Combine(strTemp, "RTF5"), modSubs.RTFPathV5(cProject.ProjectPath), "*.*")
@@ -364,7 +364,7 @@ Public Class clsCollab
         RemoveMyFiles(colFiles)
         If colFiles.Count > 0 Then
             '// Quick-save the project
-            cProject.QuickSaveYW5(False)
+            cProject.QuickSave()
             For Each objKey As String In colFiles
                 '// Apply one at a time?
                 objKey = IO.Path.Combine(CollabFolder, objKey)
@@ -390,7 +390,7 @@ Public Class clsCollab
         RemoveMyFiles(colFiles)
         If colFiles.Count > 0 Then
             '// Quick-save the project
-            cProject.QuickSaveYW5(False)
+            cProject.QuickSave()
             For Each objKey As String In colFiles
                 '// Apply one at a time?
                 objKey = IO.Path.Combine(CollabFolder, objKey)
@@ -427,7 +427,7 @@ Public Class clsCollab
                                 '// Save a backup of the current project
                                 Dim strBackupFilename = cProject.TodaysBackupFilename(True)
                                 '// Send the project
-                                cProject.FullSaveYW5()
+                                cProject.CriticalSave()
                                 cProject.BackupProject(True)
                                 '// Copy the backup to the collaboration folder as a response
                                 cFile.CopyFile(strBackupFilename, IO.Path.Combine(CollabFolder, CollabUserInBraces() & " " & cFile.FileOnly(strBackupFilename) & ".rsp"))
@@ -518,7 +518,7 @@ Public Class clsCollab
         RemoveMyFiles(colFiles)
         If colFiles.Count > 0 Then
             '// Quick-save the project
-            cProject.QuickSaveYW5(False)
+            cProject.QuickSave()
             For Each objKey As String In colFiles
                 '// Apply one at a time?
                 objKey = IO.Path.Combine(CollabFolder, objKey)
@@ -607,7 +607,7 @@ Public Class clsCollab
         strFindString = "<SCENES>"
         If strXML.Contains(strFindString) Then
             '// Found the Scenes - Update
-            cProject.Scenes.UpdateFromXML(cProject.ProjectPath, strXML, False, True)
+            cProject.Scenes.UpdateFromXML(cProject.ProjectPath, strXML, False, True, cProject.V6File)
         End If
 
         '// CHAPTERS SECTION

@@ -10,6 +10,64 @@ Public Class clsImportYW3
         cProjectIO = New clsProjectIO
     End Sub
 
+    ''' <summary>
+    ''' Replaces cProject's content with the version-3 project. The project takes the file's name
+    ''' with the .yw5 extension, in the same folder, and its scenes get new RTF5 files when it is
+    ''' saved.
+    ''' </summary>
+    Public Function ImportYW3(ByRef cProject As clsProject, ByVal Filename As String) As Boolean
+        Dim YW3Project As New yW3Lib.clsYW3Project
+        Dim idx As Integer
+        Try
+            If Not YW3Project.ImportYW3(Filename) Then Return False
+            cProject.Clear(True)
+            cProject.V6File = False
+            cProject.FileWithPath = cFile.FileWithoutExt(Filename) & ".yw5"
+            cProject.Title = YW3Project.Title
+            cProject.AuthorName = YW3Project.AuthorName
+            cProject.AuthorBio = YW3Project.AuthorBio
+            cProject.DescText = YW3Project.DescText
+            cProject.WordTarget = YW3Project.WordTarget
+            cProject.WordTargetStartDate = YW3Project.WordTargetStartDate
+            cProject.WordTargetEndDate = YW3Project.WordTargetEndDate
+            cProject.WordCountStart = YW3Project.WordCountStart
+            cProject.EndBeginningChID = YW3Project.EndBeginningChID
+            cProject.EndMiddleChID = YW3Project.EndMiddleChID
+            For idx = 1 To MAX_FIELD_COUNT
+                cProject.FieldTitle(idx) = YW3Project.FieldTitle(idx)
+            Next
+            For idx = 1 To YW3Project.ChapterCount
+                Dim cChapter As New clsChapter
+                TransferChapter(YW3Project.ChapterByIndex(idx), cChapter)
+                cProject.AddChapter(cChapter)
+            Next
+            For idx = 1 To YW3Project.SceneCount
+                Dim cScene As New clsScene
+                Call New clsImportYW4().TransferScene(YW3Project.SceneByIndex(idx), cScene)
+                cProject.AddSceneToProjectAndChapter(cScene, cScene.BelongsToChID)
+            Next
+            For idx = 1 To YW3Project.CharCount
+                Dim cCh As New clsCharacter
+                TransferChar(YW3Project.CharByIndex(idx), cCh)
+                cProject.AddChar(cCh)
+            Next
+            For idx = 1 To YW3Project.LocationCount
+                Dim cLocation As New clsLocation
+                TransferLocation(YW3Project.LocationByIndex(idx), cLocation)
+                cProject.AddLocation(cLocation)
+            Next
+            For idx = 1 To YW3Project.ItemCount
+                Dim cItem As New clsItem
+                TransferItem(YW3Project.ItemByIndex(idx), cItem)
+                cProject.AddItem(cItem)
+            Next
+            Return True
+        Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+            Return False
+        End Try
+    End Function
+
     Private Sub TransferChar(ByRef YW3Char As yW3Lib.clsYW3Character, ByRef cCh As clsCharacter)
 
         ' A failing assignment is logged and the next field is still copied, so a partly filled
@@ -90,8 +148,7 @@ ErrorHandler:
         cChapter.Unused = YW3Chapter.Unused
 
         'transfer the scene id's from the yW3 format to the new format
-        For idx = YW3Chapter.SceneCount To 1 Step -1
-            ' Indexes run from SceneCount down to 1, so AddSceneID receives the last scene first.
+        For idx = 1 To YW3Chapter.SceneCount
             cChapter.AddSceneID(YW3Chapter.SceneIDByIndex(idx))
         Next
 

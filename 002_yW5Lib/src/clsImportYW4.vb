@@ -10,6 +10,69 @@ Public Class clsImportYW4
         cProjectIO = New clsProjectIO
     End Sub
 
+    ''' <summary>
+    ''' Replaces cProject's content with the version-4 project (.yw4, or .ywc4 with embedded RTF).
+    ''' The project takes the file's name with the .yw5 extension, in the same folder, and its
+    ''' scenes get new RTF5 files when it is saved.
+    ''' </summary>
+    Public Function ImportYW4(ByRef cProject As clsProject, ByVal Filename As String) As Boolean
+        Dim YW4Project As New yW4Lib.clsYW4Project
+        Dim idx As Integer
+        Try
+            If Not YW4Project.ImportYW4(Filename) Then Return False
+            cProject.Clear(True)
+            cProject.V6File = False
+            cProject.FileWithPath = cFile.FileWithoutExt(Filename) & ".yw5"
+            cProject.Title = YW4Project.Title
+            cProject.AuthorName = YW4Project.AuthorName
+            cProject.AuthorBio = YW4Project.AuthorBio
+            cProject.DescText = YW4Project.DescText
+            cProject.WordTarget = YW4Project.WordTarget
+            cProject.WordTargetStartDate = YW4Project.WordTargetStartDate
+            cProject.WordTargetEndDate = YW4Project.WordTargetEndDate
+            cProject.WordCountStart = YW4Project.WordCountStart
+            cProject.EndBeginningChID = YW4Project.EndBeginningChID
+            cProject.EndMiddleChID = YW4Project.EndMiddleChID
+            For idx = 1 To MAX_FIELD_COUNT
+                cProject.FieldTitle(idx) = YW4Project.FieldTitle(idx)
+            Next
+            For idx = 1 To YW4Project.ChapterCount
+                Dim cChapter As New clsChapter
+                TransferChapter(YW4Project.ChapterByIndex(idx), cChapter)
+                cProject.AddChapter(cChapter)
+            Next
+            For idx = 1 To YW4Project.SceneCount
+                Dim cScene As New clsScene
+                TransferScene(YW4Project.SceneByIndex(idx), cScene)
+                cProject.AddSceneToProjectAndChapter(cScene, cScene.BelongsToChID)
+            Next
+            For idx = 1 To YW4Project.CharCount
+                Dim cCh As New clsCharacter
+                TransferChar(YW4Project.CharByIndex(idx), cCh)
+                cProject.AddChar(cCh)
+            Next
+            For idx = 1 To YW4Project.LocationCount
+                Dim cLocation As New clsLocation
+                TransferLocation(YW4Project.LocationByIndex(idx), cLocation)
+                cProject.AddLocation(cLocation)
+            Next
+            For idx = 1 To YW4Project.ItemCount
+                Dim cItem As New clsItem
+                TransferItem(YW4Project.ItemByIndex(idx), cItem)
+                cProject.AddItem(cItem)
+            Next
+            For idx = 1 To YW4Project.Notes.Count
+                Dim cNote As New clsNote
+                TransferNote(YW4Project.Notes.NoteByIndex(idx), cNote)
+                cProject.AddNote(cNote)
+            Next
+            Return True
+        Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+            Return False
+        End Try
+    End Function
+
     Private Sub TransferChar(ByRef YW4Char As yW4Lib.clsYW4Character, ByRef cCh As clsCharacter)
 
         ' A failing assignment is logged and the next field is still copied, so a partly filled
@@ -92,8 +155,7 @@ ErrorHandler:
 
         'transfer the scene id's from the old YW4 format to the new (YW5) format
         For idx = 1 To YW4Chapter.SceneCount
-            ' Indexes run from 1 to SceneCount, so scene IDs are passed in their stored order,
-            ' unlike the yW3 import.
+            ' Indexes run from 1 to SceneCount, so scene IDs are passed in their stored order.
             SceneID = YW4Chapter.SceneIDByIndex(idx)
             cChapter.AddSceneID(SceneID)
             cLog.AddAction("Added scene ID " & SceneID & " to chapter ID " & YW4Chapter.ID, "", "")
@@ -104,6 +166,57 @@ ErrorHandler:
             ' lists side by side.
             cLog.AddAction("In new chapter, scene #" & idx & "'s ID is " & cChapter(idx), "", "")
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Also takes the version-3 scenes, which are version-4 scenes read another way. The text
+    ''' goes through TextRTF, so the scene is saved to a new RTF file.
+    ''' </summary>
+    Friend Sub TransferScene(ByVal YW4Scene As yW4Lib.clsYW4Scene, ByVal cScene As clsScene)
+        Dim idx As Integer
+
+        ' As in TransferChar, each failing field is logged and skipped.
+        On Error GoTo ErrorHandler
+
+        cScene.ID = YW4Scene.ID
+        cScene.Title = YW4Scene.Title
+        cScene.DescText = YW4Scene.DescText
+        cScene.Notes = YW4Scene.Notes
+        cScene.Tags = YW4Scene.Tags
+        cScene.ImageFile = YW4Scene.ImageFile
+        cScene.Unused = YW4Scene.Unused
+        cScene.BelongsToChID = YW4Scene.BelongsToChID
+        cScene.Goal = YW4Scene.Goal
+        cScene.Conflict = YW4Scene.Conflict
+        cScene.Outcome = YW4Scene.Outcome
+        cScene.Minute_Renamed = YW4Scene.Minute_Renamed
+        cScene.Hour_Renamed = YW4Scene.Hour_Renamed
+        cScene.Day_Renamed = YW4Scene.Day_Renamed
+        cScene.LastsMinutes = YW4Scene.LastsMinutes
+        cScene.LastsHours = YW4Scene.LastsHours
+        cScene.LastsDays = YW4Scene.LastsDays
+        cScene.ReactionScene = YW4Scene.ReactionScene
+        cScene.SubPlot = YW4Scene.SubPlot
+        cScene.Status = YW4Scene.Status
+        For idx = 1 To MAX_FIELD_COUNT
+            cScene.Field(idx) = YW4Scene.Field(idx)
+        Next
+        ' The first character stays first, so the viewpoint is kept.
+        For idx = 1 To YW4Scene.CharCount
+            cScene.AddCharByID(YW4Scene.CharID(idx))
+        Next
+        For idx = 1 To YW4Scene.LocationCount
+            cScene.AddLocationByID(YW4Scene.LocationID(idx))
+        Next
+        For idx = 1 To YW4Scene.ItemCount
+            cScene.AddItemByID(YW4Scene.ItemID(idx))
+        Next
+        cScene.TextRTF = YW4Scene.TextRTF
+
+        Exit Sub
+ErrorHandler:
+        cLog.AddAction(Err, System.Reflection.MethodInfo.GetCurrentMethod)
+        Resume Next
     End Sub
 
     ''' <summary>

@@ -487,7 +487,7 @@ Partial Public Class clsProject
     'if scene is not first in chapter
     If sc_idx <> 1 Then
       'move before previous scene in this chapter
-      Dim prevID As Integer = thisch.SceneByIndex(sc_idx - 1)
+      Dim prevID As Integer = thisch.SceneIDByIndex(sc_idx - 1)
       ' Take the scene out before inserting it, so it is never listed twice in the chapter while
       ' the insert looks up prevID.
       thisch.RemoveSceneByID(ScID)
@@ -542,7 +542,7 @@ Partial Public Class clsProject
     'if scene is not last in chapter
     If sc_idx <> thisch.SceneCount Then
       'move after next scene in this chapter
-      Dim nextID As Integer = thisch.SceneByIndex(sc_idx + 1)
+      Dim nextID As Integer = thisch.SceneIDByIndex(sc_idx + 1)
       ' Remove first, so AppendSceneAfterID finds nextID with the moving scene no longer between
       ' them.
       thisch.RemoveSceneByID(ScID)

@@ -323,7 +323,7 @@ Partial Public Class clsProject
                 With oChapter
                     sceneCount = .SceneCount
                     For X = 1 To sceneCount
-                        With SceneByID(.Item(X))
+                        With SceneByID(.SceneIDByIndex(X))
                             If .BelongsToChID <> oChapter.ID Then
                                 cLog.AddAction("Scene ID " & .ID & " says it belongs to chapter ID " & .BelongsToChID & " but should be " & oChapter.ID & ". Fixed", "", "")
                                 .BelongsToChID = oChapter.ID
@@ -562,7 +562,7 @@ err_Handler:
                     With oChapter
                         sceneCount = .SceneCount
                         For X = 1 To sceneCount
-                            With SceneByID(.Item(X))
+                            With SceneByID(.SceneIDByIndex(X))
                                 If .BelongsToChID <> oChapter.ID Then
                                     cLog.AddAction("Scene ID " & .ID & " says it belongs to chapter ID " & .BelongsToChID & " but should be " & oChapter.ID & ". Fixed", "", "")
                                     .BelongsToChID = oChapter.ID

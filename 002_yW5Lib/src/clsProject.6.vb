@@ -83,14 +83,14 @@ Partial Public Class clsProject
             If WithUnused Then
                 ' Scene indexes start at 1, and the order follows the chapter's own scene list.
                 For i As Integer = 1 To Ch.SceneCount
-                    intScID = Ch.SceneID(i)
+                    intScID = Ch.SceneIDByIndex(i)
                     colNewScenes.Add(intScID)
                 Next
             ElseIf Ch.Unused Then
                 ' Skip - all these scenes are also Unused
             Else
                 For i As Integer = 1 To Ch.SceneCount
-                    intScID = Ch.SceneID(i)
+                    intScID = Ch.SceneIDByIndex(i)
                     If SceneByID(intScID).Unused Then
                         ' Skip unused scene
                     Else
@@ -202,7 +202,7 @@ Partial Public Class clsProject
 
             For Each objCh As clsChapter In Chapters
                 For intCount = 1 To objCh.SceneCount
-                    objScene = SceneByID(objCh.SceneID(intCount))
+                    objScene = SceneByID(objCh.SceneIDByIndex(intCount))
                     strText = objScene.ConvertedToPlainText
                     For Each objItem In Items
                         ' Only adds links. A link already on the scene is never removed, even when
@@ -245,7 +245,7 @@ Partial Public Class clsProject
 
             For Each objCh As clsChapter In Chapters
                 For intCount = 1 To objCh.SceneCount
-                    objScene = SceneByID(objCh.SceneID(intCount))
+                    objScene = SceneByID(objCh.SceneIDByIndex(intCount))
                     strText = objScene.ConvertedToPlainText
                     For Each objLoc In Locations
                         If objScene.ContainsLocID(objLoc.ID) Then
@@ -286,7 +286,7 @@ Partial Public Class clsProject
 
             For Each objCh As clsChapter In Chapters
                 For intCount = 1 To objCh.SceneCount
-                    objScene = SceneByID(objCh.SceneID(intCount))
+                    objScene = SceneByID(objCh.SceneIDByIndex(intCount))
                     strText = objScene.ConvertedToPlainText
                     For Each objChar In Chars
                         If objScene.ContainsCharID(objChar.ID) Then
@@ -514,7 +514,7 @@ Partial Public Class clsProject
             objCh = ChapterByID(intChID)
             objCh.DataAsXML()
             For i As Integer = 1 To objCh.SceneCount
-                intScID = objCh.SceneID(i)
+                intScID = objCh.SceneIDByIndex(i)
                 ' Scene IDs from all listed chapters go into one collection, in chapter order and
                 ' then scene order.
                 colScIDs.Add(intScID)
@@ -655,7 +655,7 @@ Partial Public Class clsProject
                     ' rebuilt in the same order with the scenes' new IDs.
                     colScIDs.Clear()
                     For i As Integer = 1 To objCh.SceneCount
-                        intScID = objCh.SceneID(i)
+                        intScID = objCh.SceneIDByIndex(i)
                         colScIDs.Add(intScID)
                     Next
                     objCh.RemoveAllScenes()

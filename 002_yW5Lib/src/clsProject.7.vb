@@ -323,7 +323,7 @@ Err_Handler:
         blnAns = True
         Dim strData As String = ""
         SJVars.clsShared.cFile.ReadTextAuto(Filename, strData)
-        cChars.UpdateFromXML(strData)
+        cChars.UpdateFromXML(strData, True, True)
         ' Only indices past the count taken before the update raise AddedNewChar, which relies on
         ' new entries being appended at the end. Growing from 5 to 8 raises events for indices 6,
         ' 7 and 8. If the count is unchanged, the loop does not run.
@@ -343,7 +343,7 @@ Err_Handler:
         blnAns = True
         Dim strData As String = ""
         SJVars.clsShared.cFile.ReadTextAuto(Filename, strData)
-        cLocations.UpdateFromXML(strData)
+        cLocations.UpdateFromXML(strData, True, True)
         ' New locations are found by count growth, as in ImportCharacters.
         For intAdd As Integer = intStart + 1 To cLocations.Count
             RaiseEvent AddedNewLocation(cLocations.IDFromIndex(intAdd))
@@ -361,7 +361,7 @@ Err_Handler:
         blnAns = True
         Dim strData As String = ""
         SJVars.clsShared.cFile.ReadTextAuto(Filename, strData)
-        cItems.UpdateFromXML(strData)
+        cItems.UpdateFromXML(strData, True, True)
         ' New items are found by count growth, as in ImportCharacters.
         For intAdd As Integer = intStart + 1 To cItems.Count
             RaiseEvent AddedNewItem(cItems.IDFromIndex(intAdd))
@@ -383,7 +383,7 @@ Err_Handler:
         For Each cCh As clsChapter In Chapters
             ' A chapter is written when it is used, when it is a normal chapter, or when
             ' SaveUnused is set.
-            If cCh.Unused = False Or cCh.Type = Enums.ChapterTypes.ChapterNormal Or SaveUnused Then
+            If cCh.Unused = False Or cCh.Type = ChapterTypes.ChapterNormal Or SaveUnused Then
                 sbText.AppendLine("")
                 sbText.AppendLine("")
                 sbText.AppendLine("[PB]")

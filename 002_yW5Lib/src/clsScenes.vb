@@ -161,7 +161,7 @@ Inherits clsGenericBase(Of clsScene)
         Me.Clear()
         Return Me.UpdateFromXML(Projectpath, XMLData, RTFIncluded, TriggerSaveEvent, V6File)
     End Function
-    Private Function UpdateFromXML(ByVal Projectpath As String, ByVal XMLData As String, ByVal RTFIncluded As Boolean, ByVal TriggerSaveEvent As Boolean, ByVal V6File As Boolean) As Boolean
+    Public Function UpdateFromXML(ByVal Projectpath As String, ByVal XMLData As String, ByVal RTFIncluded As Boolean, ByVal TriggerSaveEvent As Boolean, ByVal V6File As Boolean) As Boolean
         '*************************************************************************************
         '* Description: Update scene information from project xml.  Will update or create new
         '*              information in objects in memory, but will not delete anything

@@ -184,7 +184,7 @@ L0:
     ''' Reads a description from the separate file named by DescFile, under the project's Data
     ''' folder, only if no description is loaded yet. An empty file is then erased.
     ''' </summary>
-    Private Sub LoadBackwardCompatData(ByVal ProjectPath As String, ByVal cData As clsSettings)
+    Protected Sub LoadBackwardCompatData(ByVal ProjectPath As String, ByVal cData As clsSettings)
         Dim sPath As String
         If cData.sGet("DescFile", "") <> "" Then
             sPath = IO.Path.Combine(IO.Path.Combine(ProjectPath, "Data"), cData.sGet("DescFile", ""))

@@ -170,7 +170,7 @@ L0:
     ''' Older projects kept long text in separate files under the project's Data folder. For
     ''' example, ProjectPath "MyBook" with BioFile "c1.txt" reads MyBook\Data\c1.txt.
     ''' </summary>
-    Private Sub LoadBackwardCompatData(ProjectPath As String, cData As Lorbeto.clsSettings)
+    Protected Sub LoadBackwardCompatData(ProjectPath As String, cData As Lorbeto.clsSettings)
         Dim TempPath As String
         If cData.sGet("BioFile", "") <> "" Then
             TempPath = IO.Path.Combine(IO.Path.Combine(ProjectPath, "Data"), cData.sGet("BioFile", ""))

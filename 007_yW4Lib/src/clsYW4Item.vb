@@ -103,7 +103,7 @@ L0:
     ''' Desc. An empty file is erased, and the DescFile entry is removed only when cSubs.InIDE is
     ''' true.
     ''' </summary>
-    Private Sub LoadBackwardCompatData(ProjectPath As String, cData As Lorbeto.clsSettings)
+    Protected Sub LoadBackwardCompatData(ProjectPath As String, cData As Lorbeto.clsSettings)
         Dim TempPath As String
         If cData.sGet("DescFile", "") <> "" Then
             TempPath = IO.Path.Combine(IO.Path.Combine(ProjectPath, "Data"), cData.sGet("DescFile", ""))

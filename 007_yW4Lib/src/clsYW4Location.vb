@@ -120,7 +120,7 @@ SubErr:
     ''' from the XML wins. An empty file is erased, and the setting is deleted only when running in
     ''' the IDE.
     ''' </summary>
-    Private Sub LoadBackwardCompatData(ByVal ProjectPath As String, ByVal cData As Lorbeto.clsSettings)
+    Protected Sub LoadBackwardCompatData(ByVal ProjectPath As String, ByVal cData As Lorbeto.clsSettings)
         Dim sPath As String
         'location desc
         If Not cData.sGet("DescFile", "") = "" Then

@@ -47,7 +47,7 @@ Public Class clsYW4Scene
     Dim mvarSTATUS As Integer = 1
     Dim mvarWordCount As Integer
     Dim mvarLetterCount As Integer
-    Dim mvarRTFFile As String = ""
+    Protected mvarRTFFile As String = ""
     Dim mvarTextRTF As String = ""
     Dim mvarDesc As String = ""
     Dim mvarNotes As String = ""
@@ -476,7 +476,7 @@ L0:
     ''' Only positive IDs are kept. The viewpoint goes in first so ViewPointID finds it, and a
     ''' listed character equal to it is not added twice.
     ''' </summary>
-    Private Sub ReadCharacterIDs(ByRef sData As clsSettings)
+    Protected Sub ReadCharacterIDs(ByRef sData As clsSettings)
         On Error Resume Next
         CharIDs.Clear()
         Dim c As Integer
@@ -496,7 +496,7 @@ L0:
             End If
         Next
     End Sub
-    Private Sub ReadLocationIDs(ByRef sData As clsSettings)
+    Protected Sub ReadLocationIDs(ByRef sData As clsSettings)
         On Error Resume Next
         LocIDs.Clear()
         Dim c, id As Integer
@@ -505,7 +505,7 @@ L0:
             If id > 0 Then LocIDs.Add(id, id)
         Next
     End Sub
-    Private Sub ReadItemIDs(ByRef sData As clsSettings)
+    Protected Sub ReadItemIDs(ByRef sData As clsSettings)
         On Error Resume Next
         ItemIDs.Clear()
         Dim c, id As Integer
@@ -518,7 +518,7 @@ L0:
     ''' Reads the description from a separate file under Data; an already loaded description is
     ''' never replaced.
     ''' </summary>
-    Private Sub LoadBackwardCompatData(ByVal ProjectPath As String, ByVal cData As clsSettings)
+    Protected Sub LoadBackwardCompatData(ByVal ProjectPath As String, ByVal cData As clsSettings)
         Dim s$
         On Error GoTo L0
         'v4 description was not stored in the xml wrapper

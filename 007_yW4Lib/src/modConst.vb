@@ -5,7 +5,7 @@ Option Strict On
 
 Imports SJVars
 Imports BelroZa.XMLStoryClasses
-Module modConst
+Public Module modConst
     Public Const NOT_FOUND As Integer = -1
     Public Const MAX_FIELD_SCORE As Integer = 10
     Public Const MAX_FIELD_COUNT As Integer = 4
