@@ -269,8 +269,8 @@ Public Class clsLang
                     If Pair.Key Is Nothing Then
                         Lines.AppendLine(Line)
                     Else
-                        Dim s As String = ""
-                        Trans.TryGetValue(Pair.Key, s)
+                        Dim s As String = Nothing
+                        If Not Trans.TryGetValue(Pair.Key, s) Then s = ""
                         Lines.Append(Escape(Pair.Key)).Append("=").AppendLine(Escape(s))
                         Trans.Remove(Pair.Key)
                     End If

@@ -10,6 +10,8 @@ Imports System.Text
 Public Class clsFile
     Private Shared ReadOnly Slashes As Char() = {"\"c, "/"c}
     Private Shared ReadOnly NoBomUTF8 As New UTF8Encoding(False)
+    ' The system encoding, without a byte-order mark where that is UTF-8.
+    Private Shared ReadOnly SysEncoding As Encoding = If(Encoding.Default.CodePage = 65001, NoBomUTF8, Encoding.Default)
 
 #Region "Path parts"
     ''' <summary>
@@ -283,7 +285,7 @@ Public Class clsFile
                 Try
                     Text = New UTF8Encoding(False, True).GetString(Bytes)
                 Catch ex As DecoderFallbackException
-                    Text = If(UseSysEncoding, Encoding.Default, NoBomUTF8).GetString(Bytes)
+                    Text = If(UseSysEncoding, SysEncoding, NoBomUTF8).GetString(Bytes)
                 End Try
             End If
             Return True
@@ -298,7 +300,7 @@ Public Class clsFile
     ''' byte-order mark wins.
     ''' </summary>
     Public Function LoadTextFile(ByVal FileName As String, ByRef Text As String, ByVal UseSysEncoding As Boolean) As Boolean
-        Return Read(FileName, Text, If(UseSysEncoding, Encoding.Default, NoBomUTF8), True)
+        Return Read(FileName, Text, If(UseSysEncoding, SysEncoding, NoBomUTF8), True)
     End Function
 
     Public Function ReadUnicodeForced(ByVal FileName As String, ByRef Text As String) As Boolean
@@ -333,7 +335,7 @@ Public Class clsFile
     ''' mark.
     ''' </summary>
     Public Function WriteTextFile(ByVal FileName As String, ByVal Text As String, ByVal UseSysEncoding As Boolean) As Boolean
-        Return WriteAll(FileName, Text, If(UseSysEncoding, Encoding.Default, NoBomUTF8))
+        Return WriteAll(FileName, Text, If(UseSysEncoding, SysEncoding, NoBomUTF8))
     End Function
 
     Public Function SaveTextFile(ByVal FileName As String, ByVal Text As String, ByVal UseSysEncoding As Boolean) As Boolean
@@ -342,7 +344,7 @@ Public Class clsFile
 
     Public Sub AppendToTextFile(ByVal FileName As String, ByVal Text As String, ByVal UseSysEncoding As Boolean)
         Try
-            File.AppendAllText(FileName, Text, If(UseSysEncoding, Encoding.Default, NoBomUTF8))
+            File.AppendAllText(FileName, Text, If(UseSysEncoding, SysEncoding, NoBomUTF8))
         Catch ex As Exception
             clsShared.cLog.AddAction(ex, MethodBase.GetCurrentMethod)
         End Try
@@ -356,7 +358,7 @@ Public Class clsFile
     End Function
 
     Public Function WriteFileSysEncoded(ByVal FileName As String, ByVal Text As String) As Boolean
-        Return WriteAll(FileName, Text, Encoding.Default)
+        Return WriteAll(FileName, Text, SysEncoding)
     End Function
 
     Public Sub WriteAsciiForced(ByVal FileName As String, ByVal Text As String)
