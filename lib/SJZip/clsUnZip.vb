@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Reflection
-Imports SJVars.clsShared
 
 ''' <summary>
 ''' Extracts the zip named in the constructor.
@@ -18,19 +17,16 @@ Public Class clsUnZip
     ''' that are there already. False on error.
     ''' </summary>
     Public Function UnPackAll(ByVal DestFolder As String) As Boolean
-        Try
-            Using Archive As ZipArchive = ZipFile.OpenRead(mvarZipFilename)
-                For Each Entry As ZipArchiveEntry In Archive.Entries
-                    Dim Target As String = Path.Combine(DestFolder, Entry.FullName.Replace("\", "/"))
-                    Directory.CreateDirectory(Path.GetDirectoryName(Target))
-                    If Entry.Name <> "" Then Entry.ExtractToFile(Target, True)
-                Next
-            End Using
-            Return True
-        Catch ex As Exception
-            cLog.AddAction(ex, MethodBase.GetCurrentMethod)
-            Return False
-        End Try
+        Return Attempt(
+            Sub()
+                Using Archive As ZipArchive = ZipFile.OpenRead(mvarZipFilename)
+                    For Each Entry As ZipArchiveEntry In Archive.Entries
+                        Dim Target As String = Path.Combine(DestFolder, Entry.FullName.Replace("\", "/"))
+                        Directory.CreateDirectory(Path.GetDirectoryName(Target))
+                        If Entry.Name <> "" Then Entry.ExtractToFile(Target, True)
+                    Next
+                End Using
+            End Sub, MethodBase.GetCurrentMethod)
     End Function
 
 End Class

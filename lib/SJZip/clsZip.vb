@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Reflection
-Imports SJVars.clsShared
 
 ''' <summary>
 ''' Makes zip files: a list of single files (Setup, ZipFilename, AddSingleFile, MakeZipFile), one
@@ -27,36 +26,25 @@ Public Class clsZip
     ''' listed file that does not exist is logged and left out.
     ''' </summary>
     Public Function MakeZipFile() As Integer
-        Try
-            Using Archive As ZipArchive = ZipFile.Open(ZipFilename, ZipArchiveMode.Create)
-                For Each f As String In colFiles
-                    If File.Exists(f) Then
-                        AddFile(Archive, f, EntryName(f))
-                    Else
-                        cLog.AddAction("Not zipped, file missing: " & f, MethodBase.GetCurrentMethod)
-                    End If
-                Next
-            End Using
-            Return 0
-        Catch ex As Exception
-            cLog.AddAction(ex, MethodBase.GetCurrentMethod)
-            Return 1
-        End Try
+        Dim Written As Boolean = Attempt(
+            Sub()
+                Using Archive As ZipArchive = ZipFile.Open(ZipFilename, ZipArchiveMode.Create)
+                    AddFiles(Archive, colFiles, "")
+                End Using
+            End Sub, MethodBase.GetCurrentMethod)
+        Return If(Written, 0, 1)
     End Function
 
     ''' <summary>
     ''' Adds the file to the zip, replacing an entry of the same name; the zip is made if missing.
     ''' </summary>
     Public Function AddFileToZip(ByVal ZipFilename As String, ByVal Filename As String) As Boolean
-        Try
-            Using Archive As ZipArchive = OpenForUpdate(ZipFilename)
-                AddFile(Archive, Filename, EntryName(Filename))
-            End Using
-            Return True
-        Catch ex As Exception
-            cLog.AddAction(ex, MethodBase.GetCurrentMethod)
-            Return False
-        End Try
+        Return Attempt(
+            Sub()
+                Using Archive As ZipArchive = OpenForUpdate(ZipFilename)
+                    AddFile(Archive, Filename, EntryName(Filename))
+                End Using
+            End Sub, MethodBase.GetCurrentMethod)
     End Function
 
     ''' <summary>
@@ -64,21 +52,16 @@ Public Class clsZip
     ''' stored with its path below that folder).
     ''' </summary>
     Public Function Zip(ByVal ZipFilename As String, ByVal Source As String) As Boolean
-        Try
-            Using Archive As ZipArchive = ZipFile.Open(ZipFilename, ZipArchiveMode.Create)
-                If Directory.Exists(Source) Then
-                    For Each f As String In Directory.GetFiles(Source, "*", SearchOption.AllDirectories)
-                        AddFile(Archive, f, EntryName(f, Source))
-                    Next
-                Else
-                    AddFile(Archive, Source, EntryName(Source))
-                End If
-            End Using
-            Return True
-        Catch ex As Exception
-            cLog.AddAction(ex, MethodBase.GetCurrentMethod)
-            Return False
-        End Try
+        Return Attempt(
+            Sub()
+                Using Archive As ZipArchive = ZipFile.Open(ZipFilename, ZipArchiveMode.Create)
+                    If Directory.Exists(Source) Then
+                        AddFiles(Archive, Directory.GetFiles(Source, "*", SearchOption.AllDirectories), Source)
+                    Else
+                        AddFile(Archive, Source, EntryName(Source))
+                    End If
+                End Using
+            End Sub, MethodBase.GetCurrentMethod)
     End Function
 
 End Class
