@@ -157,7 +157,7 @@ Public Class clsExportToEbook
                     ' output.
                     RaiseEvent Progress(ChIn.Title, ChapterCount, TotalToConvert)
                     NotFirstScene = False
-                    If Not ChIn.Unused And ChIn.Type = yW5Lib.ChapterTypes.Normal Then
+                    If Not ChIn.Unused And ChIn.Type = yW5Lib.ChapterTypes.ChapterNormal Then
                         If ToSingleFiles Then SingleFileCollector.AppendLine(Replace(BeforeChapterTitle, HtmlTitle, cHtml.TextToHtmlConst(ChIn.Title) & " by " & cHtml.TextToHtmlConst(cProject.AuthorName)))
                         ' The file name is the chapter title with its spaces removed. Titles that
                         ' become the same after this and StripBadFileChar write to the same file,

@@ -108,7 +108,7 @@ L0:
             aChapter = cProject.Chapters.ChapterByID(thisID)
             DoneChapterTitle = False
             ' And binds tighter than Or. With SaveUnused every chapter passes, whatever its type.
-            If Not aChapter.Unused And (aChapter.Type = yW5Lib.ChapterTypes.chNormal) Or SaveUnused Then
+            If Not aChapter.Unused And (aChapter.Type = yW5Lib.ChapterTypes.ChapterNormal) Or SaveUnused Then
                 ' Counts exported chapters only, so AddChapterBreak can leave out the page break
                 ' before the first one.
                 chCount += 1

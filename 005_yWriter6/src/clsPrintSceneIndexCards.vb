@@ -157,7 +157,7 @@ Public Class clsPrintSceneIndexCards
             SceneIndex = 1
           Else
             ' Only print chapters that are in use, of the standard type, or when unused ones are wanted
-            If (CurrentChapter.Unused = False) Or (CurrentChapter.Type = ChapterTypes.Unused) Or (ShowUnused = True) Then
+            If (CurrentChapter.Unused = False) Or (CurrentChapter.Type = ChapterTypes.ChapterNormal) Or (ShowUnused = True) Then
               For J = SceneIndex To CurrentChapter.SceneCount
                 Dim CurrentScene As clsScene = cProject.SceneByID(CurrentChapter.SceneIDByIndex(J))
                 If (CurrentScene.Unused = False Or (ShowUnused = True)) Then

@@ -136,7 +136,7 @@ Public Class clsPrintSceneList
                         cRep.AddText(Scene.Title & "<br />", True)
 
                         If cProject.V6File = False Then
-                            cRep.AddText("File: <a href='file:///" & modSubs.RTFPathV5(cProject.ProjectPath) & "\" & Scene.RTFFilename & "'>" & Scene.RTFFilename & "</a>", True)
+                            cRep.AddText("File: <a href='file:///" & yW5Lib.modSubs.RTFPathV5(cProject.ProjectPath) & "\" & Scene.RTFFilename & "'>" & Scene.RTFFilename & "</a>", True)
                         End If
 
                         cRep.CloseCell()

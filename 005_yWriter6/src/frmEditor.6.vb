@@ -38,7 +38,7 @@ Partial Friend Class frmEditor
         ' chapter name and unused marking are skipped.
         Try
             Me.tssChaptername.Text = ThisChapter.Title
-            If ThisChapter.Unused = True Or ThisChapter.Type = yW5Lib.ChapterTypes.Info Then
+            If ThisChapter.Unused = True Or ThisChapter.Type = yW5Lib.ChapterTypes.ChapterNotes Then
                 Me.tssChaptername.Text &= " **UNUSED/INFO** "
                 Me.lblUnusedIndicator.Text = "Scene within UNUSED/INFO Chapter"
                 Me.SetUnusedColours()

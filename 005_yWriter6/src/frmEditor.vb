@@ -63,8 +63,9 @@ Partial Friend Class frmEditor
     ''' instance and attaches them to the new one. Setting it to Nothing detaches them, and events
     ''' from an instance no longer held here are not received.
     ''' </summary>
-    Private WithEvents cPC As clsPrintScene
+    Private WithEvents cPC As New clsPrintScene
     Private EditorDone As Boolean
+    Private frmEditorEditorSettingsReadComplete As Boolean
 
     ''' <summary>
     ''' RaiseEvent with no handler attached does nothing, so these events go unheard unless the

@@ -17,7 +17,7 @@ Public Class frmExportCustom
 			MsgBox("Please set the export name first")
 			Exit Sub
 		End If
-		cProject.StoreCustomExport(txtExportName.Text, colExpIDs, txtExportFilename.Text)
+		cProject.StoreCustomExport(txtExportName.Text, colExpIDs, txtExportFilename.Text, "", False, False)
 		FillCombo()
 	End Sub
 

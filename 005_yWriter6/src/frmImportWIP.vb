@@ -1,6 +1,7 @@
 Imports SJVars
 
 Friend Class frmImportWIP
+	Inherits System.Windows.Forms.Form
 
 	Public Cancelled As Boolean
 

@@ -464,10 +464,10 @@ ErrHandler:
 				' outcomes.
 				If intCh > 0 Then
 					objChapter = cProject.ChapterByID(intCh)
-					If objChapter.Type = ChapterTypes.Chapter Then
-						objChapter.Type = ChapterTypes.Other
+					If objChapter.Type = ChapterTypes.ChapterNormal Then
+						objChapter.Type = ChapterTypes.ChapterNotes
 					Else
-						objChapter.Type = ChapterTypes.Chapter
+						objChapter.Type = ChapterTypes.ChapterNormal
 					End If
 					objChapter.Save()
 				End If

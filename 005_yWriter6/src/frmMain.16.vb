@@ -52,7 +52,7 @@ Partial Friend Class frmMain
                     Chapter = cProject.ChapterByID(SceneItem.Tag)
                     ' Only used chapters of the Normal type are exported. Unused, notes and other
                     ' chapter types are skipped even when selected.
-                    If (Chapter.Unused = False And Chapter.Type = ChapterTypes.Normal) Then
+                    If (Chapter.Unused = False And Chapter.Type = ChapterTypes.ChapterNormal) Then
                         'Write its title & chapter number to the chapter...
                         ChapterCount += 1
                         rtfTitle.Text = vbCrLf & vbCrLf & vbCrLf & Chapter.Title & vbCrLf & vbCrLf
@@ -632,7 +632,7 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
             o_Chapter = cProject.ChapterByID(sngChapterID)
             ' Choosing to include unused content also lets every chapter type through, notes
             ' chapters included. Otherwise unused and notes chapters are skipped.
-            If blnIncludeUnused Or (o_Chapter.Unused = False And o_Chapter.Type <> ChapterTypes.Notes) Then
+            If blnIncludeUnused Or (o_Chapter.Unused = False And o_Chapter.Type <> ChapterTypes.ChapterNotes) Then
                 'Write its ID to the chapter...
                 rtfOuterChapter.SetRTF("[ChID:" & o_Chapter.ID & "]")
                 rtfOuterChapter.AppendPlainText(vbCrLf)

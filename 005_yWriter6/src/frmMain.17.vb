@@ -17,7 +17,6 @@ Imports SJZip.clsZip
 Partial Friend Class frmMain
   Inherits System.Windows.Forms.Form
 
-  Private Property Find() As frmFind
 
 #Region "Import/Export"
 
@@ -459,7 +458,7 @@ Partial Friend Class frmMain
       Scene = cProject.SceneByID(intID)
       Chapter = cProject.ChapterByID(Scene.BelongsToChID)
 
-      If Chapter.Unused Or Chapter.Type = ChapterTypes.eInfo Or Chapter.Title.StartsWith("@") Then
+      If Chapter.Unused Or Chapter.Type = ChapterTypes.ChapterNotes Or Chapter.Title.StartsWith("@") Then
         SeenCount += 1
         Continue For
       End If
@@ -475,7 +474,7 @@ Partial Friend Class frmMain
       End If
 
       If FirstPeriod > 0 Then
-        strFirstLine = Left(Scene.ConvertedToPlainText(), FirstPeriod)
+        strFirstLine = Strings.Left(Scene.ConvertedToPlainText(), FirstPeriod)
         'remove blank space
         strFirstLine = strFirstLine.Trim
         'if suffix is beyond 200 chrs, drop it

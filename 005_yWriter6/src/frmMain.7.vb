@@ -525,7 +525,7 @@ L0:
                 End With
             Next itm
 
-			SaveProject()
+			SaveProject(True)
 
 		Catch ex As Exception
 			cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())

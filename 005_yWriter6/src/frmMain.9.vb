@@ -271,7 +271,7 @@ Partial Friend Class frmMain
                 If Not oItem.ForeColor = cColours.GreyInk Then oItem.ForeColor = cColours.GreyInk
             Else
                 Select Case oChap.Type
-                    Case ChapterTypes.ctNormal
+                    Case ChapterTypes.ChapterNormal
                         If Not oItem.ImageKey = "yw_Chapter_16_ico.ico" Then oItem.ImageKey = "yw_Chapter_16_ico.ico"
                         If Not oItem.ForeColor = cColours.DarkGreenInk Then oItem.ForeColor = cColours.DarkGreenInk
                     Case Else

@@ -119,12 +119,12 @@ ErrHandler:
         Try
             ' On an empty list the index is ignored and the row is simply appended.
             If ListChapters.Items.Count = 0 Then
-                lvi = ListChapters.Items.Add(ID, "", "")
+                lvi = ListChapters.Items.Add(CStr(ID), "", "")
             Else
                 ' ChapterIndex is treated as 1-based: a chapter at index 3 goes into list position
                 ' 2. If the lookup above failed, intIndex stays 0 and this insert fails too, which
                 ' the second Try logs.
-                lvi = ListChapters.Items.Insert(intIndex - 1, ID, "", "")
+                lvi = ListChapters.Items.Insert(intIndex - 1, CStr(ID), "", "")
             End If
 
             UpdateListItemFromChapter(lvi, ID)
@@ -223,7 +223,7 @@ ErrHandler:
             ' SceneIndex is 1-based; 0 or less means the chapter doesn't list the scene, so no row
             ' is inserted.
             If intSceneIndex > 0 Then
-                lvi = ListScenes.Items.Insert(intSceneIndex - 1, ID, "", "")
+                lvi = ListScenes.Items.Insert(intSceneIndex - 1, CStr(ID), "", "")
                 UpdateListItemFromScene(lvi, ID)
             End If
             objChapter = Nothing

@@ -62,14 +62,14 @@ Friend Class frmProjectSettings
 		' Dates are read back from the label text, so every label must hold a parseable date by
 		' now.
 		For i = 0 To lblDeadlineEnd.Length - 1
-			cProject.set_DeadlineDate(i + 1, DateValue(lblDeadlineEnd(i).Text))
-			cProject.set_DeadlineStartDate(i + 1, DateValue(lblDeadlineStart(i).Text))
+			cProject.DeadlineDate(i + 1) = DateValue(lblDeadlineEnd(i).Text)
+			cProject.DeadlineStartDate(i + 1) = DateValue(lblDeadlineStart(i).Text)
 		Next i
 
 		sMsg = "Storing field titles"
 		' Field titles are stored 1-based: box 0 is field 1.
 		For i = 0 To 3
-			cProject.set_FieldTitle(i + 1, txtField(i).Text)
+			cProject.FieldTitle(i + 1) = txtField(i).Text
 		Next i
 
 		sMsg = "Storing bio & author name"
@@ -152,8 +152,8 @@ procError:
 
         ' If the project stage's start is after its end, the start moves to the day before. For
         ' example, an end of 10 March gives a start of 9 March.
-        If cProject.get_DeadlineStartDate(5) > cProject.get_DeadlineDate(5) Then
-            cProject.set_DeadlineStartDate(5, Date.FromOADate(cProject.get_DeadlineDate(5).ToOADate - 1))
+        If cProject.DeadlineStartDate(5) > cProject.DeadlineDate(5) Then
+            cProject.DeadlineStartDate(5) = Date.FromOADate(cProject.DeadlineDate(5).ToOADate - 1)
         End If
 
         If modVariables.EnableCollab = False Then
@@ -164,11 +164,11 @@ procError:
 
             ' A zero date means unset. Defaults tile consecutive 30-day stages: stage 1 runs from
             ' today to today + 29, stage 2 from today + 30 to today + 59.
-            If cProject.get_DeadlineStartDate(i + 1) = Date.FromOADate(0) Then
-                cProject.set_DeadlineStartDate(i + 1, Now.Date.AddDays(i * 30))
+            If cProject.DeadlineStartDate(i + 1) = Date.FromOADate(0) Then
+                cProject.DeadlineStartDate(i + 1) = Now.Date.AddDays(i * 30)
             End If
-            If cProject.get_DeadlineDate(i + 1) = Date.FromOADate(0) Then
-                cProject.set_DeadlineDate(i + 1, Now.Date.AddDays(((i + 1) * 30) - 1))
+            If cProject.DeadlineDate(i + 1) = Date.FromOADate(0) Then
+                cProject.DeadlineDate(i + 1) = Now.Date.AddDays(((i + 1) * 30) - 1)
             End If
 
             ' The last stage is skipped so it keeps its designer caption.
@@ -176,8 +176,8 @@ procError:
                 lblFinish(i).Text = SJVars.clsShared.cLang.GetTranslation(StatusNames(i + 1), ":")
             End If
 
-            lblDeadlineEnd(i).Text = cProject.get_DeadlineDate(i + 1).Date
-            lblDeadlineStart(i).Text = cProject.get_DeadlineStartDate(i + 1).Date
+            lblDeadlineEnd(i).Text = cProject.DeadlineDate(i + 1).Date
+            lblDeadlineStart(i).Text = cProject.DeadlineStartDate(i + 1).Date
 
         Next i
 
@@ -188,7 +188,7 @@ procError:
         End If
 
         For i = 0 To 3
-            txtField(i).Text = cProject.get_FieldTitle(i + 1)
+            txtField(i).Text = cProject.FieldTitle(i + 1)
         Next i
         txtBio.Text = cProject.AuthorBio
         Me.txtAuthor.Text = cProject.AuthorName
@@ -278,7 +278,7 @@ procError:
                     ' and the project unchanged.
                     If CLng(dDate.ToOADate) <> 0 Then
                         .Text = dDate.Date
-                        cProject.set_DeadlineDate(CInt(.Tag), dDate.Date)
+                        cProject.DeadlineDate(CInt(.Tag)) = dDate.Date
                     End If
             End Select
 
@@ -315,7 +315,7 @@ procError:
             dDate = SJVars.clsShared.cGetDate.GetDate(SJVars.clsShared.cLang.GetTranslation(StatusNames(iRating)) & " " & SJVars.clsShared.cLang.GetTranslation("start date"), DateValue(.Text))
             If CLng(dDate.Date.ToOADate) <> 0 Then
                 .Text = dDate.Date
-                cProject.set_DeadlineStartDate(iRating, dDate.Date)
+                cProject.DeadlineStartDate(iRating) = dDate.Date
             End If
         End With
 

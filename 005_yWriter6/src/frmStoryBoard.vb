@@ -294,7 +294,7 @@ Friend Class frmStoryBoard
                             RectFrame.Width = WantedChapterWidth
                             RectFrame.Height = WantedChapterHeight
 
-                            If Chap.Type = ChapterTypes.Notes Then
+                            If Chap.Type = ChapterTypes.ChapterNotes Then
                                 G.DrawRectangle(Pens.LightBlue, RectFrame)
                             ElseIf Chap.Unused Then
                                 G.DrawRectangle(Pens.LightGray, RectFrame)

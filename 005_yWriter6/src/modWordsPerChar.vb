@@ -70,7 +70,7 @@ FuncFailed:
 		Next
 
 		For Each Chapter As clsChapter In cProject.Chapters
-			If Chapter.Unused = False And Chapter.Type = ChapterTypes.Normal Then 'ignore unused chapters and any info chapters
+			If Chapter.Unused = False And Chapter.Type = ChapterTypes.ChapterNormal Then 'ignore unused chapters and any info chapters
 				For j As Integer = 1 To Chapter.SceneCount
 					Dim scn As clsScene = cProject.SceneByID(Chapter.SceneIDByIndex(j))
 					If scn.Unused = False Then 'ignore unused scenes
