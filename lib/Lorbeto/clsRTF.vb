@@ -150,7 +150,7 @@ Public Class clsRTF
         Dim f(4) As Integer, Align As Char = "l"c
         Dim Lines() As String = Split(Replace(Replace(Markup, vbCrLf, vbLf), vbCr, vbLf), vbLf)
         For li As Integer = 0 To Lines.Length - 1
-            Dim p As New Para With {.Ended = li < Lines.Length - 1, .Align = Align}
+            Dim p As New Para With {.Ended = li < Lines.Length - 1}
             Dim HasText As Boolean = False, Pos As Integer = 0, Line As String = Lines(li)
             ' The paragraph takes the alignment in force where its text begins.
             Dim AddUpTo = Sub(EndPos As Integer)
