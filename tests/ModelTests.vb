@@ -154,7 +154,7 @@ Public Class ModelTests
             Directory.CreateDirectory(Path.Combine(Folder, "RTF"))
             File.WriteAllText(Path.Combine(Folder, "RTF", "RTF_00007.rtf"), SceneRTF)
         End If
-        Dim Text As String = "<YWRITER4><PROJECT><Title>Old &amp; Gold</Title><AuthorName>A. Writer</AuthorName></PROJECT>" &
+        Dim Text As String = "<YWRITER4><PROJECT>" & cXml.EncloseString("Old & Gold", "Title") & "<AuthorName>A. Writer</AuthorName></PROJECT>" &
             "<LOCATIONS><LOCATION><ID>2</ID><Title>Harbour</Title></LOCATION></LOCATIONS>" &
             "<ITEMS><ITEM><ID>4</ID><Title>Key</Title></ITEM></ITEMS>" &
             "<CHARACTERS><CHARACTER><ID>5</ID><Title>Ann</Title><Major>-1</Major></CHARACTER></CHARACTERS>" &
@@ -163,7 +163,8 @@ Public Class ModelTests
             If(Embedded, "", "<RTFFile>RTF_00007.rtf</RTFFile>") & "</SCENE></SCENES>" &
             "<CHAPTERS><CHAPTER><ID>3</ID><Title>Start</Title><SCENES><SCID>8</SCID><SCID>7</SCID></SCENES></CHAPTER></CHAPTERS></YWRITER4>"
         Dim ProjectFile As String = Path.Combine(Folder, If(Embedded, "Old.ywc4", "Old.yw4"))
-        File.WriteAllText(ProjectFile, Text)
+        ' One element a line, as the program wrote them.
+        File.WriteAllText(ProjectFile, Text.Replace("><", ">" & vbCrLf & "<"))
         Return ProjectFile
     End Function
 

@@ -276,7 +276,7 @@ Partial Public Class clsProject
 
 		rtnValue = ""
 		Try
-			altBackupFolder = cSettings.sGet("AltBackupFolder_" & App.ComputerName, "")
+			altBackupFolder = CStr(cSettings.sGet("AltBackupFolder_" & App.ComputerName, ""))
 			rtnValue = Path.Combine(altBackupFolder, Format(Date.Now.Date, "yyyy-MM-dd"))
 		Catch ex As Exception
 			cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
@@ -359,10 +359,10 @@ Partial Public Class clsProject
 		Dim backupFolder As String
 		Dim strBackupFilename As String
 
-		If cSettings.sGet("AltBackupFolder_" & App.ComputerName, "") = "" Then
+		If CStr(cSettings.sGet("AltBackupFolder_" & App.ComputerName, "")) = "" Then
 			cLog.AddAction("Cannot perform Alternate backup, as the Alt Backup Folder has not been specified")
 		Else
-			backupFolder = cSettings.sGet("AltBackupFolder_" & App.ComputerName, "")
+			backupFolder = CStr(cSettings.sGet("AltBackupFolder_" & App.ComputerName, ""))
 			strBackupFilename = BackupFilename(WithSceneContent, backupFolder)
 
             rtnValue = cProjectIO.BackupProject(Me, WithSceneContent, backupFolder, strBackupFilename)
