@@ -245,6 +245,19 @@ Public Class ModelTests
     End Sub
 
     <Fact>
+    Public Sub Version2ProjectComesInAsOneSceneToConvert()
+        Dim OldFile As String = Path.Combine(NewFolder(), "Old.yw2")
+        File.WriteAllText(OldFile, "Old book" & vbCrLf & "<@@@>" & vbCrLf & "Desc=Opening" & vbCrLf & "Content=It began.")
+        Dim cProject As clsProject = NewProject(Path.Combine(NewFolder(), "Novel.yw5"), False)
+        Assert.True(New clsImportYW2().ImportYW2(cProject, OldFile))
+        Dim Chapter As clsChapter = cProject.Chapters.ChapterByIndex(2)
+        Assert.Equal("Old.yw2", Chapter.Title)
+        Dim Scene As clsScene = cProject.SceneByID(Chapter.SceneIDByIndex(1))
+        Assert.Contains("<@@@>", Scene.ConvertedToPlainText)
+        Assert.True(Scene.ContainsYW2Code)
+    End Sub
+
+    <Fact>
     Public Sub RecordsExportedToXmlImportIntoAnotherProject()
         Dim Folder As String = NewFolder()
         Dim cSource As clsProject = NewProject(Path.Combine(Folder, "Novel.yw5"), False)
