@@ -13,7 +13,7 @@ Public Class clsNetClient
         ' Create the credential
         Dim nPort As Integer = CInt(clsShared.cSettings.sGet("ServerPort", 6969))
         Dim sIP = clsShared.cSettings.sGet("ServerIP", "")
-        m_credential = New clsCredential(sIP, nPort)
+        m_credential = New clsCredential(sIP, nPort, clsShared.cSettings.sGet("RemoteUser", ""), New clsXml().ExtractBase64(clsShared.cSettings.sGet("RemotePassword", ""), "PW"))
     End Sub
 
     Public Sub New(ServerIP As String, Port As Integer)
@@ -76,6 +76,8 @@ Public Class clsNetClient
 
 
     Private Function Login() As Boolean
+        SendString("user " & m_credential.User)
+        SendString("pass " & m_credential.Password)
         Dim strResponse As String = GetString()
         If Not strResponse.StartsWith("+OK", StringComparison.CurrentCultureIgnoreCase) Then
             Throw New Exception("Name not accepted")

@@ -71,7 +71,11 @@ Public Class clsNetHost
             Console.WriteLine("Client connected completed")
             clientConnected.Set()
             SendString("+OK")
-            Connected = True
+            ' The client logs in with the user and password that frmServerSettings keeps.
+            Dim sUser As String = GetString(), sPass As String = GetString()
+            Connected = sUser = "user " & clsShared.cSettings.sGet("RemoteUser", "") AndAlso
+                sPass = "pass " & New clsXml().ExtractBase64(clsShared.cSettings.sGet("RemotePassword", ""), "PW")
+            SendString(If(Connected, OKString, ErrorString))
         Catch
         End Try
 

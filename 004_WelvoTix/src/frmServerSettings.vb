@@ -15,6 +15,10 @@ Public Class frmServerSettings
         Me.Hide()
     End Sub
 
+    Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
+        Me.Hide()
+    End Sub
+
     Private Sub frmServerSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TextBox1.Text = clsShared.cSettings.sGet("ServerPort", "6969")
         txtUsername.Text = clsShared.cSettings.sGet("RemoteUser", "")
