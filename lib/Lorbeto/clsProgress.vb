@@ -1,0 +1,5 @@
+''' <summary>
+''' A progress marker; the program only creates it.
+''' </summary>
+Public Class clsProgress
+End Class
