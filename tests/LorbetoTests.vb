@@ -115,7 +115,7 @@ Public Class LorbetoTests
                                     End Sub
             Answer.Start()
             Assert.True(Updater.DoCheckNow)
-            Updater.CheckForUpdate(False, Base & "yWriter6_version.txt", Base & "yWriter6_details.txt", "yWriter6Upd.exe", Target, "6.0.0.0", "yWriter6")
+            Updater.CheckForUpdate(False, Base & "yWriter6Version.txt", Base & "yWriter6Details.html", "yWriter6Upd.exe", Target, "6.0.0.0", "yWriter6")
 
             Dim Downloaded As String = Path.Combine(Target, "yWriter6Upd.exe")
             Assert.Equal({"new yWriter6 99.0.0.0", "install " & Downloaded, "finished"}, Got)

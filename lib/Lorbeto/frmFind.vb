@@ -44,6 +44,7 @@ Public Class frmFind
 
     Public Sub New(ByVal Log As clsLog, ByVal Lang As clsLang)
         Me.New(Log)
+        Lang.TranslateForm(Me)
     End Sub
 
     ''' <summary>
@@ -55,7 +56,6 @@ Public Class frmFind
         cmbReplace.Visible = Not HideReplace
         cmdReplace.Visible = Not HideReplace
         cmdReplaceAll.Visible = Not HideReplaceAll
-        Text = If(HideReplace, "Find", "Find and Replace")
         cmbFind.SelectAll()
     End Sub
 

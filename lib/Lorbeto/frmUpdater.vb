@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 
 ''' <summary>
 ''' Checks the web for a newer version of the program. The version file's first line is the newest
-''' version; the details file is text telling what is new; the updater file lies in the same folder
+''' version; the details page tells what is new; the updater file lies in the same folder
 ''' as the version file. On the user's word the updater is downloaded and handed to the program to
 ''' run (InstallFile). Automatic checks run once a week, unless the user turned them off here.
 ''' </summary>
@@ -80,7 +80,7 @@ Public Class frmUpdater
                 If Not SuppressForm Then
                     Dim Details As String = ""
                     Try
-                        Details = FetchText(DetailsLink)
+                        Details = frmReport.HtmlToText(FetchText(DetailsLink))
                     Catch ex As Exception
                         cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
                     End Try
