@@ -93,7 +93,7 @@ Partial Friend Class frmMain
   Private Sub OpenContainingFolderToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles OpenContainingFolderToolStripMenuItem.Click
 
     Try
-      cFile.RunFile(Path.Combine(cProject.ProjectPath(), "RTF5"))
+      cFile.RunFile(IO.Path.Combine(cProject.ProjectPath(), "RTF5"))
     Catch ex As Exception
       cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
       Exit Sub

@@ -19,7 +19,7 @@ Public Module clsShared
     Public cFonts As New clsFonts
     Public cMenuSubs As New clsMenuSubs
     Public cCombo As New clsCombo
-    Public cCol As New clsCol
+    Public cCol As New Lorbeto.clsCollections(cLog)
     Public cOSInfo As New clsOSInfo
     Public cSounds As New clsSounds
     Public cSpecialFolders As New clsSpecialFolders
