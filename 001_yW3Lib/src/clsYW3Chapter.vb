@@ -13,13 +13,8 @@ Public Class clsYW3Chapter
     ''' </summary>
     Public Function ImportYW3(ByVal ProjectPath As String, ByVal RecordFile As String) As Boolean Implements clsGenericYW3Iface.ImportYW3
         Dim cData As clsSettings = Nothing
-        If Not LoadYW3Data(ProjectPath, RecordFile, cData) Then Return False
-        ID = cData.sGet("ID", 0)
-        Title = cData.sGet("Title", "")
-        DescText = cData.sGet("Desc", "")
-        Tags = cData.sGet("Tags", "")
+        If Not LoadYW3Record(ProjectPath, RecordFile, Me, cData) Then Return False
         SortOrder = cData.sGet("SortOrder", 0)
-        Unused = cData.sGet("Unused", False)
         For c As Integer = 1 To cData.SetCount("Scenes")
             AddSceneID(cData.sGet("Scenes_" & c, 0))
         Next
@@ -34,14 +29,9 @@ Public Class clsYW3Location
 
     Public Function ImportYW3(ByVal ProjectPath As String, ByVal RecordFile As String) As Boolean Implements clsGenericYW3Iface.ImportYW3
         Dim cData As clsSettings = Nothing
-        If Not LoadYW3Data(ProjectPath, RecordFile, cData) Then Return False
-        ID = cData.sGet("ID", 0)
-        Title = cData.sGet("Title", "")
-        DescText = cData.sGet("Desc", "")
+        If Not LoadYW3Record(ProjectPath, RecordFile, Me, cData) Then Return False
         ImageFile = cData.sGet("ImageFile", "")
-        Tags = cData.sGet("Tags", "")
         SortOrder = cData.sGet("SortOrder", 0)
-        Unused = cData.sGet("Unused", False)
         LoadBackwardCompatData(ProjectPath, cData)
         Return True
     End Function
@@ -53,14 +43,9 @@ Public Class clsYW3Item
 
     Public Function ImportYW3(ByVal ProjectPath As String, ByVal RecordFile As String) As Boolean Implements clsGenericYW3Iface.ImportYW3
         Dim cData As clsSettings = Nothing
-        If Not LoadYW3Data(ProjectPath, RecordFile, cData) Then Return False
-        ID = cData.sGet("ID", 0)
-        Title = cData.sGet("Title", "")
-        DescText = cData.sGet("Desc", "")
+        If Not LoadYW3Record(ProjectPath, RecordFile, Me, cData) Then Return False
         ImageFile = cData.sGet("ImageFile", "")
-        Tags = cData.sGet("Tags", "")
         SortOrder = cData.sGet("SortOrder", 0)
-        Unused = cData.sGet("Unused", False)
         LoadBackwardCompatData(ProjectPath, cData)
         Return True
     End Function
@@ -72,20 +57,15 @@ Public Class clsYW3Character
 
     Public Function ImportYW3(ByVal ProjectPath As String, ByVal RecordFile As String) As Boolean Implements clsGenericYW3Iface.ImportYW3
         Dim cData As clsSettings = Nothing
-        If Not LoadYW3Data(ProjectPath, RecordFile, cData) Then Return False
-        ID = cData.sGet("ID", 0)
-        Title = cData.sGet("Title", "")
+        If Not LoadYW3Record(ProjectPath, RecordFile, Me, cData) Then Return False
         FullName = cData.sGet("FullName", "")
         AlternateNames = cData.sGet("AlternateNames", "")
         Bio = cData.sGet("Bio", "")
         Goals = cData.sGet("Goals", "")
         Notes = cData.sGet("Notes", "")
-        DescText = cData.sGet("Desc", "")
         ImageFile = cData.sGet("ImageFile", "")
-        Tags = cData.sGet("Tags", "")
         SortOrder = cData.sGet("SortOrder", 0)
         Major = cData.sGet("Major", False)
-        Unused = cData.sGet("Unused", False)
         LoadBackwardCompatData(ProjectPath, cData)
         Return True
     End Function

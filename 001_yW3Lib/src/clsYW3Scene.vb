@@ -13,13 +13,9 @@ Public Class clsYW3Scene
     ''' </summary>
     Public Function ImportYW3(ByVal ProjectPath As String, ByVal SceneFile As String) As Boolean Implements clsGenericYW3Iface.ImportYW3
         Dim cData As clsSettings = Nothing
-        If Not LoadYW3Data(ProjectPath, SceneFile, cData) Then Return False
         Clear()
-        ID = cData.sGet("ID", 0)
-        Title = cData.sGet("Title", "")
-        DescText = cData.sGet("Desc", "")
+        If Not LoadYW3Record(ProjectPath, SceneFile, Me, cData) Then Return False
         Notes = cData.sGet("Notes", "")
-        Tags = cData.sGet("Tags", "")
         Goal = cData.sGet("Goal", "")
         Conflict = cData.sGet("Conflict", "")
         Outcome = cData.sGet("Outcome", "")
@@ -33,7 +29,6 @@ Public Class clsYW3Scene
         LastsDays = cData.sGet("LastsDays", 0)
         ReactionScene = cData.sGet("ReactionScene", False)
         SubPlot = cData.sGet("SubPlot", False)
-        Unused = cData.sGet("Unused", False)
         Status = cData.sGet("Status", 1)
         For c As Integer = 1 To MAX_FIELD_COUNT
             Field(c) = cData.sGet("Field" & c, 1)

@@ -3,10 +3,11 @@ Imports Lorbeto
 
 Public Module modYW3
     ''' <summary>
-    ''' Loads one record's settings file from ProjectPath\Data; False when the file is missing or
-    ''' lies outside that folder.
+    ''' Loads one record's settings file from ProjectPath\Data into cData and reads the fields every
+    ''' record has (ID, Title, Desc, Tags, Unused); False when the file is missing or lies outside
+    ''' that folder.
     ''' </summary>
-    Friend Function LoadYW3Data(ByVal ProjectPath As String, ByVal RecordFile As String, ByRef cData As clsSettings) As Boolean
+    Friend Function LoadYW3Record(ByVal ProjectPath As String, ByVal RecordFile As String, ByVal Record As Object, ByRef cData As clsSettings) As Boolean
         Dim strDataPath As String = Path.Combine(ProjectPath, "Data")
         Dim strFile As String = Path.Combine(strDataPath, RecordFile)
         cData = New clsSettings(SJVars.clsShared.cLog)
@@ -15,6 +16,11 @@ Public Module modYW3
             Return False
         End If
         cData.LoadSettings(strFile)
+        Record.ID = cData.sGet("ID", 0)
+        Record.Title = cData.sGet("Title", "")
+        Record.DescText = cData.sGet("Desc", "")
+        Record.Tags = cData.sGet("Tags", "")
+        Record.Unused = cData.sGet("Unused", False)
         Return True
     End Function
 End Module

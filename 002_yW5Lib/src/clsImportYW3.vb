@@ -11,31 +11,15 @@ Public Class clsImportYW3
     End Sub
 
     ''' <summary>
-    ''' Replaces cProject's content with the version-3 project. The project takes the file's name
-    ''' with the .yw5 extension, in the same folder, and its scenes get new RTF5 files when it is
-    ''' saved.
+    ''' Replaces cProject's content with the version-3 project, as ImportYW4 does.
     ''' </summary>
     Public Function ImportYW3(ByRef cProject As clsProject, ByVal Filename As String) As Boolean
         Dim YW3Project As New yW3Lib.clsYW3Project
+        Dim cYW4 As New clsImportYW4
         Dim idx As Integer
         Try
             If Not YW3Project.ImportYW3(Filename) Then Return False
-            cProject.Clear(True)
-            cProject.V6File = False
-            cProject.FileWithPath = cFile.FileWithoutExt(Filename) & ".yw5"
-            cProject.Title = YW3Project.Title
-            cProject.AuthorName = YW3Project.AuthorName
-            cProject.AuthorBio = YW3Project.AuthorBio
-            cProject.DescText = YW3Project.DescText
-            cProject.WordTarget = YW3Project.WordTarget
-            cProject.WordTargetStartDate = YW3Project.WordTargetStartDate
-            cProject.WordTargetEndDate = YW3Project.WordTargetEndDate
-            cProject.WordCountStart = YW3Project.WordCountStart
-            cProject.EndBeginningChID = YW3Project.EndBeginningChID
-            cProject.EndMiddleChID = YW3Project.EndMiddleChID
-            For idx = 1 To MAX_FIELD_COUNT
-                cProject.FieldTitle(idx) = YW3Project.FieldTitle(idx)
-            Next
+            cYW4.TransferProject(YW3Project, Filename, cProject)
             For idx = 1 To YW3Project.ChapterCount
                 Dim cChapter As New clsChapter
                 TransferChapter(YW3Project.ChapterByIndex(idx), cChapter)
@@ -43,7 +27,7 @@ Public Class clsImportYW3
             Next
             For idx = 1 To YW3Project.SceneCount
                 Dim cScene As New clsScene
-                Call New clsImportYW4().TransferScene(YW3Project.SceneByIndex(idx), cScene)
+                cYW4.TransferScene(YW3Project.SceneByIndex(idx), cScene)
                 cProject.AddSceneToProjectAndChapter(cScene, cScene.BelongsToChID)
             Next
             For idx = 1 To YW3Project.CharCount

@@ -12,30 +12,14 @@ Public Class clsImportYW4
 
     ''' <summary>
     ''' Replaces cProject's content with the version-4 project (.yw4, or .ywc4 with embedded RTF).
-    ''' The project takes the file's name with the .yw5 extension, in the same folder, and its
-    ''' scenes get new RTF5 files when it is saved.
+    ''' Its scenes get new RTF5 files when it is saved.
     ''' </summary>
     Public Function ImportYW4(ByRef cProject As clsProject, ByVal Filename As String) As Boolean
         Dim YW4Project As New yW4Lib.clsYW4Project
         Dim idx As Integer
         Try
             If Not YW4Project.ImportYW4(Filename) Then Return False
-            cProject.Clear(True)
-            cProject.V6File = False
-            cProject.FileWithPath = cFile.FileWithoutExt(Filename) & ".yw5"
-            cProject.Title = YW4Project.Title
-            cProject.AuthorName = YW4Project.AuthorName
-            cProject.AuthorBio = YW4Project.AuthorBio
-            cProject.DescText = YW4Project.DescText
-            cProject.WordTarget = YW4Project.WordTarget
-            cProject.WordTargetStartDate = YW4Project.WordTargetStartDate
-            cProject.WordTargetEndDate = YW4Project.WordTargetEndDate
-            cProject.WordCountStart = YW4Project.WordCountStart
-            cProject.EndBeginningChID = YW4Project.EndBeginningChID
-            cProject.EndMiddleChID = YW4Project.EndMiddleChID
-            For idx = 1 To MAX_FIELD_COUNT
-                cProject.FieldTitle(idx) = YW4Project.FieldTitle(idx)
-            Next
+            TransferProject(YW4Project, Filename, cProject)
             For idx = 1 To YW4Project.ChapterCount
                 Dim cChapter As New clsChapter
                 TransferChapter(YW4Project.ChapterByIndex(idx), cChapter)
@@ -72,6 +56,30 @@ Public Class clsImportYW4
             Return False
         End Try
     End Function
+
+    ''' <summary>
+    ''' Empties cProject for an older project (a version-3 or version-4 one, alike in these
+    ''' members) and takes its project data. The project is named after the old file, with the
+    ''' .yw5 extension.
+    ''' </summary>
+    Friend Sub TransferProject(ByVal OldProject As Object, ByVal Filename As String, ByVal cProject As clsProject)
+        cProject.Clear(True)
+        cProject.V6File = False
+        cProject.FileWithPath = cFile.FileWithoutExt(Filename) & ".yw5"
+        cProject.Title = OldProject.Title
+        cProject.AuthorName = OldProject.AuthorName
+        cProject.AuthorBio = OldProject.AuthorBio
+        cProject.DescText = OldProject.DescText
+        cProject.WordTarget = OldProject.WordTarget
+        cProject.WordTargetStartDate = OldProject.WordTargetStartDate
+        cProject.WordTargetEndDate = OldProject.WordTargetEndDate
+        cProject.WordCountStart = OldProject.WordCountStart
+        cProject.EndBeginningChID = OldProject.EndBeginningChID
+        cProject.EndMiddleChID = OldProject.EndMiddleChID
+        For idx As Integer = 1 To MAX_FIELD_COUNT
+            cProject.FieldTitle(idx) = OldProject.FieldTitle(idx)
+        Next
+    End Sub
 
     Private Sub TransferChar(ByRef YW4Char As yW4Lib.clsYW4Character, ByRef cCh As clsCharacter)
 
