@@ -22,8 +22,7 @@ Public Class ModelTests
         Dim Answer As New Timer With {.Interval = 100}
         AddHandler Answer.Tick, Sub()
                                     For Each Dialog As Form In Application.OpenForms.Cast(Of Form).ToList
-                                        Dialog.DialogResult = DialogResult.OK
-                                        Dialog.Close()
+                                        If Dialog.GetType.Name = "MessageBoxForm" Then Dialog.Close()
                                     Next
                                 End Sub
         Answer.Start()
