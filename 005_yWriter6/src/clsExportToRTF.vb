@@ -34,7 +34,7 @@ Public Class clsExportToRTF
         frmPICKCH.EnableAllPresets
         frmPICKCH.ShowDialog()
 
-        If frmPICKCH.Cancelled() Then Exit Sub
+        If frmPICKCH.Cancelled Then Exit Sub
         IDs = frmPICKCH.PickedIDs
         ' Kept in a field because DoExport and its chapter test read it.
         SaveUnused = frmPICKCH.WithUnused

@@ -25,7 +25,7 @@ Public Class clsPrintProject
 
         If frmChapters.Cancelled = True Then Exit Sub
 
-        IDs = frmChapters.PickedIDs()
+        IDs = frmChapters.PickedIDs
 
         Dim cPrt As New clsPrintChapter
 

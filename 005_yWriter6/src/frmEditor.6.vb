@@ -158,7 +158,7 @@ Partial Friend Class frmEditor
             SetIndent(Me.txtMain)
 
             Try
-                Me.txtMain.Font = New Font(clsShared.cSettings.sGet("EditorFontName", "Segoe UI"), clsShared.cSettings.sGet("EditorFontSize", 10.0F))
+                Me.txtMain.Font = New Font(CStr(clsShared.cSettings.sGet("EditorFontName", "Segoe UI")), CSng(clsShared.cSettings.sGet("EditorFontSize", 10.0F)))
             Catch ex As Exception
                 clsShared.cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod())
             End Try

@@ -47,7 +47,7 @@ Friend Class frmFillList
                     ' Not Major). Pass 1 lists major characters and pass 2 lists the rest.
                     If J = 1 And cCharacter.Major Or J = 2 And Not cCharacter.Major Then
                         'The String IDs for later checking
-                        aItem = aList.Items.Add(cCharacter.ID, cCharacter.Title, "")
+                        aItem = aList.Items.Add(CStr(cCharacter.ID), cCharacter.Title, "")
                         aItem.Tag = CStr(cCharacter.ID)
                         ' The full name must be added before the alias so each lands in its own
                         ' column.
@@ -289,7 +289,7 @@ Friend Class frmFillList
         Try
             For Each cLocation As yW5Lib.clsLocation In cProject.Locations
 
-                aItem = aList.Items.Add(cLocation.ID, cLocation.Title, "location")
+                aItem = aList.Items.Add(CStr(cLocation.ID), cLocation.Title, "location")
                 If bShowFullName Then aItem.SubItems.Add("")
 
                 If bShowAKA Then
@@ -335,7 +335,7 @@ Friend Class frmFillList
 
         Try
             For Each cItem As yW5Lib.clsItem In cProject.Items
-                aItem = aList.Items.Add(cItem.ID, cItem.Title, "item")
+                aItem = aList.Items.Add(CStr(cItem.ID), cItem.Title, "item")
                 If bShowFullName Then aItem.SubItems.Add("")
 
                 If bShowAKA Then
