@@ -172,12 +172,15 @@ Public Class clsFile
     End Sub
 
     ''' <summary>
-    ''' Erases the file, also a read-only one; True when no such file is left.
+    ''' Erases the file, also a read-only one; True when no such file is left. A file that is open
+    ''' is not erased: Windows refuses that, and the project lock rests on it, but Mono would erase it.
     ''' </summary>
     Public Function EraseFile(ByVal FileName As String) As Boolean
         Try
             If File.Exists(FileName) Then
                 File.SetAttributes(FileName, FileAttributes.Normal)
+                Using New FileStream(FileName, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+                End Using
                 File.Delete(FileName)
             End If
             Return True

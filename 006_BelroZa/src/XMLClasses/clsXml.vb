@@ -1050,7 +1050,7 @@ Public Class clsXml
                     DataArray(nArrayCounter) = strData.Substring(nStart)
                 End If
                 nArrayCounter += 1
-                nStart = nPos + nLenSepString
+                nStart = nPos - 1 + nLenSepString
             Next
             MySplit = True
         Catch ex As Exception
