@@ -71,6 +71,23 @@ Friend NotInheritable Class ProgramWindow
                     End Function)
     End Sub
 
+    ''' <summary>
+    ''' Answers the next open or save file dialog by typing FileName and pressing its Open or Save
+    ''' button (Cancel when FileName is Nothing).
+    ''' </summary>
+    Public Sub AnswerFile(ByVal FileName As String)
+        Answers.Add(Function(f)
+                        If f.GetType.FullName <> "System.Windows.Forms.CommonDialog+DialogForm" OrElse f.Text = "Browse For Folder" Then Return False
+                        If FileName Is Nothing Then
+                            Press(f, "Cancel")
+                        Else
+                            AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                            AllControls(f).OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                        End If
+                        Return True
+                    End Function)
+    End Sub
+
     ''' <summary>Presses the button with the given caption on a form.</summary>
     Public Shared Sub Press(ByVal f As Control, ByVal Caption As String)
         AllControls(f).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = Caption).PerformClick()
