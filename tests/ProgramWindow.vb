@@ -131,6 +131,29 @@ Friend NotInheritable Class ProgramWindow
         End Try
     End Sub
 
+    Private Shared ShellLog As String
+
+    ''' <summary>
+    ''' What the program handed to the desktop's opener (xdg-open) since the last call, a line each;
+    ''' the opener is a recorder put first on PATH for the whole test run.
+    ''' </summary>
+    Public Shared Function ShellOpened() As String()
+        If ShellLog Is Nothing Then
+            Dim Bin As String = Path.Combine(Path.GetTempPath(), "ProgramTests", "shell-" & Guid.NewGuid.ToString("N"))
+            Directory.CreateDirectory(Bin)
+            ShellLog = Path.Combine(Bin, "opened.txt")
+            File.WriteAllText(Path.Combine(Bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & ShellLog & "'" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(Bin, "xdg-open")).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", Bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+            Return New String() {}
+        End If
+        Wait(300)
+        If Not File.Exists(ShellLog) Then Return New String() {}
+        Dim Lines() As String = File.ReadAllLines(ShellLog)
+        File.Delete(ShellLog)
+        Return Lines
+    End Function
+
     ''' <summary>Lets the window work for a while (timers, background work).</summary>
     Public Shared Sub Wait(ByVal Milliseconds As Integer)
         Dim Until As Date = Now.AddMilliseconds(Milliseconds)
