@@ -113,10 +113,16 @@ Public Class clsPrintSceneIndexCards
   Private Sub PrintNextPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
     Try
       ' The printable area is read from the first page only, and later pages reuse it.
+      ' Laid out in points: Mono places a printer page's text by points, whatever the page unit.
+      e.Graphics.PageUnit = GraphicsUnit.Point
       If Not bPageSetup Then
-        PageHeight = CInt(e.PageSettings.PrintableArea.Height)
-        PageWidth = CInt(e.PageSettings.PrintableArea.Width)
-        PageTop = CInt(e.PageSettings.PrintableArea.Top)
+        ' Mono gives no printable area; the paper's size stands in for it there.
+        Dim Area As RectangleF = e.PageSettings.PrintableArea
+        If Area.IsEmpty Then Area = New RectangleF(0, 0, e.PageSettings.PaperSize.Width, e.PageSettings.PaperSize.Height)
+        ' Hundredths of an inch to points.
+        PageHeight = CInt(Area.Height * 0.72)
+        PageWidth = CInt(Area.Width * 0.72)
+        PageTop = CInt(Area.Top * 0.72)
         bPageSetup = True
       End If
 
@@ -187,7 +193,6 @@ Public Class clsPrintSceneIndexCards
           End If
         End If
       Next
-      e.Graphics.Dispose()
       ChapterIndex = I
       If ChapterIndex > LastChapter Then e.HasMorePages = False Else e.HasMorePages = True
     Catch ex As Exception

@@ -983,6 +983,8 @@ Friend Class frmStoryBoard
         Try
             ' Landscape is reapplied before each print dialog.
             PrintDialog1.PrinterSettings.DefaultPageSettings.Landscape = True
+            ' Mono's print dialog wraps the document's controller, which a preview may have left there.
+            PrintDocument1.PrintController = New StandardPrintController
             If PrintDialog1.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument1.DocumentName = "Storyboard for " & cProject.Title
@@ -1079,6 +1081,8 @@ Friend Class frmStoryBoard
     Private Sub PrintPreviewToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItem.Click
         Try
 
+            ' Mono's preview keeps a controller that the print dialog left on the document, and prints with it.
+            PrintDocument1.PrintController = Nothing
             PrintPreviewDialog1.ShowDialog()
 
         Catch ex As Exception

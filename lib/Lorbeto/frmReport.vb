@@ -71,13 +71,16 @@ Friend Class frmReport
     End Sub
 
     Private Sub PrintDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDoc.PrintPage
-        Dim y As Single = e.MarginBounds.Top
+        ' Laid out in points: Mono places a printer page's text by points, whatever the page unit.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        Dim Bounds As New RectangleF(e.MarginBounds.Left * 0.72F, e.MarginBounds.Top * 0.72F, e.MarginBounds.Width * 0.72F, e.MarginBounds.Height * 0.72F)
+        Dim y As Single = Bounds.Top
         Dim Fmt As New StringFormat With {.Trimming = StringTrimming.Word}
         Do While PrintLines.Count > 0
             Dim Line As String = If(PrintLines.Peek = "", " ", PrintLines.Peek)
-            Dim h As Single = e.Graphics.MeasureString(Line, Font, e.MarginBounds.Width, Fmt).Height
-            If y + h > e.MarginBounds.Bottom AndAlso y > e.MarginBounds.Top Then Exit Do
-            e.Graphics.DrawString(Line, Font, Brushes.Black, New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, h), Fmt)
+            Dim h As Single = e.Graphics.MeasureString(Line, Font, CInt(Bounds.Width), Fmt).Height
+            If y + h > Bounds.Bottom AndAlso y > Bounds.Top Then Exit Do
+            e.Graphics.DrawString(Line, Font, Brushes.Black, New RectangleF(Bounds.Left, y, Bounds.Width, h), Fmt)
             y += h
             PrintLines.Dequeue()
         Loop
