@@ -58,18 +58,18 @@ Partial Public Class frmEditServer
         cServer.DeleteOnRetrieve = Me.chkDeleteOnRetrieve.Checked
         cServer.StopAtLast = chkStopAtLast.Checked
         Cancelled = False
-        ' Hide, not Close, so the caller can still read Cancelled.
-        Me.Hide()
+        ' DialogResult OK tells FormClosing that this close is not a Cancel.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub cmdCancel_Click(sender As System.Object, e As System.EventArgs) Handles cmdCancel.Click
         Cancelled = True
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmEditServer_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing from the title bar counts as Cancel and leaves the server unchanged.
-        If e.CloseReason = CloseReason.UserClosing Then Cancelled = True
+        If e.CloseReason = CloseReason.UserClosing AndAlso DialogResult <> DialogResult.OK Then Cancelled = True
     End Sub
 
     Private Sub frmEditServer_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load

@@ -15,11 +15,11 @@ Public Class frmClientSettings
         clsShared.cSettings.sSet("ServerPort", txtPort.Text)
         clsShared.cSettings.sSet("RemoteUser", txtUsername.Text)
         clsShared.cSettings.sSet("RemotePassword", cHtml.EncloseBase64(txtPassword.Text, "PW"))
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmClientSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -12,11 +12,11 @@ Public Class frmServerSettings
         clsShared.cSettings.sSet("RemoteUser", txtUsername.Text)
         clsShared.cSettings.sSet("RemotePassword", cHtml.EncloseBase64(txtPassword.Text, "PW"))
 
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmServerSettings_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -17,7 +17,7 @@ Friend Class frmBackupViewer
     End Sub
 
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
-        Me.Hide()
+        Me.Close()
         Lorbeto.cDelay.DoEvents()
     End Sub
 

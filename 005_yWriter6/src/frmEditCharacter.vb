@@ -41,7 +41,7 @@ Friend Class frmEditCharacter
 
             End Try
 
-            ' Blocks until OK or Cancel hides the form; callers read Saved after this returns.
+            ' Blocks until OK or Cancel closes the form; callers read Saved after this returns.
             Me.ShowDialog()
 
         Catch ex As Exception
@@ -51,7 +51,7 @@ Friend Class frmEditCharacter
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
         Me.Saved = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
@@ -59,7 +59,7 @@ Friend Class frmEditCharacter
         FormToData(CurrentChar)
         Me.Saved = True
 
-        Me.Hide()
+        Me.Close()
 
     End Sub
 

@@ -117,13 +117,13 @@ Public Class frmEditVariables
     End Sub
 
     Private Sub cmdOkay_Click(sender As Object, e As EventArgs) Handles cmdOkay.Click
-        ' Pending edits are saved before hiding, so Okay never loses the current entry.
+        ' Pending edits are saved before closing, so Okay never loses the current entry.
         AddUpdate()
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub txtValue_TextChanged(sender As Object, e As EventArgs) Handles txtValue.TextChanged

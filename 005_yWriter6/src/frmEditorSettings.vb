@@ -5,8 +5,8 @@ Friend Class frmEditorSettings
 	
 	
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-		' Nothing is written to settings, and hiding leaves the form undisposed.
-		Me.Hide()
+		' Nothing is written to settings, and closing leaves the form undisposed.
+		Me.Close()
 	End Sub
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
@@ -23,7 +23,7 @@ Friend Class frmEditorSettings
 		clsShared.cSettings.sSet("DictionaryURL", txtDictURL.Text)
 		clsShared.cSettings.sSet("ThesaurusURL", txtThesURL.Text)
 		
-		Me.Hide()
+		Me.Close()
 	End Sub
 	
 	Private Sub frmEditorSettings_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

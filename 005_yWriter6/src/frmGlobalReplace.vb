@@ -49,7 +49,7 @@ LoadError:
     End Sub
 
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
@@ -134,8 +134,8 @@ LoadError:
             clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
 
-        ' Hides the dialog after both success and error.
-        Me.Hide()
+        ' Closes the dialog after both success and error.
+        Me.Close()
     End Sub
 
     Private Sub txtLookfor_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLookfor.Enter

@@ -27,13 +27,13 @@ Public Class frmHighlightColours
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Me.Hide()
+        Me.Close()
         Application.DoEvents()
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
         SaveHighlightColours()
-        Me.Hide()
+        Me.Close()
         Application.DoEvents()
     End Sub
 

@@ -10,7 +10,7 @@ Public Class frmImportOutline
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Cancelled = True
-        Hide()
+        Close()
     End Sub
 
     Private Sub cmdPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPreview.Click
@@ -25,7 +25,7 @@ Public Class frmImportOutline
         End If
 
         Cancelled = False
-        Hide()
+        DialogResult = DialogResult.OK
 
     End Sub
 
@@ -102,8 +102,8 @@ Public Class frmImportOutline
     End Sub
 
     Private Sub frmImportOutline_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Only a user close counts as cancelling; other close reasons leave Cancelled unchanged.
-        If e.CloseReason = CloseReason.UserClosing Then
+        ' Only a user close other than OK counts as cancelling; other closes leave Cancelled unchanged.
+        If e.CloseReason = CloseReason.UserClosing AndAlso DialogResult <> DialogResult.OK Then
             Me.Cancelled = True
         End If
     End Sub

@@ -8,8 +8,8 @@ Friend Class frmImportWIP
     Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
         If WIPOK() Then
             Cancelled = False
-            ' Hide keeps the form, so the caller can still read Cancelled and txtWipFile.
-            Hide()
+            ' A closed modal form is not disposed, so the caller can still read Cancelled and txtWipFile.
+            Close()
             Lorbeto.cDelay.DoEvents()
         End If
 	End Sub
@@ -59,7 +59,7 @@ Friend Class frmImportWIP
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         Cancelled = True
-        Hide()
+        Close()
     End Sub
 
 End Class

@@ -4,7 +4,7 @@ Imports BelroZa.XMLClasses
 Imports SJVars.clsShared
 Imports yW5Lib
 ''' <summary>
-''' Results are read from the public fields after the dialog hides; Cancelled tells the caller
+''' Results are read from the public fields after the dialog closes; Cancelled tells the caller
 ''' whether to use them.
 ''' </summary>
 Friend Class frmPickChapters
@@ -105,13 +105,13 @@ Friend Class frmPickChapters
         UseAllPresets = False
         FillSelectedIDs()
         Tags = txtTags.Text
-        Cancelled = False
-		Me.Hide()
+        Me.DialogResult = DialogResult.OK
+		Cancelled = False
 	End Sub
 
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		Cancelled = True
-		Me.Hide()
+		Me.Close()
         PickedFilename = ""
     End Sub
 
@@ -453,7 +453,7 @@ Friend Class frmPickChapters
     End Sub
 
     Private Sub frmPickChapters_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        ' The close box counts as Cancel, and Hide is not called for it.
+        ' The close box counts as Cancel; OK and All set Cancelled = False after their close has begun.
         If e.CloseReason = CloseReason.UserClosing Then Cancelled = True
 
     End Sub

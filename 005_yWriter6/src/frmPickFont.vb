@@ -28,7 +28,7 @@ Partial Friend Class frmPickFont
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 
-        Me.Hide()
+        Me.Close()
         cDelay.DoEvents()
 
     End Sub
@@ -37,7 +37,7 @@ Partial Friend Class frmPickFont
 
         Saved = True
 
-        Me.Hide()
+        Me.Close()
         cDelay.DoEvents()
 
         Call SaveCurrentFont()

@@ -207,8 +207,8 @@ Public Class frmPresets
     End Sub
 
     Private Sub cmdClose_Click(sender As Object, e As EventArgs) Handles cmdClose.Click
-        ' Hides the form instead of closing it, so the instance and its state can be shown again.
-        Me.Hide()
+        ' Closing a modal form keeps the instance, so it and its state can be shown again.
+        Me.Close()
     End Sub
 
     Private Sub chkMobiEpub_CheckedChanged(sender As Object, e As EventArgs) Handles chkShowMobiEpubSelect.CheckedChanged

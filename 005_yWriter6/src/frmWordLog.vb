@@ -10,9 +10,8 @@ Public Class frmWordLog
     Private cProjectLocal As clsProject
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
-        ' Hide keeps this instance for reuse; it does not raise FormClosing, so window and column
-        ' settings are stored only when the form really closes.
-        Me.Hide()
+        ' Close raises FormClosing, which stores the window and column settings.
+        Me.Close()
     End Sub
 
     Public Sub DataToForm(ByRef cProject As clsProject)

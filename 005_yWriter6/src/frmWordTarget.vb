@@ -20,14 +20,14 @@ Friend Class frmWordTarget
     End Sub
 
     Private Sub cmdExit_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdExit.Click
-        Hide()
+        Close()
 
         Lorbeto.cDelay.DoEvents()
     End Sub
 
     Private Sub cmdSave_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdSave.Click
         SaveValues()
-        Hide()
+        Close()
 
         Lorbeto.cDelay.DoEvents()
     End Sub

@@ -42,7 +42,7 @@ Friend Class frmMain
     End Sub
 
     Private Sub QuitToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuitToolStripMenuItem.Click
-        Me.Hide()
+        Me.Close()
         cDelay.DoEvents()
     End Sub
 
