@@ -138,7 +138,7 @@ procError:
     End Function
 
     Private Sub frmProjectSettings_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        SJVars.clsShared.cSettings.ReadWindowSettings("Project", Me, True)
+        SJVars.clsShared.cSettings.StoreWindowSettings("Project", Me)
     End Sub
 
     Private Sub frmEditProject_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
