@@ -417,6 +417,7 @@ Partial Friend Class frmEditor
             TypewriterSounds = cSettings.sGet("TypewriterSounds", False)
             TypewriterSoundsToolStripMenuItem.Checked = TypewriterSounds
             Call SetControlKeyUsage()
+            Call ResetClickableHyperlinks()
             Call SetForeColour(FGColour)
             Call SetBackcolour()
             Call SpellCheck(False)

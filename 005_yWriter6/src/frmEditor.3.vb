@@ -90,6 +90,9 @@ Partial Friend Class frmEditor
 
             InitializeComponent()
             SetupControlArrays()
+            ' The text box gets its window now: under Mono a text box whose window is made later
+            ' recolours all its text then, wiping the colours applied before it is shown.
+            txtMain.Handle.ToInt32()
 
             cProject = ProjectClass
             ' This captures the designer's background colour before ReadEditorSettings runs.

@@ -485,7 +485,7 @@ ErrHandler:
                     Do
                         intPosition = RTFBox.Find(strString, intPosition, RichTextBoxFinds.MatchCase)
                         If intPosition >= 0 Then
-                            RTFBox.SelectionStart = intPosition
+                            RTFBox.Select(intPosition, strString.Length)
                             RTFBox.SelectionColor = MarkingColour
                             ' Moving one past the match start avoids finding the same match again.
                             ' Find returns -1 when there are no more matches, which ends the loop.

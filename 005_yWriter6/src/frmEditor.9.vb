@@ -447,6 +447,8 @@ Partial Friend Class frmEditor
             Try
                 ' A voice change that arrives while reading aloud is ignored.
                 If Talking Then Exit Sub
+                ' A voice chosen before the first reading goes to the engine that reading will use.
+                If SpeechEngine Is Nothing Then SpeechEngine = New SJSpeech.clsTalker
                 Dim TempSpch As SJSpeech.clsTalker = SpeechEngine
                 If TempSpch IsNot Nothing Then TempSpch.SelectVoice(NewVoice)
             Catch
