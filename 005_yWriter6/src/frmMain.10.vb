@@ -575,7 +575,7 @@ ErrHandler:
 			Next
 
 			For Each objChapter In cProject.Chapters
-				For intCtr = 1 To objChapter.SceneCount
+				For intCtr = objChapter.SceneCount To 1 Step -1
 					intSID = cProject.SceneByChID(objChapter.ID, intCtr).ID
 					objScene = cProject.SceneByID(intSID)
 					If objScene.TextRTF = "Delete" Then

@@ -428,7 +428,7 @@ ErrorHandler:
 
             ' Every selected item is removed. mvarSelectedSceneID only guards that some scene is
             ' selected.
-            For Each lvi As ListViewItem In ListScenes.Items
+            For Each lvi As ListViewItem In ListScenes.Items.Cast(Of ListViewItem).ToArray
                 If lvi.Selected Then
                     sceneid = CInt(lvi.Tag)
                     ' The log entry and any file erase happen before RemoveSceneByID, while

@@ -184,7 +184,7 @@ Partial Friend Class frmMain
 		End Try
 	End Sub
 
-	Public Sub mnuMarkScenesUnused_Click(eventSender As Object, eventArgs As EventArgs)
+	Public Sub mnuMarkScenesUnused_Click(eventSender As Object, eventArgs As EventArgs) Handles mnuUsedUnused.Click
 		Try
 			Dim lngSceneID As Integer
 			Dim itm As ListViewItem
