@@ -96,6 +96,7 @@ Public Class ChapterSceneJobTests
             Program.AnswerMessage("How many chapters", "OK", Input:="3")
             Choose(Program, Program.Main.mnuChapterMultiNew)
             Assert.Equal({"Chapter 1", "Chapter 2", "Chapter 3", "Chapter 4", "Chapter 5"}, ChapterTitles(SavedProject(Program)))
+            Assert.Equal(5, Program.Main.ListChapters.Items.Count)
             ' More than 100 is refused; a reply that is no number adds none.
             Program.AnswerMessage("How many chapters", "OK", Input:="101")
             Choose(Program, Program.Main.mnuChapterMultiNew)
@@ -226,6 +227,7 @@ Public Class ChapterSceneJobTests
             Choose(Program, Program.Main.CombineSelectedChaptersToolStripMenuItem)
             Dim Loaded As clsProject = SavedProject(Program)
             Assert.Equal({"Chapter 1"}, ChapterTitles(Loaded))
+            Assert.Equal(1, Program.Main.ListChapters.Items.Count)
             Assert.Equal({"Arrival", "Storm", "Escape"}, SceneTitles(Loaded, "Chapter 1"))
             Assert.Contains("The chase.", Loaded.Chapters.Cast(Of clsChapter).First.DescText)
         End Using
@@ -290,10 +292,14 @@ Public Class ChapterSceneJobTests
             Choose(Program, Program.Main.tsmPasteChapters)
             Dim Loaded As clsProject = SavedProject(Program)
             Assert.Equal(3, Loaded.ChapterCount)
+            Assert.Equal(3, Program.Main.ListChapters.Items.Count)
             Dim Pasted As clsChapter = Loaded.Chapters.Cast(Of clsChapter).Last
             Assert.Equal({"Arrival", "Storm"}, Enumerable.Range(1, Pasted.SceneCount).Select(Function(i) Loaded.SceneByID(Pasted.SceneIDByIndex(i)).Title))
-            Assert.Contains("Tom came to the harbour", SceneNamed(Loaded, "Arrival").ConvertedToPlainText)
+            Dim Arrival As clsScene = Loaded.SceneByID(Pasted.SceneIDByIndex(1))
+            Assert.Contains("Tom came to the harbour", Arrival.ConvertedToPlainText)
+            ' Merged: the pasted scene's Tom is this project's Tom.
             Assert.Equal({"Tom", "Ann"}, Loaded.Chars.Cast(Of clsCharacter).Select(Function(c) c.Title))
+            Assert.Equal(Loaded.Chars.Cast(Of clsCharacter).First.ID, Arrival.CharID(1))
         End Using
     End Sub
 
@@ -313,6 +319,8 @@ Public Class ChapterSceneJobTests
             Dim Loaded As clsProject = SavedProject(Program)
             Assert.Equal({"Escape", "Arrival", "Storm"}, SceneTitles(Loaded, "Chapter 2"))
             Assert.Contains("The storm broke", Loaded.SceneByID(Loaded.Chapters.Cast(Of clsChapter).Last.SceneIDByIndex(3)).ConvertedToPlainText)
+            ' Not merged: the pasted scene brings its own Tom.
+            Assert.Equal(2, Loaded.Chars.Cast(Of clsCharacter).Count(Function(c) c.Title = "Tom"))
         End Using
     End Sub
 
@@ -514,6 +522,7 @@ Public Class ChapterSceneJobTests
             Assert.Contains(Program.Messages, Function(m) m.Contains("Added 2 chapters and 3 scenes"))
             Dim Loaded As clsProject = SavedProject(Program)
             Assert.Equal({"Chapter 1", "Chapter 2", "New Chapter 1", "New Chapter 2"}, ChapterTitles(Loaded))
+            Assert.Equal(4, Program.Main.ListChapters.Items.Count)
             Assert.Equal({"Rain falls.", "Wind rises."}, SceneTitles(Loaded, "New Chapter 1"))
             Assert.Equal({"Dawn comes."}, SceneTitles(Loaded, "New Chapter 2"))
         End Using
