@@ -19,7 +19,7 @@ Public Class CommsTests
         Directory.Delete(TempDir, True)
     End Sub
 
-    Private Shared Function FreePort() As Integer
+    Friend Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
@@ -27,7 +27,7 @@ Public Class CommsTests
     End Function
 
     ' Starts a python3 module from Debian's packages and waits until it takes connections.
-    Private Function StartServer(Args As String, Port As Integer) As Integer
+    Friend Function StartServer(Args As String, Port As Integer) As Integer
         Server = Process.Start(New ProcessStartInfo("/usr/bin/python3", Args) With {.UseShellExecute = False, .RedirectStandardError = True})
         Server.BeginErrorReadLine()
         For i As Integer = 1 To 100

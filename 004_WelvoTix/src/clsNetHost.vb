@@ -65,6 +65,8 @@ Public Class clsNetHost
         ' End the operation and greet the client.
         Try
             RC = listener.EndAcceptTcpClient(ar)
+            ' Listens again, so that a client who joins later is greeted too.
+            listener.BeginAcceptTcpClient(AddressOf DoAcceptClientCallback, listener)
             m_socket = RC.GetStream()
             Reader = New StreamReader(m_socket, System.Text.Encoding.ASCII)
 

@@ -407,6 +407,16 @@ Partial Friend Class frmMain
     StopServerToolStripMenuItem.Enabled = False
   End Sub
 
+  Private Sub ConnectToServerToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ConnectToServerToolStripMenuItem.Click
+    ' The client joins the server named in Client Setup with the login kept there.
+    Try
+      Client = New WelvoTix.clsNetClient
+      If Client.JoinServer() Then tssStatus.Text = "Connected to server"
+    Catch ex As Exception
+      tssStatus.Text = "Unable to connect to server: " & ex.Message
+    End Try
+  End Sub
+
   Private Sub CollaborationToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CollaborationToolStripMenuItem.Click
 
   End Sub

@@ -12,7 +12,7 @@ Public Class clsMain
     ''' The sites are kept in FTPSites.xml in this folder.
     ''' </summary>
     Public Sub New(DataPath As String)
-        DATAPATH = DataPath
+        modGlobals.DATAPATH = DataPath
         cSites = New clsSites(Path.Combine(DATAPATH, "FTPSites.xml"))
     End Sub
 

@@ -28,7 +28,7 @@ Public Class clsZip
     Public Function MakeZipFile() As Integer
         Dim Written As Boolean = Attempt(
             Sub()
-                Using Archive As ZipArchive = ZipFile.Open(ZipFilename, ZipArchiveMode.Create)
+                Using Archive As New ZipArchive(File.Create(ZipFilename), ZipArchiveMode.Create)
                     AddFiles(Archive, colFiles, "")
                 End Using
             End Sub, MethodBase.GetCurrentMethod)
