@@ -16,6 +16,8 @@ Public Class clsNotes
     End Function
     Public Function AddNote(ByRef Note As clsNote) As Boolean
         If Me.Added(Note) Then
+            ' A note added without an order goes after the last one.
+            If Note.SortOrder = 0 Then Note.SortOrder = If(Me.Count > 1, Me.NoteByIndex(Me.Count - 1).SortOrder, 0) + 1
             Note.AddedToProject = True
             AddNote = True
             ' Hooked only after the base list accepts the note.

@@ -77,14 +77,9 @@ ErrHandler:
 					objScene.AddLocationByID(intCtr)
 				End If
 			Next
+			UpdateListItemFromScene(objList, intctxSceneID)
 		Next
-		' intctxSceneID now holds the last scene from the loop; only the focused list item is
-		' refreshed and the used lists show that last scene.
-		If UpdateListItemFromScene(ListScenes.FocusedItem, intctxSceneID) = True Then
-			cFill.FillCharInScene(cProject, ListCharUsed, intctxSceneID, False)
-			cFill.FillItemsInScene(cProject, ListItemsUsed, intctxSceneID)
-			cFill.FillLocationsInScene(cProject, ListLocUsed, intctxSceneID)
-		End If
+		' The used lists show the displayed scene again.
 		DisplaySelectedScene()
 		Exit Sub
 

@@ -1,0 +1,477 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+Imports yW5Lib
+
+' Characters, locations, items and notes in the main window, and the storyboard, scene list,
+' scene grid, tension chart, word counts, word target, daily log and variables, as a user runs them.
+Public Class RecordJobTests
+
+    ''' <summary>Selects the scene with the given title in the main window's lists.</summary>
+    Private Shared Function SelectScene(ByVal Program As ProgramWindow, ByVal Title As String) As clsScene
+        Dim Scene As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = Title)
+        Program.Main.ListChapters.Items.Cast(Of ListViewItem).First(Function(i) CInt(i.Tag) = Scene.BelongsToChID).Selected = True
+        ProgramWindow.Wait(200)
+        Dim Row As ListViewItem = Program.Main.ListScenes.Items.Cast(Of ListViewItem).First(Function(i) CInt(i.Tag) = Scene.ID)
+        Program.Main.ListScenes.SelectedItems.Clear()
+        Program.Main.ListScenes.FocusedItem = Row
+        Row.Selected = True
+        ProgramWindow.Wait(200)
+        Return Scene
+    End Function
+
+    ''' <summary>
+    ''' Answers the next form of type T with a script that may open further dialogs: it runs once the
+    ''' answering tick is over, so that those dialogs are answered too.
+    ''' </summary>
+    Private Sub Script(Of T As Form)(ByVal Program As ProgramWindow, ByVal Act As Action(Of T))
+        Program.Answer(Of T)(Sub(f) f.BeginInvoke(Sub()
+                                                      Try
+                                                          Act(f)
+                                                      Catch ex As Exception
+                                                          Failure = If(Failure, ex)
+                                                          f.Close()
+                                                      End Try
+                                                  End Sub))
+    End Sub
+
+    ''' <summary>The first failure inside a script; Done throws it again once the job returns.</summary>
+    Private Failure As Exception
+
+    Private Sub Done()
+        If Failure IsNot Nothing Then Throw New Exception("In a dialog: " & Failure.Message, Failure)
+    End Sub
+
+    Private Shared Sub DoubleClick(ByVal List As ListView)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(List, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Drags the selected rows of From onto Onto as the window's drag does: the drag's flag (Flag, a
+    ''' field of Window) set as its ItemDrag sets it, then DragOver and DragDrop with the row tags.
+    ''' </summary>
+    Private Shared Sub Drag(ByVal Window As Form, ByVal Flag As String, ByVal From As ListView, ByVal Onto As ListView, ByVal Allowed As DragDropEffects, Optional ByVal Spot As Drawing.Point? = Nothing)
+        Dim Any As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Window.GetType.GetField(Flag, Any).SetValue(Window, True)
+        Dim Tags() As String = From.SelectedItems.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)).ToArray
+        Dim At As Drawing.Point = If(Spot, Onto.PointToScreen(New Drawing.Point(5, 5)))
+        Dim e As New DragEventArgs(New DataObject(DataFormats.StringFormat, Tags), 0, At.X, At.Y, Allowed, DragDropEffects.None)
+        GetType(Control).GetMethod("OnDragOver", Any).Invoke(Onto, {e})
+        GetType(Control).GetMethod("OnDragDrop", Any).Invoke(Onto, {e})
+        Window.GetType.GetField(Flag, Any).SetValue(Window, False)
+    End Sub
+
+    ''' <summary>Selects the rows of a list whose text is one of Names.</summary>
+    Private Shared Sub Pick(ByVal List As ListView, ParamArray Names() As String)
+        If TypeOf List.Parent Is TabPage Then CType(List.Parent.Parent, TabControl).SelectedTab = CType(List.Parent, TabPage)
+        For Each Row As ListViewItem In List.Items
+            Row.Selected = Names.Contains(Row.Text)
+            If Row.Selected Then List.FocusedItem = Row
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Right-clicks List and clicks Item on the context menu that opens; the menu learns its source
+    ''' control as a right-click on the control tells it (Mono's ContextMenuStrip.SetSourceControl).
+    ''' </summary>
+    Private Shared Sub RightClick(ByVal List As ListView, ByVal Item As ToolStripMenuItem)
+        GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(List.ContextMenuStrip, {List})
+        List.ContextMenuStrip.Show(List, New Drawing.Point(5, 5))
+        ProgramWindow.Wait(100)
+        Item.PerformClick()
+        List.ContextMenuStrip.Close()
+        ProgramWindow.Wait(100)
+    End Sub
+
+    Private Shared Function Titles(ByVal Records As IEnumerable) As String()
+        Return Records.Cast(Of BelroZa.XMLClasses.clsBase).Select(Function(r) r.Title).ToArray
+    End Function
+
+    Private Shared Function Reload(ByVal ProjectFile As String) As clsProject
+        Dim Saved As New clsProject
+        Saved.FileWithPath = ProjectFile
+        Saved.Load(ProjectFile, True)
+        Return Saved
+    End Function
+
+    <Fact>
+    Public Sub NewCharacterIsDroppedWhenCancelledAndSavedWhenKept()
+        Dim ProjectFile As String = MakeNovel()
+        Using Program As New ProgramWindow(ProjectFile)
+            Program.Answer(Of yWriter6.frmEditCharacter)(Sub(c) ProgramWindow.Press(c, "Cancel"))
+            Program.Main.AddNewCharToolStripMenuItem.PerformClick()
+            Assert.Equal({"Tom", "Ann"}, Titles(Program.Project.Chars))
+            Program.Answer(Of yWriter6.frmEditCharacter)(Sub(c)
+                                                            c.txtShortName.Text = "Mary"
+                                                            c.txtFullname.Text = "Mary Jones"
+                                                            ProgramWindow.Press(c, "OK")
+                                                        End Sub)
+            Program.Main.AddNewCharToolStripMenuItem.PerformClick()
+            Assert.Equal({"Tom", "Ann", "Mary"}, Titles(Program.Project.Chars))
+            Program.Main.mnuSaveProj.PerformClick()
+        End Using
+        Dim Saved As clsProject = Reload(ProjectFile)
+        Assert.Equal("Mary Jones", Saved.Chars.Cast(Of clsCharacter).Last.FullName)
+        Saved.UnlockProject(ProjectFile)
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickedCharacterGetsItsEditsAndPicture()
+        Dim Picture As String = Path.Combine(NewFolder(), "tom.png")
+        Using Image As New Drawing.Bitmap(40, 30)
+            Image.Save(Picture, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Using Program As New ProgramWindow(MakeNovel(), "SourceImageFolder=" & NewFolder())
+            Program.Main.TabControlMain.SelectedTab = Program.Main.TabProjectChar
+            ProgramWindow.Wait(200)
+            Dim List As ListView = Program.Main.ListProjectCharacters
+            List.FocusedItem = List.Items(0)
+            Script(Of yWriter6.frmEditCharacter)(Program, Sub(c)
+                                                              Assert.Equal("Tom", c.txtShortName.Text)
+                                                              c.txtBio.Text = "A sailor."
+                                                              c.TabControl1.SelectedTab = c.TabImage
+                                                              Program.AnswerFile(Picture)
+                                                              ProgramWindow.Press(c, "Select")
+                                                              Assert.NotNull(c.Image2.Image)
+                                                              ProgramWindow.Press(c, "OK")
+                                                          End Sub)
+            DoubleClick(List)
+            Done()
+            Dim Tom As clsCharacter = Program.Project.Chars.Cast(Of clsCharacter).First
+            Assert.Equal("A sailor.", Tom.Bio)
+            Assert.Equal("tom.png", Tom.ImageFile)
+            Assert.True(File.Exists(Path.Combine(Program.Project.ImagesFolder, "tom.png")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NewLocationAndItemAreDroppedWhenCancelled()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Answer(Of yWriter6.frmEditLocation)(Sub(f) ProgramWindow.Press(f, "Cancel"))
+            Program.Main.AddNewLocToolStripMenuItem.PerformClick()
+            Program.Answer(Of yWriter6.frmEditLocation)(Sub(f)
+                                                           f.txtName.Text = "Quay"
+                                                           ProgramWindow.Press(f, "OK")
+                                                       End Sub)
+            Program.Main.AddNewLocToolStripMenuItem.PerformClick()
+            Assert.Equal({"Harbour", "Quay"}, Titles(Program.Project.Locations))
+            Program.Answer(Of yWriter6.frmEditItem)(Sub(f) ProgramWindow.Press(f, "Cancel"))
+            Program.Main.AddNewItemToolStripMenuItem.PerformClick()
+            Program.Answer(Of yWriter6.frmEditItem)(Sub(f)
+                                                       f.txtName.Text = "Rope"
+                                                       f.txtTags.Text = "tools"
+                                                       ProgramWindow.Press(f, "OK")
+                                                   End Sub)
+            Program.Main.AddNewItemToolStripMenuItem.PerformClick()
+            Assert.Equal({"Lantern", "Rope"}, Titles(Program.Project.Items))
+            Assert.Equal("tools", Program.Project.Items.Cast(Of clsItem).Last.Tags)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickedLocationAndItemAreEdited()
+        Dim ProjectFile As String = MakeNovel()
+        Using Program As New ProgramWindow(ProjectFile)
+            Program.Main.TabControlMain.SelectedTab = Program.Main.TabProjectLoc
+            ProgramWindow.Wait(200)
+            Program.Main.ListProjectLocations.FocusedItem = Program.Main.ListProjectLocations.Items(0)
+            Program.Answer(Of yWriter6.frmEditLocation)(Sub(f)
+                                                           Assert.Equal("Harbour", f.txtName.Text)
+                                                           f.txtName.Text = "Old Harbour"
+                                                           ProgramWindow.Press(f, "OK")
+                                                       End Sub)
+            DoubleClick(Program.Main.ListProjectLocations)
+            Program.Main.TabControlMain.SelectedTab = Program.Main.TabProjectItem
+            ProgramWindow.Wait(200)
+            Program.Main.ListProjectItems.FocusedItem = Program.Main.ListProjectItems.Items(0)
+            Program.Answer(Of yWriter6.frmEditItem)(Sub(f)
+                                                       f.txtDesc.Text = "Brass, dented."
+                                                       ProgramWindow.Press(f, "OK")
+                                                   End Sub)
+            DoubleClick(Program.Main.ListProjectItems)
+            Assert.Equal("Brass, dented.", Program.Project.Items.Cast(Of clsItem).First.DescText)
+            Program.Main.mnuSaveProj.PerformClick()
+        End Using
+        Dim Saved As clsProject = Reload(ProjectFile)
+        Assert.Equal({"Old Harbour"}, Titles(Saved.Locations))
+        Saved.UnlockProject(ProjectFile)
+    End Sub
+
+    <Fact>
+    Public Sub SelectionInTheEditorBecomesACharacterLocationOrItem()
+        Using Program As New ProgramWindow(MakeNovel())
+            SelectScene(Program, "Arrival")
+            Program.Main.mnuEditScene.PerformClick()
+            ProgramWindow.Wait(300)
+            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).First(Function(f) f.Visible)
+            Dim Choose = Sub(Word As String)
+                             Editor.txtMain.Select(Editor.txtMain.Text.IndexOf(Word), Word.Length)
+                         End Sub
+            Choose("Tom ")
+            Program.AnswerMessage("new character called 'Tom'", "No")
+            Editor.AddSelectionAsNewCharacterToolStripMenuItem.PerformClick()
+            Choose("dusk")
+            Program.AnswerMessage("new character called 'dusk'", "Yes")
+            Editor.AddSelectionAsNewCharacterToolStripMenuItem.PerformClick()
+            Choose("harbour")
+            Program.AnswerMessage("new location called 'harbour'", "Yes")
+            Editor.CreateLocationFromSelectionToolStripMenuItem.PerformClick()
+            Editor.txtMain.Select(0, 0)
+            Editor.CreateItemFromSelectionToolStripMenuItem.PerformClick()
+            Choose("came")
+            Program.AnswerMessage("new item called 'came'", "Yes")
+            Editor.CreateItemFromSelectionToolStripMenuItem.PerformClick()
+            Assert.Equal({"Tom", "Ann", "dusk"}, Titles(Program.Project.Chars))
+            Assert.Equal({"Harbour", "harbour"}, Titles(Program.Project.Locations))
+            Assert.Equal({"Lantern", "came"}, Titles(Program.Project.Items))
+            Editor.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LocationAndItemListsAddAndEdit()
+        Using Program As New ProgramWindow(MakeNovel())
+            Script(Of yWriter6.frmList)(Program, Sub(f)
+                                                     Assert.Equal("Locations", f.Text)
+                                                     Program.Answer(Of yWriter6.frmEditLocation)(Sub(l)
+                                                                                                    l.txtName.Text = "Quay"
+                                                                                                    ProgramWindow.Press(l, "OK")
+                                                                                                End Sub)
+                                                     ProgramWindow.Press(f, "New")
+                                                     Assert.Equal({"Harbour", "Quay"}, f.ListItems.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                                                     ProgramWindow.Press(f, "OK")
+                                                 End Sub)
+            Program.Main.mnuAddLocation.PerformClick()
+            Done()
+            Script(Of yWriter6.frmList)(Program, Sub(f)
+                                                     f.ListItems.FocusedItem = f.ListItems.Items(0)
+                                                     Program.Answer(Of yWriter6.frmEditItem)(Sub(i)
+                                                                                                i.txtName.Text = "Old Lantern"
+                                                                                                ProgramWindow.Press(i, "OK")
+                                                                                            End Sub)
+                                                     ProgramWindow.Press(f, "Edit")
+                                                     Assert.Equal("Old Lantern", f.ListItems.Items(0).Text)
+                                                     ProgramWindow.Press(f, "Cancel")
+                                                 End Sub)
+            Program.Main.mnuAddItem.PerformClick()
+            Done()
+            Assert.Equal({"Harbour", "Quay"}, Titles(Program.Project.Locations))
+            Assert.Equal({"Old Lantern"}, Titles(Program.Project.Items))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordsPickedFromAListAreAttachedToTheScene()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Storm As clsScene = SelectScene(Program, "Storm")
+            Dim Choose = Sub(Names() As String)
+                             Program.Answer(Of yWriter6.frmList)(Sub(f)
+                                                                    Pick(f.ListItems, Names)
+                                                                    ProgramWindow.Press(f, "OK")
+                                                                End Sub)
+                         End Sub
+            Choose({"Ann", "Tom"})
+            Program.Main.mnuAddCharToScene.PerformClick()
+            Choose({"Harbour"})
+            Program.Main.mnuAddLocToCurrentScene.PerformClick()
+            Program.Answer(Of yWriter6.frmList)(Sub(f) ProgramWindow.Press(f, "Cancel"))
+            Program.Main.mnuAddItemToCurrentScene.PerformClick()
+            Assert.Equal(2, Storm.CharCount)
+            Assert.Equal("Tom", Program.Project.CharByID(Storm.ViewPointID).Title)
+            Assert.Equal({"Tom", "Ann"}, Program.Main.ListCharUsed.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.Equal({"Harbour"}, Program.Main.ListLocUsed.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Assert.Equal(0, Storm.ItemCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RightClickOnAnAllListAddsToAndRemovesFromTheSelectedScenes()
+        Using Program As New ProgramWindow(MakeNovel())
+            SelectScene(Program, "Arrival")
+            Dim Scenes As ListView = Program.Main.ListScenes
+            For Each Row As ListViewItem In Scenes.Items
+                Row.Selected = True
+            Next
+            ProgramWindow.Wait(200)
+            Pick(Program.Main.ListCharAll, "Ann")
+            RightClick(Program.Main.ListCharAll, Program.Main.ctxAddToAllSel)
+            Pick(Program.Main.ListItemsAll, "Lantern")
+            RightClick(Program.Main.ListItemsAll, Program.Main.ctxAddToAllSel)
+            Dim Arrival As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = "Arrival")
+            Dim Storm As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = "Storm")
+            Assert.Equal(2, Arrival.CharCount)
+            Assert.Equal("Ann", Program.Project.CharByID(Storm.ViewPointID).Title)
+            Assert.Equal(1, Storm.ItemCount)
+            Pick(Program.Main.ListCharAll, "Tom", "Ann")
+            RightClick(Program.Main.ListCharAll, Program.Main.ctxRemoveFromAllSel)
+            Assert.Equal(0, Arrival.CharCount)
+            Assert.Equal(0, Storm.CharCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RightClickOnAUsedListRemovesFromTheSceneAndSetsTheViewpoint()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Arrival As clsScene = SelectScene(Program, "Arrival")
+            Arrival.AddCharByID(Program.Project.Chars.Cast(Of clsCharacter).Last.ID)
+            SelectScene(Program, "Storm")
+            SelectScene(Program, "Arrival")
+            Assert.Equal({"Tom", "Ann"}, Program.Main.ListCharUsed.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Pick(Program.Main.ListCharUsed, "Ann")
+            RightClick(Program.Main.ListCharUsed, Program.Main.ctxSetVP)
+            Assert.Equal("Ann", Program.Project.CharByID(Arrival.ViewPointID).Title)
+            Assert.Equal(2, Arrival.CharCount)
+            Pick(Program.Main.ListCharUsed, "Ann")
+            RightClick(Program.Main.ListCharUsed, Program.Main.ctxRemoveFromScene)
+            Assert.Equal("Tom", Program.Project.CharByID(Arrival.ViewPointID).Title)
+            Assert.Equal(1, Arrival.CharCount)
+            Pick(Program.Main.ListLocUsed, "Harbour")
+            RightClick(Program.Main.ListLocUsed, Program.Main.ctxRemoveFromScene)
+            Assert.Equal(0, Arrival.LocationCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordsDraggedBetweenTheAllAndUsedListsJoinAndLeaveTheScenes()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Storm As clsScene = SelectScene(Program, "Storm")
+            Dim Main As yWriter6.frmMain = Program.Main
+            Pick(Main.ListCharAll, "Tom", "Ann")
+            Drag(Main, "DraggingChar", Main.ListCharAll, Main.ListCharUsed, DragDropEffects.Copy)
+            Assert.Equal(2, Storm.CharCount)
+            Pick(Main.ListItemsAll, "Lantern")
+            Drag(Main, "DraggingItems", Main.ListItemsAll, Main.ListItemsUsed, DragDropEffects.Copy)
+            Assert.Equal(1, Storm.ItemCount)
+            Pick(Main.ListItemsUsed, "Lantern")
+            Drag(Main, "DraggingItems", Main.ListItemsUsed, Main.ListItemsAll, DragDropEffects.Move)
+            Assert.Equal(0, Storm.ItemCount)
+            Assert.Empty(Main.ListItemsUsed.Items)
+            Pick(Main.ListCharUsed, "Tom")
+            Drag(Main, "DraggingChar", Main.ListCharUsed, Main.ListCharAll, DragDropEffects.Move)
+            Assert.Equal({"Ann"}, Main.ListCharUsed.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            ' A location dragged onto the characters is refused.
+            Pick(Main.ListLocAll, "Harbour")
+            Drag(Main, "DraggingLoc", Main.ListLocAll, Main.ListCharUsed, DragDropEffects.Copy)
+            Assert.Equal(1, Storm.CharCount)
+            Assert.Equal(0, Storm.LocationCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordsNamedInTheScenesAreAttachedWhenTheUserAgrees()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Project.Items.Cast(Of clsItem).First.AKA = "lantern"
+            Program.Project.LocationByID(Program.Project.AddNewLocation()).Title = "quay"
+            Program.Project.CharByID(Program.Project.Chars.Cast(Of clsCharacter).First.ID).AKA = "town"
+            Program.AnswerMessage("attach characters", "No")
+            Program.Main.AutomaticallyAddCharactersToScenesToolStripMenuItem.PerformClick()
+            Program.AnswerMessage("attach items", "Yes")
+            Program.Main.AutomaticallyAddItemsToScenesToolStripMenuItem.PerformClick()
+            Program.AnswerMessage("attach locations", "Yes")
+            Program.Main.AutomaticallyAddLocationsToScenesToolStripMenuItem.PerformClick()
+            Dim Scenes = Program.Project.Scenes.Cast(Of clsScene).ToDictionary(Function(s) s.Title)
+            Assert.Equal(0, Scenes("Storm").CharCount)
+            Assert.Equal(1, Scenes("Escape").ItemCount)
+            Assert.Equal("quay", Program.Project.LocationByID(Scenes("Escape").LocationIDByIndex(1)).Title)
+            Assert.Equal(1, Scenes("Arrival").LocationCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ViewpointWordsAndScenesPerCharacterAreShown()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Main.mnuWordsPerCharacter.PerformClick()
+            Program.Main.mnuScenesPerCharacter.PerformClick()
+            ProgramWindow.Wait(200)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Tom: 7 (33.33%)") AndAlso m.Contains("Ann: 8 (38.10%)") AndAlso m.Contains("Does not include unused scenes"))
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Tom: 1 (33.33%)") AndAlso m.Contains("Ann: 1 (33.33%)"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProjectNotesAreWrittenEditedDiscardedAndRenamed()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Main As yWriter6.frmMain = Program.Main
+            Main.TabControlMain.SelectedTab = Main.tabProjectNotes
+            ProgramWindow.Wait(200)
+            Main.cmdNewProjectNote.PerformClick()
+            Main.txtNoteTitle.Text = " "
+            Main.cmdSaveProjectNote.PerformClick()
+            ProgramWindow.Wait(200)
+            Assert.Single(Program.Messages)
+            Assert.Equal({"Idea"}, Titles(Program.Project.Notes))
+            Main.txtNoteTitle.Text = "Plot"
+            Main.txtNoteEditor.Text = "Three acts."
+            Main.cmdSaveProjectNote.PerformClick()
+            Assert.Equal({"Idea", "Plot"}, Titles(Program.Project.Notes))
+            Assert.Equal("Three acts.", Program.Project.Notes.Cast(Of clsNote).Last.DescText)
+            Main.cmdEditProjectNote.PerformClick()
+            Main.txtNoteEditor.Text = "Two acts."
+            Main.cmdDiscardProjectNote.PerformClick()
+            Assert.Equal("Three acts.", Main.txtNoteEditor.Text)
+            Main.cmdEditProjectNote.PerformClick()
+            Main.txtNoteEditor.Text = "Four acts."
+            Main.cmdSaveProjectNote.PerformClick()
+            Assert.Equal("Four acts.", Program.Project.Notes.Cast(Of clsNote).Last.DescText)
+            Assert.True(Main.txtNoteEditor.ReadOnly)
+            Dim Rename As MethodInfo = GetType(ListView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Rename.Invoke(Main.ListNotes, {New LabelEditEventArgs(1, "")})
+            Rename.Invoke(Main.ListNotes, {New LabelEditEventArgs(1, "Outline")})
+            Assert.Equal({"Idea", "Outline"}, Titles(Program.Project.Notes))
+            Main.mnuSaveProj.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NotesAreReorderedByDragAndDeleted()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Main As yWriter6.frmMain = Program.Main
+            Main.TabControlMain.SelectedTab = Main.tabProjectNotes
+            ProgramWindow.Wait(200)
+            For Each Title As String In {"Plot", "Ending"}
+                Main.cmdNewProjectNote.PerformClick()
+                Main.txtNoteTitle.Text = Title
+                Main.cmdSaveProjectNote.PerformClick()
+            Next
+            Pick(Main.ListNotes, "Ending")
+            Dim Target As Drawing.Rectangle = Main.ListNotes.Items(0).Bounds
+            Dim Spot As Drawing.Point = Main.ListNotes.PointToScreen(New Drawing.Point(Target.X + 2, Target.Y + 2))
+            Drag(Main, "DraggingNote", Main.ListNotes, Main.ListNotes, DragDropEffects.Move, Spot)
+            Assert.Equal({"Ending", "Idea", "Plot"}, Titles(Program.Project.Notes))
+            Assert.Equal({"Ending", "Idea", "Plot"}, Main.ListNotes.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Pick(Main.ListNotes, "Idea")
+            Program.AnswerMessage("Delete the selected note", "No")
+            Main.DeleteNoteToolStripMenuItem.PerformClick()
+            Pick(Main.ListNotes, "Idea", "Plot")
+            Program.AnswerMessage("Delete the selected note", "Yes")
+            GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main.ListNotes, {New KeyEventArgs(Keys.Delete)})
+            Assert.Equal({"Ending"}, Titles(Program.Project.Notes))
+            Assert.Equal(1, Main.ListNotes.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CharacterListAddsEditsAndDeletes()
+        Using Program As New ProgramWindow(MakeNovel())
+            Script(Of yWriter6.frmList)(Program,
+                Sub(f)
+                    Assert.Equal({"Tom", "Ann"}, f.ListItems.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                    Program.Answer(Of yWriter6.frmEditCharacter)(Sub(c)
+                                                                    c.txtShortName.Text = "Mary"
+                                                                    ProgramWindow.Press(c, "OK")
+                                                                End Sub)
+                    ProgramWindow.Press(f, "New")
+                    ProgramWindow.Wait(300)
+                    Assert.Equal(3, f.ListItems.Items.Count)
+                    f.ListItems.Items(1).Selected = True
+                    Program.AnswerMessage("Are you sure", "Yes")
+                    ProgramWindow.Press(f, "Delete")
+                    ProgramWindow.Press(f, "OK")
+                End Sub)
+            Program.Main.mnuEditChar.PerformClick()
+            Done()
+            Assert.Equal({"Tom", "Mary"}, Titles(Program.Project.Chars))
+        End Using
+    End Sub
+End Class
