@@ -451,6 +451,110 @@ Public Class RecordJobTests
         End Using
     End Sub
 
+    Private Shared Function Field(ByVal Owner As Object, ByVal Name As String) As Object
+        Return Owner.GetType.GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner)
+    End Function
+
+    Private Shared Sub Mouse(ByVal Target As Control, ByVal Method As String, ByVal X As Integer, ByVal Y As Integer)
+        GetType(Control).GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub StoryboardShowsViewsSizesAndFontAndMovesACardByDrag()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Project.CharByID(Program.Project.AddNewChar()).Title = "Mary"
+            Program.Main.mnuStoryboard.PerformClick()
+            ProgramWindow.Wait(300)
+            Dim Board As yWriter6.frmStoryBoard = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Single
+            Dim Rows = Function() CType(Field(Board, "colRows"), Collection).Count
+            Assert.Equal(4, Rows())
+            Board.ViewpointOnlyToolStripMenuItem.PerformClick()
+            Assert.Equal(3, Rows())
+            Board.AllCharactersToolStripMenuItem.PerformClick()
+            Board.SmallerToolStripMenuItem.PerformClick()
+            Board.Close()
+            Program.Main.mnuStoryboard.PerformClick()
+            ProgramWindow.Wait(300)
+            Board = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Single
+            Assert.Equal(100, CInt(Field(Board, "CardWidth")))
+            Board.ViewToolStripMenuItem.ShowDropDown()
+            Assert.True(Board.SmallerToolStripMenuItem.Checked)
+            Board.ViewToolStripMenuItem.HideDropDown()
+            Board.NormalToolStripMenuItem.PerformClick()
+            Program.Answer(Of yWriter6.frmPickFont)(Sub(f)
+                                                       f.cmbFont.Text = "DejaVu Sans"
+                                                       f.cmbFontSize.Text = "10"
+                                                       ProgramWindow.Press(f, "OK")
+                                                   End Sub)
+            Board.SelectFontToolStripMenuItem.PerformClick()
+            Assert.Equal(10, CInt(CType(Field(Board, "CardFont"), Drawing.Font).Size))
+            ' Cards are 164 pixels apart from x 94 and rows 130 apart from y 40: the middle of the
+            ' card in column c, row r is at 75 + 164c, 100 + 130(r - 1). Row 1 is "no viewpoint",
+            ' then Tom, Ann, Mary. Arrival (Tom) is dragged onto Escape in Ann's row.
+            Dim Picture As Control = Board.picStoryBoard
+            Mouse(Picture, "OnMouseMove", 75 + 164, 230)
+            Mouse(Picture, "OnMouseDown", 75 + 164, 230)
+            Mouse(Picture, "OnMouseMove", 75 + 3 * 164, 360)
+            Mouse(Picture, "OnMouseUp", 75 + 3 * 164, 360)
+            Dim Arrival As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = "Arrival")
+            Dim Chapter2 As clsChapter = Program.Project.Chapters.Cast(Of clsChapter).Last
+            Assert.Equal("Ann", Program.Project.CharByID(Arrival.ViewPointID).Title)
+            Assert.Equal(Chapter2.ID, Arrival.BelongsToChID)
+            Assert.Equal(Arrival.ID, Chapter2.SceneIDByIndex(1))
+            ' A card dropped below the rows stays where it was: Storm, now first, without a viewpoint.
+            Mouse(Picture, "OnMouseMove", 75 + 164, 100)
+            Mouse(Picture, "OnMouseDown", 75 + 164, 100)
+            Mouse(Picture, "OnMouseMove", 75 + 164, 900)
+            Mouse(Picture, "OnMouseUp", 75 + 164, 900)
+            Assert.Equal(1, Program.Project.Chapters.Cast(Of clsChapter).First.SceneCount)
+            Assert.Equal(0, Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = "Storm").ViewPointID)
+            ' The card menu edits the scene under the mouse.
+            Mouse(Picture, "OnMouseMove", 75 + 164, 100)
+            Board.EditSelectedSceneToolStripMenuItem.PerformClick()
+            ProgramWindow.Wait(300)
+            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).Single
+            Assert.Equal("Storm", Editor.txtTitle.Text)
+            Editor.Close()
+            Board.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SceneListWindowChangesStatusMovesScenesEditsAndPrints()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Main.mnuSceneList.PerformClick()
+            Dim List As yWriter6.frmSceneList = Application.OpenForms.OfType(Of yWriter6.frmSceneList).Single
+            Dim Rows = Function() List.ListScenes.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "/" & i.SubItems(8).Text).ToArray
+            Assert.Equal({"Chapter 1/Arrival", "Chapter 1/Storm", "Chapter 2/Escape"}, Rows())
+            Pick(List.ListScenes, "Chapter 1")
+            List.cmbStatus.SelectedIndex = 2
+            List.cmdChangeSelected.PerformClick()
+            Assert.Equal({3, 3, 1}, Program.Project.Scenes.Cast(Of clsScene).Select(Function(c) c.Status))
+            Pick(List.ListScenes, "Chapter 2")
+            Dim Arrival As Drawing.Rectangle = List.ListScenes.Items(0).Bounds
+            Drag(List, "DraggingScenes", List.ListScenes, List.ListScenes, DragDropEffects.Move, List.ListScenes.PointToScreen(New Drawing.Point(Arrival.X + 2, Arrival.Y + 2)))
+            Assert.Equal({"Chapter 1/Escape", "Chapter 1/Arrival", "Chapter 1/Storm"}, Rows())
+            Assert.Equal(0, Program.Project.Chapters.Cast(Of clsChapter).Last.SceneCount)
+            List.ListScenes.FocusedItem = List.ListScenes.Items(2)
+            DoubleClick(List.ListScenes)
+            ProgramWindow.Wait(300)
+            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).Single
+            Assert.Equal("Storm", Editor.txtTitle.Text)
+            Editor.Close()
+            Dim Report As String = Path.Combine(Path.GetTempPath, "Reports", "Scene List.html")
+            File.Delete(Report)
+            List.cmdPrint.PerformClick()
+            Assert.Contains("Novel by A. Writer", File.ReadAllText(Report))
+            Assert.Contains("Escape", File.ReadAllText(Report))
+            For Each Shown As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "frmReport").ToList
+                Shown.Close()
+            Next
+            List.cmdExit.PerformClick()
+            Assert.False(List.Visible)
+            List.Dispose()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CharacterListAddsEditsAndDeletes()
         Using Program As New ProgramWindow(MakeNovel())

@@ -392,6 +392,7 @@ dodgy_code:
                 iOldChap = cProject.SceneByID(iItem).BelongsToChID
                 cProject.ChapterByID(iOldChap).RemoveSceneByID(iItem)
                 cProject.ChapterByID(iNewChap).InsertSceneBeforeID(iItem, iNewID)
+                cProject.SceneByID(iItem).BelongsToChID = iNewChap
                 cProject.SceneByID(iItem).MarkUpdated(Now)
             Next
             'Mark chapters as updated 
@@ -436,6 +437,7 @@ dodgy_code:
             MsgBox("You can't move scenes around unless all editor windows are closed (including external)")
             Exit Sub
         End If
+        DragStart()
     End Sub
 
     Private Sub DragStart(Optional ByVal Effect As DragDropEffects = DragDropEffects.Move)
@@ -447,8 +449,9 @@ dodgy_code:
                 strScenes(n) = CStr(it.Tag)
                 n += 1
             Next
-            DoDragDrop(New DataObject(DataFormats.StringFormat, strScenes), Effect)
+            ' Set first: the drop runs inside DoDragDrop.
             DraggingScenes = True
+            DoDragDrop(New DataObject(DataFormats.StringFormat, strScenes), Effect)
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try

@@ -472,7 +472,7 @@ Friend Class frmStoryBoard
         cSettings.ReadWindowSettings("StoryBoard5", Me, True)
 
         '// get the card size
-        CardSize = CType(CInt(cSettings.sGet("CardSize", eSizes.Medium)), eSizes)
+        SetCardSize(CType(CInt(cSettings.sGet("CardSize", eSizes.Medium)), eSizes))
 
         '// start at top left of storyboard
         TopRow = 1
@@ -1229,6 +1229,7 @@ Friend Class frmStoryBoard
         '// derived values
         RowHeight = CardHeight + VPRowHeight
         ColWidth = CardWidth + ColGap
+        CardSize = eSize
         cSettings.sSet("CardSize", eSize)
 
         RefreshStoryboard()
