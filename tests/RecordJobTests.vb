@@ -43,8 +43,17 @@ Public Class RecordJobTests
         If Failure IsNot Nothing Then Throw New Exception("In a dialog: " & Failure.Message, Failure)
     End Sub
 
-    Private Shared Sub DoubleClick(ByVal List As ListView)
-        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(List, {EventArgs.Empty})
+    ''' <summary>The scene editor just shown (finished editors stay hidden for reuse).</summary>
+    Private Shared Function OpenEditor() As yWriter6.frmEditor
+        Return Application.OpenForms.OfType(Of yWriter6.frmEditor).Last(Function(f) f.Visible)
+    End Function
+
+    Private Shared Sub DoubleClick(ByVal Target As Control)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Click(ByVal Target As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
     End Sub
 
     ''' <summary>
@@ -62,9 +71,13 @@ Public Class RecordJobTests
         Window.GetType.GetField(Flag, Any).SetValue(Window, False)
     End Sub
 
-    ''' <summary>Selects the rows of a list whose text is one of Names.</summary>
+    ''' <summary>Shows the tab that holds a list and selects its rows whose text is one of Names.</summary>
     Private Shared Sub Pick(ByVal List As ListView, ParamArray Names() As String)
-        If TypeOf List.Parent Is TabPage Then CType(List.Parent.Parent, TabControl).SelectedTab = CType(List.Parent, TabPage)
+        Dim Shown As Control = List
+        Do Until Shown Is Nothing
+            If TypeOf Shown Is TabPage Then CType(Shown.Parent, TabControl).SelectedTab = CType(Shown, TabPage)
+            Shown = Shown.Parent
+        Loop
         For Each Row As ListViewItem In List.Items
             Row.Selected = Names.Contains(Row.Text)
             If Row.Selected Then List.FocusedItem = Row
@@ -204,7 +217,7 @@ Public Class RecordJobTests
             SelectScene(Program, "Arrival")
             Program.Main.mnuEditScene.PerformClick()
             ProgramWindow.Wait(300)
-            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).First(Function(f) f.Visible)
+            Dim Editor As yWriter6.frmEditor = OpenEditor()
             Dim Choose = Sub(Word As String)
                              Editor.txtMain.Select(Editor.txtMain.Text.IndexOf(Word), Word.Length)
                          End Sub
@@ -327,6 +340,12 @@ Public Class RecordJobTests
             Assert.Equal("Tom", Program.Project.CharByID(Arrival.ViewPointID).Title)
             Assert.Equal(1, Arrival.CharCount)
             Pick(Program.Main.ListLocUsed, "Harbour")
+            Program.Answer(Of yWriter6.frmEditLocation)(Sub(f)
+                                                           f.txtName.Text = "Old Harbour"
+                                                           ProgramWindow.Press(f, "OK")
+                                                       End Sub)
+            RightClick(Program.Main.ListLocUsed, Program.Main.ctxEditListItem)
+            Assert.Equal("Old Harbour", Program.Project.Locations.Cast(Of clsLocation).First.Title)
             RightClick(Program.Main.ListLocUsed, Program.Main.ctxRemoveFromScene)
             Assert.Equal(0, Arrival.LocationCount)
         End Using
@@ -355,6 +374,18 @@ Public Class RecordJobTests
             Drag(Main, "DraggingLoc", Main.ListLocAll, Main.ListCharUsed, DragDropEffects.Copy)
             Assert.Equal(1, Storm.CharCount)
             Assert.Equal(0, Storm.LocationCount)
+            ' The scene editor's lists do the same for its scene.
+            Main.mnuEditScene.PerformClick()
+            ProgramWindow.Wait(300)
+            Dim Editor As yWriter6.frmEditor = OpenEditor()
+            Pick(Editor.ListCharAll, "Tom")
+            Drag(Editor, "DraggingChar", Editor.ListCharAll, Editor.ListCharUsed, DragDropEffects.Copy)
+            Assert.Equal(2, Storm.CharCount)
+            Pick(Editor.ListCharUsed, "Ann")
+            Drag(Editor, "DraggingChar", Editor.ListCharUsed, Editor.ListCharAll, DragDropEffects.Move)
+            Assert.Equal("Tom", Program.Project.CharByID(Storm.ViewPointID).Title)
+            Assert.Equal(1, Storm.CharCount)
+            Editor.Close()
         End Using
     End Sub
 
@@ -512,7 +543,7 @@ Public Class RecordJobTests
             Mouse(Picture, "OnMouseMove", 75 + 164, 100)
             Board.EditSelectedSceneToolStripMenuItem.PerformClick()
             ProgramWindow.Wait(300)
-            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).Single
+            Dim Editor As yWriter6.frmEditor = OpenEditor()
             Assert.Equal("Storm", Editor.txtTitle.Text)
             Editor.Close()
             Board.Close()
@@ -538,7 +569,7 @@ Public Class RecordJobTests
             List.ListScenes.FocusedItem = List.ListScenes.Items(2)
             DoubleClick(List.ListScenes)
             ProgramWindow.Wait(300)
-            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).Single
+            Dim Editor As yWriter6.frmEditor = OpenEditor()
             Assert.Equal("Storm", Editor.txtTitle.Text)
             Editor.Close()
             Dim Report As String = Path.Combine(Path.GetTempPath, "Reports", "Scene List.html")
@@ -553,6 +584,177 @@ Public Class RecordJobTests
             Assert.False(List.Visible)
             List.Dispose()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SceneGridListsEachSceneUnderItsChapter()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Answer(Of yWriter6.frmSceneGrid)(Sub(f)
+                                                        Assert.Equal({"Chapter 1", "Chapter 1", "Chapter 2"}, f.DataGridView1.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                                                        f.Close()
+                                                    End Sub)
+            Program.Main.mnuSceneGrid.PerformClick()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TensionChartDrawsTheUsedScenesRatings()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Scenes As clsScene() = Program.Project.Scenes.Cast(Of clsScene).ToArray
+            Scenes(0).Field(2) = 2
+            Scenes(1).Field(2) = 9
+            Scenes(1).Unused = True
+            Scenes(2).Field(2) = 7
+            Dim Drawn As Drawing.Bitmap = Nothing
+            Program.Answer(Of yWriter6.frmChart)(Sub(f)
+                                                    Assert.Equal({2, 7}, CType(Field(f, "Tension"), List(Of Integer)))
+                                                    Drawn = New Drawing.Bitmap(f.picChart.Width, f.picChart.Height)
+                                                    f.picChart.DrawToBitmap(Drawn, New Drawing.Rectangle(0, 0, Drawn.Width, Drawn.Height))
+                                                    ProgramWindow.Press(f, "Close")
+                                                End Sub)
+            Program.Main.mnuChart.PerformClick()
+            ' The line starts at the left axis at rating 2 of 10.
+            Dim H As Integer = Drawn.Height - 60
+            Assert.Equal(Drawing.Color.Red.ToArgb, Drawn.GetPixel(30, 30 + H - CInt(2 * H / 10)).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WordUsageCountsTheWordsOfUsedScenes()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = "Storm").Unused = True
+            Dim Counted As String() = Nothing
+            Program.Answer(Of yWriter6.frmWordCount)(Sub(f)
+                                                        Counted = f.ListWords.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray
+                                                        ProgramWindow.Press(f, "Close")
+                                                    End Sub)
+            Program.Main.mnuWordUsageCount.PerformClick()
+            Assert.Equal("the=3", Counted(0))
+            Assert.Contains("lantern=1", Counted)
+            Assert.DoesNotContain("storm=1", Counted)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WordTargetWorksOutTheDailyWordsAndIsSaved()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim EndDate As Date = Date.Today.AddDays(10)
+            Script(Of yWriter6.frmWordTarget)(Program, Sub(f)
+                                                           Assert.Equal("21", f.lblProjCount.Text)
+                                                           f.txtWordsToWrite.Text = "0"
+                                                           Assert.Equal("Need a TARGET word count", f.lblStatus.Text)
+                                                           f.txtWordsToWrite.Text = "1000"
+                                                           Program.Answer(Of SJVars.frmDateTime)(Sub(d) ProgramWindow.Press(d, "Cancel"))
+                                                           Click(f.lblEndDate)
+                                                           Assert.Equal("30", f.lblNumDays.Text)
+                                                           Program.Answer(Of SJVars.frmDateTime)(Sub(d)
+                                                                                                     ProgramWindow.AllControls(d).OfType(Of DateTimePicker).Single.Value = EndDate
+                                                                                                     ProgramWindow.Press(d, "OK")
+                                                                                                 End Sub)
+                                                           Click(f.lblEndDate)
+                                                           Assert.Equal("10", f.lblNumDays.Text)
+                                                           Assert.Equal("98", f.lblWordsPerDay.Text)
+                                                           Assert.Equal("You need to write 979 more words", f.lblStatus.Text)
+                                                           ProgramWindow.Press(f, "Save")
+                                                       End Sub)
+            Program.Main.mnuWordTarget.PerformClick()
+            Done()
+            Assert.Equal(1000, Program.Project.WordTarget)
+            Assert.Equal(EndDate, Program.Project.WordTargetEndDate.Date)
+            Program.Answer(Of yWriter6.frmWordTarget)(Sub(f)
+                                                         f.txtWordsToWrite.Text = "5"
+                                                         ProgramWindow.Press(f, "Cancel")
+                                                     End Sub)
+            Program.Main.mnuWordTarget.PerformClick()
+            Assert.Equal(1000, Program.Project.WordTarget)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DailyLogShowsTodaysWordsMovesThemToYesterdayAndCopiesTheTable()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Today As String = Format(Date.Today, "yyyy-MM-dd")
+            Dim Yesterday As String = Format(Date.Today.AddDays(-1), "yyyy-MM-dd")
+            Script(Of yWriter6.frmWordLog)(Program, Sub(f)
+                                                        Dim Rows = Function() f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(2).Text).OrderBy(Function(r) r).ToArray
+                                                        Assert.Equal({Today & " 21 21"}, Rows())
+                                                        Program.AnswerMessage("move today's wordcount", "Yes")
+                                                        ProgramWindow.Press(f, "Reset Today's Count")
+                                                        Assert.Equal({Yesterday & " 21 21", Today & " 21 0"}, Rows())
+                                                        ProgramWindow.Press(f, "Copy to clipboard")
+                                                        Assert.Contains(Today & vbTab & "21" & vbTab & "0", Clipboard.GetText)
+                                                        ProgramWindow.Press(f, "Close")
+                                                    End Sub)
+            Program.Main.tsmDailyLog.PerformClick()
+            Done()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Runs a Tools menu handler whose item only a registered user sees (registration always refuses
+    ''' here), as the item's click would.
+    ''' </summary>
+    Private Shared Sub ClickHidden(ByVal Main As yWriter6.frmMain, ByVal Item As ToolStripItem)
+        Assert.False(Item.Available)
+        GetType(yWriter6.frmMain).GetMethod(Item.Name & "_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {Item, EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub GlobalVariablesAreEditedAndWrittenAtOnce()
+        Using Program As New ProgramWindow(MakeNovel())
+            Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
+                                                              Assert.Equal("Global variables", f.Text)
+                                                              f.txtVariable.Text = "Hero"
+                                                              f.txtValue.Text = "Tom Baker"
+                                                              ProgramWindow.Press(f, "Add/Update")
+                                                              f.txtVariable.Text = "Villain"
+                                                              f.txtValue.Text = "Ann"
+                                                              ProgramWindow.Press(f, "Okay")
+                                                          End Sub)
+            ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
+            Done()
+            Dim Written As String = File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML"))
+            Assert.Contains("Hero", Written)
+            Assert.Contains("Tom Baker", Written)
+            Assert.Contains("Villain", Written)
+            Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
+                                                              f.ListVar.SelectedItems.Clear()
+                                                              f.ListVar.SelectedIndex = f.ListVar.FindStringExact("Hero")
+                                                              ProgramWindow.Press(f, "Delete Selected")
+                                                              ProgramWindow.Press(f, "Cancel")
+                                                          End Sub)
+            ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
+            Done()
+            Assert.DoesNotContain("Hero", File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProjectVariablesAreKeptWithTheProject()
+        Dim ProjectFile As String = MakeNovel()
+        Using Program As New ProgramWindow(ProjectFile)
+            Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
+                                                              Assert.Equal("Project variables", f.Text)
+                                                              f.txtVariable.Text = " "
+                                                              ProgramWindow.Press(f, "Add/Update")
+                                                              Assert.Equal(0, f.ListVar.Items.Count)
+                                                              f.txtVariable.Text = "Town"
+                                                              f.txtValue.Text = "Port Evan"
+                                                              f.chkConditional.Checked = True
+                                                              f.cmbCond.SelectedIndex = 4
+                                                              ProgramWindow.Press(f, "Okay")
+                                                          End Sub)
+            ClickHidden(Program.Main, Program.Main.ProjectVariablesToolStripMenuItem)
+            Done()
+            Program.Main.mnuSaveProj.PerformClick()
+        End Using
+        Dim Saved As clsProject = Reload(ProjectFile)
+        Dim Town As clsVar = Saved.cVars.Cast(Of clsVar).Single
+        Assert.Equal("Town", Town.Title)
+        Assert.Contains("Port Evan", Town.DescText)
+        Assert.Equal("1", Town.Tags)
+        Assert.Equal("Only when exporting to Html", Town.AKA)
+        Saved.UnlockProject(ProjectFile)
     End Sub
 
     <Fact>
