@@ -97,6 +97,14 @@ Public Class RecordJobTests
         ProgramWindow.Wait(100)
     End Sub
 
+    Private Shared Sub NewNote(ByVal Main As yWriter6.frmMain, ByVal Title As String, Optional ByVal Text As String = "")
+        Main.TabControlMain.SelectedTab = Main.tabProjectNotes
+        Main.cmdNewProjectNote.PerformClick()
+        Main.txtNoteTitle.Text = Title
+        Main.txtNoteEditor.Text = Text
+        Main.cmdSaveProjectNote.PerformClick()
+    End Sub
+
     Private Shared Function Titles(ByVal Records As IEnumerable) As String()
         Return Records.Cast(Of BelroZa.XMLClasses.clsBase).Select(Function(r) r.Title).ToArray
     End Function
@@ -424,17 +432,11 @@ Public Class RecordJobTests
     Public Sub ProjectNotesAreWrittenEditedDiscardedAndRenamed()
         Using Program As New ProgramWindow(MakeNovel())
             Dim Main As yWriter6.frmMain = Program.Main
-            Main.TabControlMain.SelectedTab = Main.tabProjectNotes
-            ProgramWindow.Wait(200)
-            Main.cmdNewProjectNote.PerformClick()
-            Main.txtNoteTitle.Text = " "
-            Main.cmdSaveProjectNote.PerformClick()
+            NewNote(Main, " ")
             ProgramWindow.Wait(200)
             Assert.Single(Program.Messages)
             Assert.Equal({"Idea"}, Titles(Program.Project.Notes))
-            Main.txtNoteTitle.Text = "Plot"
-            Main.txtNoteEditor.Text = "Three acts."
-            Main.cmdSaveProjectNote.PerformClick()
+            NewNote(Main, "Plot", "Three acts.")
             Assert.Equal({"Idea", "Plot"}, Titles(Program.Project.Notes))
             Assert.Equal("Three acts.", Program.Project.Notes.Cast(Of clsNote).Last.DescText)
             Main.cmdEditProjectNote.PerformClick()
@@ -450,7 +452,6 @@ Public Class RecordJobTests
             Rename.Invoke(Main.ListNotes, {New LabelEditEventArgs(1, "")})
             Rename.Invoke(Main.ListNotes, {New LabelEditEventArgs(1, "Outline")})
             Assert.Equal({"Idea", "Outline"}, Titles(Program.Project.Notes))
-            Main.mnuSaveProj.PerformClick()
         End Using
     End Sub
 
@@ -458,13 +459,8 @@ Public Class RecordJobTests
     Public Sub NotesAreReorderedByDragAndDeleted()
         Using Program As New ProgramWindow(MakeNovel())
             Dim Main As yWriter6.frmMain = Program.Main
-            Main.TabControlMain.SelectedTab = Main.tabProjectNotes
-            ProgramWindow.Wait(200)
-            For Each Title As String In {"Plot", "Ending"}
-                Main.cmdNewProjectNote.PerformClick()
-                Main.txtNoteTitle.Text = Title
-                Main.cmdSaveProjectNote.PerformClick()
-            Next
+            NewNote(Main, "Plot")
+            NewNote(Main, "Ending")
             Pick(Main.ListNotes, "Ending")
             Dim Target As Drawing.Rectangle = Main.ListNotes.Items(0).Bounds
             Dim Spot As Drawing.Point = Main.ListNotes.PointToScreen(New Drawing.Point(Target.X + 2, Target.Y + 2))
