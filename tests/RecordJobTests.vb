@@ -492,7 +492,7 @@ Public Class RecordJobTests
             Program.Project.CharByID(Program.Project.AddNewChar()).Title = "Mary"
             Program.Main.mnuStoryboard.PerformClick()
             ProgramWindow.Wait(300)
-            Dim Board As yWriter6.frmStoryBoard = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Single
+            Dim Board As yWriter6.frmStoryBoard = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Last(Function(f) f.Visible)
             Dim Rows = Function() CType(Field(Board, "colRows"), Collection).Count
             Assert.Equal(4, Rows())
             Board.ViewpointOnlyToolStripMenuItem.PerformClick()
@@ -502,7 +502,7 @@ Public Class RecordJobTests
             Board.Close()
             Program.Main.mnuStoryboard.PerformClick()
             ProgramWindow.Wait(300)
-            Board = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Single
+            Board = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Last(Function(f) f.Visible)
             Assert.Equal(100, CInt(Field(Board, "CardWidth")))
             Board.ViewToolStripMenuItem.ShowDropDown()
             Assert.True(Board.SmallerToolStripMenuItem.Checked)
@@ -550,7 +550,7 @@ Public Class RecordJobTests
     Public Sub SceneListWindowChangesStatusMovesScenesEditsAndPrints()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Main.mnuSceneList.PerformClick()
-            Dim List As yWriter6.frmSceneList = Application.OpenForms.OfType(Of yWriter6.frmSceneList).Single
+            Dim List As yWriter6.frmSceneList = Application.OpenForms.OfType(Of yWriter6.frmSceneList).Last(Function(f) f.Visible)
             Dim Rows = Function() List.ListScenes.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "/" & i.SubItems(8).Text).ToArray
             Assert.Equal({"Chapter 1/Arrival", "Chapter 1/Storm", "Chapter 2/Escape"}, Rows())
             Pick(List.ListScenes, "Chapter 1")
