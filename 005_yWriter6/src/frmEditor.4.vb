@@ -387,14 +387,14 @@ TimerBackup_Tick_Error:
         ExitForm()
 
     End Sub
-    Private Sub txtDesc_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs)
+    Private Sub txtDesc_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles txtDesc.LinkClicked
         If Me.FullScreenEditorWithMarginsToolStripMenuItem.Checked Or _
     Me.FullScreenEditorToolStripMenu.Checked Then
             Me.TopMost = False
         End If
         cWWW.WebSiteVisit(e.LinkText)
     End Sub
-    Private Sub txtDesc_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtDesc_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtDesc.TextChanged
         Dirty = True
     End Sub
     Private Sub ShowSceneWordCount()
