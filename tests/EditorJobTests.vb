@@ -285,10 +285,10 @@ Public Class EditorJobTests
         Using Program As New ProgramWindow(ProjectFile)
             Dim Editor = OpenEditor(Program, "Arrival")
             Dim Arrival As clsScene = SceneNamed(Program, "Arrival")
-            Editor.txtMain.Text = "Tom came to the harbour at dawn."
+            Editor.txtMain.Text = "Tom came to the café {at} C:\dawn."
             Editor.txtTitle.Text = "Dawn"
             Editor.mnuSave.PerformClick()
-            Assert.Equal("Tom came to the harbour at dawn.", SavedText(ProjectFile, Arrival))
+            Assert.Equal("Tom came to the café {at} C:\dawn.", SavedText(ProjectFile, Arrival))
             Assert.Equal("Dawn", Arrival.Title)
             Assert.Equal(7, Arrival.Wordcount)
             Assert.True(Editor.Visible)

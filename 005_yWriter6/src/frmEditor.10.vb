@@ -193,7 +193,7 @@ Partial Friend Class frmEditor
             ' Highlighting runs on an off-screen copy and is written back in one step by
             ' CopyTextBoxToMain, so txtMain is replaced once rather than recoloured piece by
             ' piece.
-            rTmp.Rtf = txtMain.Rtf
+            rTmp.Rtf = cRTF.GetRTF(txtMain)
             rTmp.SuspendLayout()
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
@@ -229,7 +229,7 @@ Partial Friend Class frmEditor
     Private Sub ResetCharLocItemsAsNeeded()
         Dim rTmp As New RichTextBox
         Try
-            rTmp.Rtf = txtMain.Rtf
+            rTmp.Rtf = cRTF.GetRTF(txtMain)
             rTmp.SuspendLayout()
         Catch ex As Exception
         End Try

@@ -152,7 +152,7 @@ Partial Friend Class frmEditor
             ' CInt rounds rather than truncates, and uses banker's rounding. A stored "10.5"
             ' becomes 10 and "11.5" becomes 12.
             Dim FontSize As Integer = CInt(cSettings.sGet("EditorFontSize", 10.0F))
-            Dim tmp As String = txtMain.Rtf
+            Dim tmp As String = cRTF.GetRTF(txtMain)
 
             cRTF.ReplaceRTFFontName(tmp, FontName)
             cRTF.ReplaceRTFFontSize(tmp, FontSize)
@@ -162,7 +162,7 @@ Partial Friend Class frmEditor
             TBHidden.Rtf = tmp
             ResetFontColour(TBHidden)
             SetIndent(TBHidden)
-            RTFString = TBHidden.Rtf
+            RTFString = cRTF.GetRTF(TBHidden)
         Catch ex As Exception
             RTFString = txtMain.Rtf
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
@@ -336,7 +336,7 @@ Partial Friend Class frmEditor
             StorePos()
             ' Assigning new RTF must not count as an edit. Dirty is put back to its earlier value
             ' below, and ClearUndo stops Undo from stepping back into the previous content.
-            txtMain.Rtf = RTF.Rtf
+            txtMain.Rtf = cRTF.GetRTF(RTF)
             txtMain.ClearUndo()
             RestorePos()
         Catch ex As Exception

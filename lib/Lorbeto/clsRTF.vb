@@ -88,10 +88,11 @@ Public Class clsRTF
     ''' Under Mono the RTF is written here from the control's characters and their fonts, since
     ''' Mono's own RTF writer corrupts them.
     ''' </summary>
-    Public ReadOnly Property GetRTF As String
+    Public ReadOnly Property GetRTF(Optional ByVal Box As RichTextBox = Nothing) As String
         Get
-            If Type.GetType("Mono.Runtime") Is Nothing Then Return txtMain.Rtf
-            Return DocToRTF(BoxToDoc(txtMain), txtMain.Font.Name, txtMain.Font.Size)
+            Box = If(Box, txtMain)
+            If Type.GetType("Mono.Runtime") Is Nothing Then Return Box.Rtf
+            Return DocToRTF(BoxToDoc(Box), Box.Font.Name, Box.Font.Size)
         End Get
     End Property
 
