@@ -504,11 +504,11 @@ Partial Friend Class frmMain
         Me.tsmLocReportsToolStripMenuItem.DropDownItems.AddRange(New ToolStripItem() {Me.mnuPrintLocationList, Me.PrintLocationsPerTagToolStripMenuItem, Me.PrintScenesPerLocationToolStripMenuItem})
         Me.mnuItems.DropDownItems.AddRange(New ToolStripItem() {Me.mnuAddItem, Me.AddNewItemToolStripMenuItem, Me.mnuAddItemToCurrentScene, Me.ToolStripSeparator18, Me.AutomaticallyAddItemsToScenesToolStripMenuItem, Me.tsmItemReportsToolStripMenuItem})
         Me.tsmItemReportsToolStripMenuItem.DropDownItems.AddRange(New ToolStripItem() {Me.mnuPrintItemList, Me.PrintItemsPerTagToolStripMenuItem, Me.PrintScenesPerItemToolStripMenuItem})
-        Me.mnuTools.DropDownItems.AddRange(New ToolStripItem() {Me.mnuSceneList, Me.mnuStoryboard, Me.mnuSceneGrid, Me.mnuChart, Me.Pbarnone, Me.mnuWordTarget, Me.tsmDailyLog, Me.mnuWordUsageCount, Me.ForceWordcountToolStripMenuItem, Me.ProjectVariablesToolStripMenuItem, Me.GlobalVariablesToolStripMenuItem, Me.ToolStripSeparator21, Me.mnuBackupMenu, Me.sepCollab, Me.CollaborationToolStripMenuItem, Me.toolsbar, Me.mnuUIFont, Me.mnuUIFontSize, Me.mnuChooseLang, Me.mnuLocalise, Me.ToolStripSeparator17, Me.mnuDebugMenu, Me.ToolStripSeparator37, Me.mnuCheckVersion, Me.CheckForBETAVersionToolStripMenuItem})
+        Me.mnuTools.DropDownItems.AddRange(New ToolStripItem() {Me.mnuSceneList, Me.mnuStoryboard, Me.mnuSceneGrid, Me.mnuChart, Me.Pbarnone, Me.mnuWordTarget, Me.tsmDailyLog, Me.mnuWordUsageCount, Me.ForceWordcountToolStripMenuItem, Me.ProjectVariablesToolStripMenuItem, Me.GlobalVariablesToolStripMenuItem, Me.ToolStripSeparator21, Me.mnuBackupMenu, Me.sepCollab, Me.CollaborationToolStripMenuItem, Me.toolsbar, Me.mnuUIFont, Me.mnuUIFontSize, Me.ToolStripSeparator17, Me.mnuDebugMenu, Me.ToolStripSeparator37, Me.mnuCheckVersion, Me.CheckForBETAVersionToolStripMenuItem})
         Me.mnuBackupMenu.DropDownItems.AddRange(New ToolStripItem() {Me.mnuBackupProject, Me.mnuAutobackups, Me.RestoreAutobackupToolStripMenuItem, Me.mnuSaveToSingleFile, Me.sep1, Me.DailyBackupToolStripMenuItem, Me.mnuSetupAutobackup, Me.ConfigureAlternativeBackupFolderToolStripMenuItem, Me.ToolStripSeparator38, Me.ConfigureFTPSitesToolStripMenuItem, Me.BackupToFTPToolStripMenuItem, Me.ToolStripSeparator11, Me.ConfigureSMTPServerToolStripMenuItem, Me.ConfigureRecipientEmailToolStripMenuItem, Me.BackupToEmailToolStripMenuItem})
         Me.CollaborationToolStripMenuItem.DropDownItems.AddRange(New ToolStripItem() {Me.StartServerToolStripMenuItem, Me.StopServerToolStripMenuItem, Me.ToolStripSeparator39, Me.ConnectToServerToolStripMenuItem, Me.RequestCopyOfProjectToolStripMenuItem})
         Me.mnuLocalise.DropDownItems.AddRange(New ToolStripItem() {Me.CreateTemplatetxtFileToolStripMenuItem, Me.RewriteAllLanguageFilesToolStripMenuItem})
-        Me.mnuDebugMenu.DropDownItems.AddRange(New ToolStripItem() {Me.mnuCreateDebug, Me.mnuViewLog, Me.OpenSettingsFolderToolStripMenuItem, Me.TriggerErrorToolStripMenuItem})
+        Me.mnuDebugMenu.DropDownItems.AddRange(New ToolStripItem() {Me.mnuCreateDebug, Me.mnuViewLog, Me.OpenSettingsFolderToolStripMenuItem, Me.mnuLocalise, Me.TriggerErrorToolStripMenuItem})
         Me.mnuPrint.DropDownItems.AddRange(New ToolStripItem() {Me.mnuPrintWorkSched, Me.SynopsisToolStripMenuItem, Me.ToolStripSeparator15, Me.mnuDailyWritingTargetToolStripMenuItem, Me.OneDayWritingWorksheetToolStripMenuItem, Me.ToolStripSeparator23, Me.SetReportWidthToolStripMenuItem})
         Me.mnuPrintWorkSched.DropDownItems.AddRange(New ToolStripItem() {Me.mnuPrintOnStatus0, Me.mnuPrintOnStatus1, Me.mnuPrintOnStatus2, Me.mnuPrintOnStatus3, Me.mnuPrintOnStatus4})
         Me.SynopsisToolStripMenuItem.DropDownItems.AddRange(New ToolStripItem() {Me.mnuPrintSummary, Me.mnuPrintSynopsis, Me.mnuPrintFullSynopsis})
@@ -541,7 +541,7 @@ Partial Friend Class frmMain
         '
         'MainMenu1
         '
-        Me.MainMenu1.Items.AddRange(New ToolStripItem() {Me.mnuProject, Me.mnuChapters, Me.mnuScene, Me.mnuChar, Me.mnuLocations, Me.mnuItems, Me.mnuTools, Me.mnuPrint, Me.mnuSearch, Me.mnuHelp})
+        Me.MainMenu1.Items.AddRange(New ToolStripItem() {Me.mnuProject, Me.mnuChapters, Me.mnuScene, Me.mnuChar, Me.mnuLocations, Me.mnuItems, Me.mnuTools, Me.mnuPrint, Me.mnuSearch, Me.mnuHelp, Me.mnuChooseLang})
         Me.MainMenu1.Name = "MainMenu1"
         '
         'StatusStrip1

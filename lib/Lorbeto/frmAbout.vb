@@ -33,7 +33,12 @@ Public Class frmAbout
 
     Private Sub lnkDonate_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles lnkDonate.LinkClicked
         Try
-            Process.Start(CStr(lnkDonate.Tag))
+            Try
+                Process.Start(CStr(lnkDonate.Tag))
+            Catch ex As Exception When IO.Path.DirectorySeparatorChar = "/"c
+                ' Where the system is not Windows, the desktop's opener shows the page.
+                Process.Start(New ProcessStartInfo("xdg-open", """" & CStr(lnkDonate.Tag) & """") With {.UseShellExecute = False})
+            End Try
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try

@@ -11,7 +11,7 @@ Public Class clsFonts
     ''' </summary>
     Friend Shared Function FontNames() As String()
         Using Fonts As New InstalledFontCollection
-            Return Fonts.Families.Where(Function(f) f.IsStyleAvailable(FontStyle.Regular)).Select(Function(f) f.Name).ToArray
+            Return Fonts.Families.Where(Function(f) f.IsStyleAvailable(FontStyle.Regular)).Select(Function(f) f.Name).Distinct.ToArray
         End Using
     End Function
 
