@@ -119,7 +119,7 @@ Public Class ToolsHelpJobTests
         Using Program As New ProgramWindow(MakeNovel())
             Dim Menu As ToolStripMenuItem = Program.Main.mnuChooseLang
             Program.Main.mnuSceneList.PerformClick()
-            Dim SceneList As Form = Application.OpenForms.OfType(Of yWriter6.frmSceneList).Single
+            Dim SceneList As Form = Application.OpenForms.OfType(Of yWriter6.frmSceneList).Single(Function(f) f.Visible)
             Assert.Equal({"English", "Deutsch"}, Menu.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
             Program.Main.mnuTools.ShowDropDown()
             Assert.True(Menu.Enabled)
@@ -130,7 +130,7 @@ Public Class ToolsHelpJobTests
             Assert.Contains("Zustand", ProgramWindow.AllControls(SceneList).OfType(Of ListView).Single.Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text))
             Assert.Equal("Deutsch", Setting("LangID"))
             Assert.Equal({False, True}, Menu.DropDownItems.Cast(Of ToolStripMenuItem).Select(Function(i) i.Checked))
-            SceneList.Close()
+            SceneList.Dispose()
         End Using
     End Sub
 
@@ -215,7 +215,7 @@ Public Class ToolsHelpJobTests
             Program.Main.ListScenes.FocusedItem = Program.Main.ListScenes.Items(0)
             Program.Main.mnuEditScene.PerformClick()
             ProgramWindow.Wait(500)
-            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).Single
+            Dim Editor As yWriter6.frmEditor = Application.OpenForms.OfType(Of yWriter6.frmEditor).Single(Function(f) f.Visible)
             Try
                 ProgramWindow.ShellOpened()
                 For Each Item As ToolStripItem In Editor.mnuHelp.DropDownItems
@@ -229,6 +229,7 @@ Public Class ToolsHelpJobTests
                 Next
             Finally
                 Editor.Close()
+                Editor.Dispose()
                 ProgramWindow.Wait(200)
             End Try
         End Using
