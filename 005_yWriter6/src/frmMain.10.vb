@@ -77,14 +77,9 @@ ErrHandler:
 					objScene.AddLocationByID(intCtr)
 				End If
 			Next
+			UpdateListItemFromScene(objList, intctxSceneID)
 		Next
-		' intctxSceneID now holds the last scene from the loop; only the focused list item is
-		' refreshed and the used lists show that last scene.
-		If UpdateListItemFromScene(ListScenes.FocusedItem, intctxSceneID) = True Then
-			cFill.FillCharInScene(cProject, ListCharUsed, intctxSceneID, False)
-			cFill.FillItemsInScene(cProject, ListItemsUsed, intctxSceneID)
-			cFill.FillLocationsInScene(cProject, ListLocUsed, intctxSceneID)
-		End If
+		' The used lists show the displayed scene again.
 		DisplaySelectedScene()
 		Exit Sub
 
@@ -575,7 +570,7 @@ ErrHandler:
 			Next
 
 			For Each objChapter In cProject.Chapters
-				For intCtr = 1 To objChapter.SceneCount
+				For intCtr = objChapter.SceneCount To 1 Step -1
 					intSID = cProject.SceneByChID(objChapter.ID, intCtr).ID
 					objScene = cProject.SceneByID(intSID)
 					If objScene.TextRTF = "Delete" Then
