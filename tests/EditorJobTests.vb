@@ -38,7 +38,7 @@ Public Class EditorJobTests
     End Function
 
     ''' <summary>Opens the named scene from Scene, Edit and returns its editor window.</summary>
-    Private Shared Function OpenEditor(ByVal Program As ProgramWindow, ByVal Title As String) As yWriter6.frmEditor
+    Friend Shared Function OpenEditor(ByVal Program As ProgramWindow, ByVal Title As String) As yWriter6.frmEditor
         Dim Scene As clsScene = SelectScene(Program, Title)
         Program.Main.mnuEditScene.PerformClick()
         ProgramWindow.Wait(300)

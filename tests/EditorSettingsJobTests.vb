@@ -4,7 +4,6 @@ Imports System.IO.Compression
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Xunit
-Imports yW5Lib
 
 ' The scene editor's spelling, speech and settings jobs, run in the editor window (frmEditor) as
 ' the main window opens it from Scene, Edit Scene.
@@ -16,20 +15,6 @@ Public Class EditorSettingsJobTests
             Editor.Dispose()
         Next
     End Sub
-
-    ''' <summary>Opens the named scene from Scene, Edit Scene and returns its editor window.</summary>
-    Private Shared Function OpenEditor(ByVal Program As ProgramWindow, ByVal Title As String) As yWriter6.frmEditor
-        Dim Scene As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = Title)
-        Program.Main.ListChapters.FocusedItem = Program.Main.ListChapters.Items(CStr(Scene.BelongsToChID))
-        For Each Chapter As ListViewItem In Program.Main.ListChapters.Items
-            Chapter.Selected = Chapter Is Program.Main.ListChapters.FocusedItem
-        Next
-        ProgramWindow.Wait(100)
-        Program.Main.ListScenes.FocusedItem = Program.Main.ListScenes.Items(CStr(Scene.ID))
-        Program.Main.mnuEditScene.PerformClick()
-        ProgramWindow.Wait(300)
-        Return Application.OpenForms.OfType(Of yWriter6.frmEditor).First(Function(f) f.Visible AndAlso f.ID = Scene.ID)
-    End Function
 
     ''' <summary>Debian's word list as the dictionary in the settings folder's Dict, loaded as at start.</summary>
     Private Shared Sub InstallDictionary(ByVal Program As ProgramWindow)
@@ -98,7 +83,7 @@ Public Class EditorSettingsJobTests
     Public Sub CheckNowColoursTheWordsTheDictionaryLacksAndClearTakesTheMarksAway()
         Using Program As New ProgramWindow(MakeNovel())
             InstallDictionary(Program)
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.txtMain.Text = "Tom came to the harbuor at dusk."
             Editor.mnuSpellMenu.ShowDropDown()
             Assert.True(Editor.mnuCheckNow.Available)
@@ -116,14 +101,14 @@ Public Class EditorSettingsJobTests
     Public Sub SpellCheckOnDisplayAndSaveIsKeptAndChecksWhenSavingAndOpening()
         Using Program As New ProgramWindow(MakeNovel())
             InstallDictionary(Program)
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.mnuSpellingOn.PerformClick()
             Assert.Equal("True", Setting("AutoSpell"))
             Editor.txtMain.Text = "The stomr broke."
             Editor.mnuSave.PerformClick()
             Assert.Equal(Misspelt, ColourOf(Editor, "stomr"))
             Program.Project.SceneByID(3).TextRTF = SceneRTF("Ann ran dwon the quay.")
-            Dim Other As yWriter6.frmEditor = OpenEditor(Program, "Escape")
+            Dim Other As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Escape")
             Assert.True(Other.mnuSpellingOn.Checked)
             Assert.Equal(Misspelt, ColourOf(Other, "dwon"))
             Other.mnuSpellingOn.PerformClick()
@@ -134,7 +119,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub WithoutADictionaryTheSpellingMenuOffersTheDownloadThatOpensInTheBrowser()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.mnuSpellMenu.ShowDropDown()
             Assert.False(Editor.mnuCheckNow.Available)
             Assert.True(Editor.mnuInstallDictionary.Available)
@@ -152,7 +137,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub OpenTheDictionaryFolderMakesItAndShowsIt()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             ProgramWindow.ShellOpened()
             Editor.OpenDictionaryFolderToolStripMenuItem.PerformClick()
             Assert.Equal({Path.Combine(Program.DataPath, "Dict")}, ProgramWindow.ShellOpened())
@@ -164,7 +149,7 @@ Public Class EditorSettingsJobTests
     Public Sub AddingTheSelectionToTheCustomDictionaryStopsItsMark()
         Using Program As New ProgramWindow(MakeNovel())
             InstallDictionary(Program)
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.txtMain.Text = "Tom met Zarquon, then Blorf."
             Editor.mnuCheckNow.PerformClick()
             Editor.txtMain.Select(Editor.txtMain.Text.IndexOf("Zarquon"), 8)
@@ -179,7 +164,7 @@ Public Class EditorSettingsJobTests
     Public Sub TheSpellingColourIsChosenKeptAndReset()
         Using Program As New ProgramWindow(MakeNovel())
             InstallDictionary(Program)
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.txtMain.Text = "The stomr broke."
             ChooseColour(Blue, AddressOf Editor.SetSpellCheckColourToolStripMenuItem.PerformClick)
             Editor.mnuCheckNow.PerformClick()
@@ -196,12 +181,13 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub DictionaryAndThesaurusLookUpTheSelectedWordAtTheSettingsAddress()
         Using Program As New ProgramWindow(MakeNovel(), "DictionaryURL=http://dict.test/?w=@@@" & vbCrLf & "ThesaurusURL=http://thes.test/@@@/list")
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             ProgramWindow.ShellOpened()
             Editor.txtMain.Select(Editor.txtMain.Text.IndexOf("harbour"), 8)
             Editor.ctxDictLookup.PerformClick()
+            Assert.Equal({"http://dict.test/?w=harbour"}, ProgramWindow.ShellOpened())
             Editor.ctxThesLookup.PerformClick()
-            Assert.Equal({"http://dict.test/?w=harbour", "http://thes.test/harbour/list"}, ProgramWindow.ShellOpened())
+            Assert.Equal({"http://thes.test/harbour/list"}, ProgramWindow.ShellOpened())
             Editor.txtMain.Select(0, 8)
             Editor.ctxDictLookup.PerformClick()
             Editor.txtMain.Select(0, 0)
@@ -242,7 +228,7 @@ Public Class EditorSettingsJobTests
     Public Sub ReadAloudSpeaksTheSelectionOrFromTheCaretAndEnds()
         Spoken()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.txtMain.Select(Editor.txtMain.Text.IndexOf("came"), 11)
             Editor.tsbReadAloud.PerformClick()
             Assert.True(Editor.tsbStopReading.Available)
@@ -260,7 +246,7 @@ Public Class EditorSettingsJobTests
     Public Sub StopReadingEndsTheSpeech()
         Spoken()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.tsbReadAloud.PerformClick()
             ProgramWindow.Wait(300)
             Assert.True(Editor.tsbStopReading.Available)
@@ -274,7 +260,7 @@ Public Class EditorSettingsJobTests
     Public Sub TheChosenVoiceReadsAloud()
         Spoken()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Program.Answer(Of SJSpeech.frmConfig)(Sub(f)
                                                       ProgramWindow.AllControls(f).OfType(Of ListBox).Single.SelectedItem = "English (America)"
                                                       ProgramWindow.Press(f, "OK")
@@ -308,7 +294,7 @@ Public Class EditorSettingsJobTests
                                                           End Sub)
             Program.Main.mnuSetupAutobackup.PerformClick()
             Assert.Equal("http://dict.test/@@@", Setting("DictionaryURL"))
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.txtMain.Text = "Tom came home."
             Editor.mnuSave.PerformClick()
             Dim Folder As String = Path.GetDirectoryName(Program.Project.FileWithPath)
@@ -322,7 +308,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub TheDefaultFontIsChosenForTheEditor()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Program.Answer(Of yWriter6.frmPickFont)(Sub(f)
                                                         f.cmbFont.Text = "DejaVu Serif"
                                                         f.cmbFontSize.Text = "14"
@@ -338,7 +324,7 @@ Public Class EditorSettingsJobTests
             Editor.mnuSelectFont.PerformClick()
             Assert.Equal({"DejaVu Serif", "14"}, {Setting("EditorFontName"), Setting("EditorFontSize")})
             Assert.Equal({"DejaVu Serif", "14"}, {Editor.cmbFont.Text, Editor.cmbFontSize.Text})
-            Dim Other As yWriter6.frmEditor = OpenEditor(Program, "Storm")
+            Dim Other As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Storm")
             Other.txtMain.Select(0, 3)
             Assert.Equal({"DejaVu Serif", "14"}, {Other.txtMain.SelectionFont.Name, CStr(Other.txtMain.SelectionFont.SizeInPoints)})
         End Using
@@ -347,14 +333,14 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub TextAndBackgroundColoursAreChosenAndKept()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             ChooseColour(Blue, AddressOf Editor.SetFontColourToolStripMenuItem.PerformClick)
             ChooseColour(Color.FromArgb(255, 255, 128), AddressOf Editor.SetBackgroundColourToolStripMenuItem.PerformClick)
             ChooseColour(Color.Empty, AddressOf Editor.SetBackgroundColourToolStripMenuItem.PerformClick)
             Assert.Equal(Blue.ToArgb, ColourOf(Editor, "harbour"))
             Assert.Equal(Color.FromArgb(255, 255, 128).ToArgb, Editor.txtMain.BackColor.ToArgb)
             Assert.Equal({CStr(Blue.ToArgb), CStr(Color.FromArgb(255, 255, 128).ToArgb)}, {Setting("EditorFG5"), Setting("EditorBG5")})
-            Dim Other As yWriter6.frmEditor = OpenEditor(Program, "Storm")
+            Dim Other As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Storm")
             Assert.Equal(Blue.ToArgb, ColourOf(Other, "storm"))
             Assert.Equal(Color.FromArgb(255, 255, 128).ToArgb, Other.txtMain.BackColor.ToArgb)
         End Using
@@ -363,8 +349,8 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub KnownNamesAreMarkedInTheirColoursInEveryOpenEditor()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
-            Dim Other As yWriter6.frmEditor = OpenEditor(Program, "Storm")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
+            Dim Other As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Storm")
             Editor.txtMain.Text = "Tom saw the Harbour and the Lantern."
             Editor.mnuMarkKnownChar.PerformClick()
             Editor.mnuMarkKnownLocations.PerformClick()
@@ -388,7 +374,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub TheHighlightPaletteIsEditedAndOfferedInTheEditor()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Program.Answer(Of yWriter6.frmHighlightColours)(Sub(f)
                                                                 ChooseColour(Blue, AddressOf f.cmdAdd.PerformClick)
                                                                 ChooseColour(Color.Empty, AddressOf f.cmdAdd.PerformClick)
@@ -406,7 +392,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub EditorSwitchesAreKeptAndApplied()
         Using Program As New ProgramWindow(MakeNovel(), "ClickableHyperlinks=False")
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Assert.False(Editor.txtMain.DetectUrls)
             Editor.ClickableHyperlinksToolStripMenuItem.PerformClick()
             Editor.AllowTABInEditorWindowToolStripMenuItem.PerformClick()
@@ -427,7 +413,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub TheParagraphIndentIsAskedForAndApplied()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Program.AnswerMessage("Enter the indent", "OK", Input:="20")
             Editor.SetParagraphIndentToolStripMenuItem.PerformClick()
             Assert.Equal("20", Setting("EditorIndent"))
@@ -440,7 +426,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub CapitalisationIsAppliedWhileTyping()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.CapitaliseFirstLetterOfSentenceToolStripMenuItem.PerformClick()
             Editor.AlwaysCapitaliseIToolStripMenuItem.PerformClick()
             Assert.Equal({"True", "True"}, {Setting("CapitaliseFirst"), Setting("CapitaliseI")})
@@ -453,7 +439,7 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub TypewriterSoundsPlayWhileTypingWithoutASoundDevice()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Editor As yWriter6.frmEditor = OpenEditor(Program, "Arrival")
+            Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.TypewriterSoundsToolStripMenuItem.PerformClick()
             Assert.Equal("True", Setting("TypewriterSounds"))
             Dim Logged As Integer = Logging.cLog.colLog.Count

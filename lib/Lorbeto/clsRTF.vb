@@ -148,7 +148,7 @@ Public Class clsRTF
         Dim FontSize As Single = cSettings.sGet("EditorFontSize", 10.0F)
         Dim d As New Doc
         d.Colours.Add(Color.Yellow)
-        Dim f(4) As Integer, Align As Char = "l"c
+        Dim f(5) As Integer, Align As Char = "l"c
         Dim Lines() As String = Split(Replace(Replace(Markup, vbCrLf, vbLf), vbCr, vbLf), vbLf)
         For li As Integer = 0 To Lines.Length - 1
             Dim p As New Para With {.Ended = li < Lines.Length - 1}
@@ -274,7 +274,8 @@ Public Class clsRTF
 
 #Region "Document model"
 
-    ' Character format: bold, italic, underline, strike (0/1) and highlight (colour table index).
+    ' Character format: bold, italic, underline, strike (0/1) and highlight (colour table index);
+    ' what goes to the writer also has the text colour (colour table index).
     Private Shared ReadOnly MarkupOpen() As String = {"[b]", "[i]", "[u]", "[s]", "[h]"}
     Private Shared ReadOnly MarkupClose() As String = {"[/b]", "[/i]", "[/u]", "[/s]", "[/h]"}
     Private Shared ReadOnly HtmlOpen() As String = {"<b>", "<i>", "<u>", "<s>", "<span style='background-color:{0}'>"}
@@ -374,19 +375,21 @@ Public Class clsRTF
             Box.Select(i, 1)
             If p.Runs.Count = 0 Then p.Align = "lrc"(Box.SelectionAlignment)
             Dim f As Font = If(Box.SelectionFont, Box.Font), Back As Color = Box.SelectionBackColor
-            Dim h As Integer = 0
-            If Not (Back.IsEmpty OrElse Back.IsSystemColor OrElse Back.ToArgb = Box.BackColor.ToArgb) Then
-                h = d.Colours.FindIndex(Function(c) c.ToArgb = Back.ToArgb)
-                If h <= 0 Then
-                    d.Colours.Add(Back)
-                    h = d.Colours.Count - 1
-                End If
-            End If
-            AddText(p, s(i), {If(f.Bold, 1, 0), If(f.Italic, 1, 0), If(f.Underline, 1, 0), If(f.Strikeout, 1, 0), h}, f.Name, f.Size)
+            Dim h As Integer = If(Back.ToArgb = Box.BackColor.ToArgb, 0, ColourIndex(d, Back))
+            AddText(p, s(i), {If(f.Bold, 1, 0), If(f.Italic, 1, 0), If(f.Underline, 1, 0), If(f.Strikeout, 1, 0), h, ColourIndex(d, Box.SelectionColor)}, f.Name, f.Size)
         Next
         d.Paras.Add(p)
         Box.Select(SelStart, SelLength)
         Return d
+    End Function
+
+    ''' <summary>The colour's place in the colour table, added if new; 0 for no colour or a system colour.</summary>
+    Private Shared Function ColourIndex(ByVal d As Doc, ByVal Colour As Color) As Integer
+        If Colour.IsEmpty OrElse Colour.IsSystemColor Then Return 0
+        Dim i As Integer = d.Colours.FindIndex(Function(c) c.ToArgb = Colour.ToArgb)
+        If i > 0 Then Return i
+        d.Colours.Add(Colour)
+        Return d.Colours.Count - 1
     End Function
 
     Private Shared Function DocToRTF(ByVal d As Doc, ByVal FontName As String, ByVal FontSize As Single) As String
@@ -415,6 +418,7 @@ Public Class clsRTF
                     If r.F(k) <> 0 Then sb.Append({"\b", "\i", "\ul", "\strike"}(k))
                 Next
                 If r.F(4) <> 0 Then sb.Append("\highlight" & r.F(4))
+                If r.F(5) <> 0 Then sb.Append("\cf" & r.F(5))
                 sb.Append(" " & RTFText(r.Text.ToString) & "}")
             Next
             If p.Ended Then sb.Append("\par" & vbCrLf)
