@@ -142,7 +142,7 @@ Public Class ModelTests
 
     ' A version-4 project in its tagged format; with Embedded the scene text stands in the file
     ' (.ywc4), else in RTF\.
-    Private Shared Function WriteYW4(ByVal Folder As String, ByVal Embedded As Boolean) As String
+    Friend Shared Function WriteYW4(ByVal Folder As String, ByVal Embedded As Boolean) As String
         Dim cXml As New clsXml
         Dim Scene As String = "<SCENE><ID>7</ID><Title>Opening</Title><BelongsToChID>3</BelongsToChID><Status>2</Status>" &
             "<CHARACTERS><CHARID>5</CHARID></CHARACTERS><LOCATIONS><LocID>2</LocID></LOCATIONS><ITEMS><ITEMID>4</ITEMID></ITEMS>"
@@ -200,7 +200,7 @@ Public Class ModelTests
 
     ' A version-3 project: the project settings file names one settings file a collection in Data,
     ' which lists one settings file a record; scene text is in RTF\.
-    Private Shared Function WriteYW3(ByVal Folder As String, ByVal MissingScene As Boolean) As String
+    Friend Shared Function WriteYW3(ByVal Folder As String, ByVal MissingScene As Boolean) As String
         Dim Data As String = Path.Combine(Folder, "Data")
         Directory.CreateDirectory(Data)
         Directory.CreateDirectory(Path.Combine(Folder, "RTF"))

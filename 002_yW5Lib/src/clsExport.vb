@@ -14,15 +14,16 @@ Public Class clsExport
     End Sub
 
     ''' <summary>
-    ''' Kept in the base ImageFile field. The setter stores the value after FileWithoutExt and
-    ''' FileOnly, so the getter returns that processed value rather than what was set.
+    ''' Kept in the base DescText field (ImageFile holds the ebook profile name). The setter stores
+    ''' the value after FileWithoutExt and FileOnly, so the getter returns that processed value
+    ''' rather than what was set.
     ''' </summary>
     Public Property Filename As String
         Get
-            Filename = ImageFile
+            Filename = DescText
         End Get
         Set(value As String)
-            ImageFile = clsShared.cFile.FileOnly(clsShared.cFile.FileWithoutExt(value))
+            DescText = clsShared.cFile.FileOnly(clsShared.cFile.FileWithoutExt(value))
         End Set
     End Property
 

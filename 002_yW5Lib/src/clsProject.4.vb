@@ -134,7 +134,7 @@ Partial Public Class clsProject
                 If SJVars.clsShared.cFile.DriveType(FileWithPath) <> IO.DriveType.Fixed Then
                     SJVars.clsShared.cLog.AddAction("Project folder is NOT stored on a fixed disk", "", "")
                 End If
-                If V6File = False Then
+                If EmbedRTF = False And V6File = False Then
                     RaiseEvent Progress("Saving Scene files")
                     ScenesSaved = SaveSceneRTFFilesV5()
 

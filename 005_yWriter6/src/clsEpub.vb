@@ -20,7 +20,7 @@ Public Class clsEpub
         Dim strExporter As String
         Dim cSettings As New Lorbeto.clsSettings(cLog)
 
-        cFile.FillFiles(DATAPATH, ".ybebk", colExporters)
+        cFile.FillFiles(DATAPATH, "*.ybebk", colExporters)
 
         For Each strExporter In colExporters
             cSettings.LoadSettings(System.IO.Path.Combine(DATAPATH, strExporter))

@@ -109,9 +109,9 @@ Public Class clsExportRTFToLaTeX
             If IncludedChIDs.Contains(cCh.ID) Then
 
                 ' With no end chapter set, or one whose ID no longer exists, \mainmatter is
-                ' written at the included chapter itself.
-                If cProject.EndFrontmatterChID = 0 _
-                   Or cProject.Chapters.IDUsed(cProject.EndFrontmatterChID) = False Then
+                ' written once, at the first included chapter.
+                If Not MainMatterStarted And (cProject.EndFrontmatterChID = 0 _
+                   Or cProject.Chapters.IDUsed(cProject.EndFrontmatterChID) = False) Then
 
                     SB.AppendLine("\mainmatter")
                     SB.AppendLine("\pagestyle{plain}")

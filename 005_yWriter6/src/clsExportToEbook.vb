@@ -162,8 +162,7 @@ Public Class clsExportToEbook
                         ' The file name is the chapter title with its spaces removed. Titles that
                         ' become the same after this and StripBadFileChar write to the same file,
                         ' and the later chapter replaces the earlier one.
-                        Dim WriterFile As String = IO.Path.Combine(cFile.PathOnly(Filename), Replace(ChIn.Title, " ", "") & ".html")
-                        WriterFile = cFile.StripBadFileChar(WriterFile)
+                        Dim WriterFile As String = IO.Path.Combine(cFile.PathOnly(Filename), cFile.StripBadFileChar(Replace(ChIn.Title, " ", "")) & ".html")
                         ' "@#" must be tested before "@" because it also starts with "@". "@#"
                         ' gives no heading at all. "@" gives an empty heading that keeps the
                         ' chapter spacing.
@@ -297,9 +296,9 @@ Public Class clsExportToEbook
 
             cExporter.LoadSettings(Exporter)
 
-            ' ebook-convert.exe must be in the configured CalibrePath folder. If it is not, the
-            ' problem is logged and nothing is built.
-            Dim CalibrePath As String = IO.Path.Combine(cSettings.sGet("CalibrePath", ""), "ebook-convert.exe")
+            ' ebook-convert.exe (ebook-convert where the system is not Windows) must be in the
+            ' configured CalibrePath folder. If it is not, the problem is logged and nothing is built.
+            Dim CalibrePath As String = IO.Path.Combine(cSettings.sGet("CalibrePath", ""), "ebook-convert" & If(IO.Path.DirectorySeparatorChar = "\"c, ".exe", ""))
             If cFile.FileExists(CalibrePath) = False Then
                 cLog.AddAction(CalibrePath & " not found. Please specify path to Calibre.", "", "")
                 Return False
@@ -358,12 +357,12 @@ Public Class clsExportToEbook
             If DoMobi Then
                 StrMobiCommand = CalibrePath & " "
                 StrMobiCommand &= cText.AddDoubleQuotes(OutFileMobi) & " "
-                StrMobiCommand &= cText.AddDoubleQuotes(cFile.FileWithoutExt(InputFile) & ".mobi ")
+                StrMobiCommand &= cText.AddDoubleQuotes(cFile.FileWithoutExt(InputFile) & ".mobi") & " "
             End If
             If DoEpub Then
                 StrEpubCommand = CalibrePath & " "
                 StrEpubCommand &= cText.AddDoubleQuotes(OutFileEpub) & " "
-                StrEpubCommand &= cText.AddDoubleQuotes(cFile.FileWithoutExt(InputFile) & ".epub ")
+                StrEpubCommand &= cText.AddDoubleQuotes(cFile.FileWithoutExt(InputFile) & ".epub") & " "
             End If
 
             ' These options are shared by both formats. Values the profile lacks fall back to the

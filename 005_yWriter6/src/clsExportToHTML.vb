@@ -134,7 +134,7 @@ Public Class clsExportToHTML
                                 sbOut.AppendLine("")
                                 ' No scene divider if it's the last scene in the chapter
                                 If i < cChapter.SceneCount Then
-                                    cSceneNext = cProject.SceneByID(cChapter.SceneIDByIndex(i))
+                                    cSceneNext = cProject.SceneByID(cChapter.SceneIDByIndex(i + 1))
                                     ' This mirrors the export condition on the current scene; keep
                                     ' both in step so no divider is written ahead of a skipped
                                     ' scene.

@@ -40,7 +40,7 @@ Public Class clsExportToRTF
         SaveUnused = frmPICKCH.WithUnused
         If ByChapter Then
             DoExport(Filename, ByChapter, cProject, IDs, False, SaveSummaries)
-            Call clsShared.cFile.RunFile(clsShared.cFile.PathOnly(Filename))
+            Call clsShared.cFile.RunFile(cProject.ExportFolder())
         Else
             If frmPICKCH.optAllPresets.Checked Then
                 For Each P As yW5Lib.clsExport In cProject.cExports
@@ -130,16 +130,16 @@ L0:
                             fRTFTitle.Text = aScene.Title
                             fRTFTitle.SelectAll()
                             fRTFTitle.SelectionFont = New Font(DefaultFontName, DefaultFontSize, FontStyle.Bold)
-                            fRT.SelectedRtf = fRTFTitle.Rtf
+                            AppendRtf(fRT, fRTFTitle.Rtf)
                             fRTFTitle.Text = vbCrLf & "Desc: " & aScene.DescText.TrimEnd(vbCrLf) & vbCrLf & vbCrLf
                             fRTFTitle.SelectAll()
                             fRTFTitle.SelectionFont = New Font(DefaultFontName, DefaultFontSize, FontStyle.Italic)
-                            fRT.SelectedRtf = fRTFTitle.Rtf
+                            AppendRtf(fRT, fRTFTitle.Rtf)
                             If aScene.Notes.Trim <> "" Then
                                 fRTFTitle.Text = vbCrLf & "Notes: " & aScene.Notes.TrimEnd(vbCrLf) & vbCrLf & vbCrLf
                                 fRTFTitle.SelectAll()
                                 fRTFTitle.SelectionFont = New Font(DefaultFontName, DefaultFontSize, FontStyle.Italic)
-                                fRT.SelectedRtf = fRTFTitle.Rtf
+                                AppendRtf(fRT, fRTFTitle.Rtf)
                             End If
                         End If 'Save scene details
 
@@ -179,7 +179,7 @@ L0:
                                     ClearHTM(fRTF)
                                     bulktext = fRTF.Rtf
                                     clsShared.cHtml.StripHTML(bulktext)
-                                    fRT.SelectedRtf = bulktext
+                                    AppendRtf(fRT, bulktext)
                                 Else
                                     Dim bulktext As String = fRTF.Rtf
                                     clsShared.cHtml.ConvertBR(bulktext)
@@ -190,10 +190,10 @@ L0:
                                     ClearHTM(fRTF)
                                     bulktext = fRTF.Rtf
                                     clsShared.cHtml.StripHTML(bulktext)
-                                    fRT.SelectedRtf = bulktext
+                                    AppendRtf(fRT, bulktext)
                                 End If
                             Else
-                                fRT.SelectedRtf = fRTF.Rtf
+                                AppendRtf(fRT, fRTF.Rtf)
                             End If
 
 
@@ -206,7 +206,7 @@ L0:
                                         fRTFTitle.SelectAll()
                                         fRTFTitle.SelectionFont = New Font(DefaultFontName, DefaultFontSize, FontStyle.Bold)
                                         fRTFTitle.SelectionAlignment = HorizontalAlignment.Center
-                                        fRT.SelectedRtf = fRTFTitle.Rtf
+                                        AppendRtf(fRT, fRTFTitle.Rtf)
                                     End If
                                 End If
                             End If 'don't write separator after last scene
@@ -253,13 +253,13 @@ L0:
     Chapter As yW5Lib.clsChapter, ByRef fRTFTitle As RichTextBox, DefaultFontName As String)
         If ChapterCount > 1 Then
             'Add page break
-            fRT.SelectedRtf = RTFPageBreak
+            AppendRtf(fRT, RTFPageBreak)
         End If
         'Add blank line before chapter title
         fRT.SelectedText = vbCrLf
         'Add Chapter Title unless it's a creator note
         If Chapter.Title.StartsWith("@") Then
-            fRT.SelectedRtf = ""
+            AppendRtf(fRT, "")
             Exit Sub
         End If
 
@@ -269,7 +269,7 @@ L0:
         fRTFTitle.SelectionFont = New Font(DefaultFontName, 16, FontStyle.Bold)
         fRTFTitle.SelectionAlignment = HorizontalAlignment.Center
         fRT.Select(fRT.TextLength - 1, 0)
-        fRT.SelectedRtf = fRTFTitle.Rtf
+        AppendRtf(fRT, fRTFTitle.Rtf)
 
         fRT.SelectedText = vbCrLf
 
@@ -380,6 +380,16 @@ L0:
         Catch ex As Exception
             clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Adds RTF at the end of the document. Mono's SelectedRtf fails where the selection stands
+    ''' before the last line break, and on empty RTF (which adds nothing), so the selection goes to
+    ''' the very end first.
+    ''' </summary>
+    Private Sub AppendRtf(fRT As RichTextBox, RTF As String)
+        fRT.Select(fRT.TextLength, 0)
+        If RTF <> "" Then fRT.SelectedRtf = RTF
     End Sub
 
     Private Function ChapterFileName(Title As String) As String

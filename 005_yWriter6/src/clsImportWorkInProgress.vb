@@ -69,8 +69,10 @@ Public Class clsImportWorkInProgress
                     End If
 
                     ' Setting Rtf throws when the content is not valid RTF, so the content is then
-                    ' loaded as plain text.
+                    ' loaded as plain text. Mono reads any text as RTF, so text that does not start
+                    ' as RTF is loaded as plain text at once.
                     Try
+                        If Not WIPContent.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
                         rtfA.Rtf = WIPContent
                     Catch ex As Exception
                         rtfA.Text = WIPContent
@@ -136,8 +138,8 @@ Public Class clsImportWorkInProgress
                             'Find each scene spacer and save it as a scene
                             iSpacerLoc = InStrRev(rtfC.Text, "* * *")
                             ' Spacers are found from the end with InStrRev. Cutting the tail
-                            ' leaves earlier positions intact, but it means scenes are added
-                            ' last-first.
+                            ' leaves earlier positions intact; as scenes come last-first, each
+                            ' goes before the chapter's first scene.
                             If iSpacerLoc > 0 Then
                                 ' Selects from the spacer to the end of the chapter. The -1
                                 ' converts the 1-based InStrRev position.
@@ -157,7 +159,7 @@ Public Class clsImportWorkInProgress
                                 sc.Conflict = ""
                                 sc.Outcome = ""
                                 sc.SetViewpointByID(1)
-                                cProject.AddSceneToProjectAndChapter(sc, idx)
+                                cProject.AddSceneToProjectAndChapter(sc, idx, 1)
                             End If
                         Loop Until iSpacerLoc = 0
 
@@ -165,7 +167,9 @@ Public Class clsImportWorkInProgress
                         sc = New clsScene
                         sc.V6 = cProject.V6File
                         ' Removes the first line up to its break. If neither break is present,
-                        ' InStr gives 0 and nothing is selected.
+                        ' InStr gives 0 and nothing is selected. Mono keeps a stale selection
+                        ' after the text is loaded or cut, so the caret goes to the start first.
+                        rtfC.Select(0, 0)
                         If InStr(rtfC.Text, vbCrLf) > 0 Then
                             rtfC.Select(0, InStr(rtfC.Text, vbCrLf))
                         Else
@@ -175,7 +179,7 @@ Public Class clsImportWorkInProgress
                         sc.SetMarkup(imported.RTFToMarkup(rtfC.Rtf))
                         sc.Title = "Scene"
                         sc.SetViewpointByID(1)
-                        cProject.AddSceneToProjectAndChapter(sc, idx)
+                        cProject.AddSceneToProjectAndChapter(sc, idx, 1)
 
                         'Number the existing scenes
                         Chap = cProject.ChapterByID(idx)

@@ -30,8 +30,7 @@ Module modExportDescriptions
 			Dim ChTitle As String
 			Dim SceneNo As Integer
 
-			' Plain concatenation, so ProjectPath must already end with a path separator.
-			Dim File As String = cProject.ProjectPath & "Auto_Descriptions.txt"
+			Dim File As String = IO.Path.Combine(cProject.ProjectPath, "Auto_Descriptions.txt")
 
 			' The title is written first. Chapter and scene lines are then appended.
 			cFile.SaveTextFile(File, cProject.Title & vbCrLf & vbCrLf, False)

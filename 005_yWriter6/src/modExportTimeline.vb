@@ -27,7 +27,7 @@ Module modExportTimeline
         End If
 
         intClm = frmCharacters.ListItems.SelectedItems.Count
-        sFilename = cProject.ProjectPath() & "Timeline.html"
+        sFilename = IO.Path.Combine(cProject.ProjectPath(), "Timeline.html")
 
         swToFile = SJVars.clsShared.cFile.OpenOutputStream(sFilename)
         ' This returns before BusyMouse, so the cursor is not left busy when the file cannot be

@@ -7,7 +7,7 @@ Module modSaveSynopsis
 
     Public Sub SaveSynopsis(ByVal cProject As clsProject)
         Dim SynopsisFile As String = "Auto_Synopsis.txt"
-        SynopsisFile = cProject.ProjectPath() & SynopsisFile
+        SynopsisFile = IO.Path.Combine(cProject.ProjectPath(), SynopsisFile)
 
         ' With no chapters, no dialog is shown and no file is written.
         If cProject.ChapterCount = 0 Then Exit Sub

@@ -1,0 +1,291 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports Xunit
+Imports yW5Lib
+
+' The import jobs from the running program: each source file is written by the test, and the
+' project the program holds afterwards is checked against it.
+Public Class ImportJobTests
+
+    Private Shared Function Titles(ByVal cProject As clsProject) As String()
+        Return cProject.Chapters.Cast(Of clsChapter).Select(Function(c) c.Title).ToArray
+    End Function
+
+    Private Shared Function SceneText(ByVal cProject As clsProject, ByVal Chapter As Integer, ByVal Scene As Integer) As String
+        Return cProject.SceneByID(cProject.Chapters.ChapterByIndex(Chapter).SceneIDByIndex(Scene)).ConvertedToPlainText.Trim
+    End Function
+
+    ' A manuscript: a title line, text before the first heading, two chapters and a scene break.
+    Private Shared Function WriteWork(ByVal Text As String) As String
+        Dim Source As String = Path.Combine(NewFolder(), "Work.txt")
+        File.WriteAllText(Source, Text.Replace("|", vbCrLf))
+        Return Source
+    End Function
+
+    Private Shared Sub ImportWork(ByVal V6 As Boolean)
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Source As String = WriteWork("The Work|Opening words.|Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.|")
+            Dim NewProject As String = Path.Combine(NewFolder(), If(V6, "Work.yw6", "Work.yw5"))
+            Program.AnswerMessage("Importing a work in progress", "OK")
+            Program.Answer(Of yWriter6.frmImportWIP)(Sub(f)
+                                                         f.txtWipFile.Text = Source
+                                                         ProgramWindow.Press(f, "OK")
+                                                     End Sub)
+            Program.AnswerFile(NewProject)
+            If V6 Then Program.Main.ImportWIPToV6.PerformClick() Else Program.Main.mnuImportProject.PerformClick()
+            Dim cProject As clsProject = Program.Project
+            Assert.Equal(NewProject, cProject.FileWithPath)
+            Assert.True(File.Exists(NewProject))
+            Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(cProject))
+            ' The first line (the title) and each chapter's heading line are left out.
+            Assert.Equal("Opening words.", SceneText(cProject, 1, 1))
+            Assert.Equal("First scene.", SceneText(cProject, 2, 1))
+            Assert.Equal("Second scene.", SceneText(cProject, 2, 2))
+            Assert.Equal("Third scene.", SceneText(cProject, 3, 1))
+            Assert.Equal("First scene.", cProject.SceneByID(cProject.Chapters.ChapterByIndex(2).SceneIDByIndex(1)).Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IM1_WorkInProgressAsYw5()
+        ImportWork(False)
+    End Sub
+
+    <Fact>
+    Public Sub IM2_WorkInProgressAsYw6()
+        ImportWork(True)
+    End Sub
+
+    <Fact>
+    Public Sub IM3_OutlineFileIntoScenes()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Outline As String = Path.Combine(NewFolder(), "Outline.txt")
+            File.WriteAllText(Outline, "Tom arrives. He is tired." & vbCrLf & vbCrLf & "A storm! It rains." & vbCrLf & "Ann flees." & vbCrLf & "The end." & vbCrLf)
+            Dim NewProject As String = Path.Combine(NewFolder(), "Outlined.yw5")
+            Program.AnswerMessage("Importing an outline", "OK")
+            Program.AnswerFile(Outline)
+            Program.AnswerFile(NewProject)
+            Program.Main.mnuImportSceneFile.PerformClick()
+            Dim cProject As clsProject = Program.Project
+            Assert.Equal("Imported Project", cProject.Title)
+            ' Three scenes a chapter, each titled with its first sentence.
+            Assert.Equal({"Chapter 1", "Chapter 2"}, Titles(cProject))
+            Dim First As clsScene = cProject.SceneByID(cProject.Chapters.ChapterByIndex(1).SceneIDByIndex(1))
+            Assert.Equal("Tom arrives.", First.Title)
+            Assert.Equal("Tom arrives. He is tired.", First.DescText)
+            Assert.Equal("A storm!", cProject.SceneByID(cProject.Chapters.ChapterByIndex(1).SceneIDByIndex(2)).Title)
+            Assert.Equal(1, cProject.Chapters.ChapterByIndex(2).SceneCount)
+            Assert.True(File.Exists(NewProject))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IM4_TypedOutline()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Answer(Of yWriter6.frmImportOutline)(Sub(f)
+                                                             f.txtMain.Text = "[chapter] Act One|[desc] The start|[scene] Meeting|[desc] They meet|[scene] Parting|[chapter] Act Two|[scene] Return".Replace("|", vbCrLf)
+                                                             ProgramWindow.Press(f, "Preview")
+                                                             ProgramWindow.Press(f, "OK")
+                                                         End Sub)
+            Program.Main.ApplyOutlineToolStripMenuItem.PerformClick()
+            Dim cProject As clsProject = Program.Project
+            Assert.Equal({"Chapter 1", "Chapter 2", "Act One", "Act Two"}, Titles(cProject))
+            Dim ActOne As clsChapter = cProject.Chapters.ChapterByIndex(3)
+            Assert.Equal("The start", ActOne.DescText)
+            Assert.Equal("Meeting", cProject.SceneByID(ActOne.SceneIDByIndex(1)).Title)
+            Assert.Equal("They meet", cProject.SceneByID(ActOne.SceneIDByIndex(1)).DescText)
+            Assert.Equal("Parting", cProject.SceneByID(ActOne.SceneIDByIndex(2)).Title)
+            Assert.Contains("Added 2 chapters and 3 scenes.", Program.Messages.Last)
+        End Using
+    End Sub
+
+    ' Answers the job's question and file dialog as the user does.
+    Private Shared Sub ImportFile(ByVal Program As ProgramWindow, ByVal Item As ToolStripItem, ByVal Question As String, ByVal FileName As String)
+        Program.AnswerMessage(Question, "OK")
+        Program.AnswerFile(FileName)
+        Item.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub IM5_Version2Project()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim OldFile As String = Path.Combine(NewFolder(), "Old.yw2")
+            File.WriteAllText(OldFile, "Old book" & vbCrLf & "<@@@>" & vbCrLf & "Desc=Opening" & vbCrLf & "Content=It began.")
+            ImportFile(Program, Program.Main.mnuImportyWriter2, "yWriter2 project", OldFile)
+            Assert.Equal({"Chapter 1", "Chapter 2", "Old.yw2"}, Titles(Program.Project))
+            Assert.Contains("<@@@>", SceneText(Program.Project, 3, 1))
+        End Using
+    End Sub
+
+    ' The old project (see ModelTests) replaces the open one, saved as a .yw5 project beside it.
+    Private Shared Sub AssertOldProjectOpen(ByVal Program As ProgramWindow, ByVal Title As String, ByVal OldFile As String)
+        Assert.Equal(Title, Program.Project.Title)
+        Assert.Equal({"Start"}, Titles(Program.Project))
+        Assert.Equal("The first scene.", SceneText(Program.Project, 1, 2))
+        Assert.Equal(Path.ChangeExtension(OldFile, ".yw5"), Program.Project.FileWithPath)
+        Assert.True(File.Exists(Program.Project.FileWithPath))
+    End Sub
+
+    <Fact>
+    Public Sub IM6_Version3Project()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim OldFile As String = ModelTests.WriteYW3(NewFolder(), False)
+            ImportFile(Program, Program.Main.mnuImportyWriter3, "yWriter3 project", OldFile)
+            AssertOldProjectOpen(Program, "Three", OldFile)
+            ' The old project file is kept as .bak, and the message says how to go back.
+            Assert.True(File.Exists(OldFile & ".bak"))
+            Assert.False(File.Exists(OldFile))
+            Assert.Contains("READ THIS CAREFULLY", Program.Messages.Last)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IM7_Version4Project()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim OldFile As String = ModelTests.WriteYW4(NewFolder(), True)
+            ImportFile(Program, Program.Main.mnuImportyWriter4, "yWriter4 project", OldFile)
+            AssertOldProjectOpen(Program, "Old & Gold", OldFile)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IM8_ConvertVersion2Scene()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.Project.SceneByID(3).SetMarkup("Old book|<@@@>|Desc=Opening|Content=It began.|<@@@>|Desc=Closing|Actor=Ann|Content=It ended.".Replace("|", vbCrLf))
+            SelectChapters(Program, 1)
+            Program.Main.ListScenes.Items(0).Selected = True
+            Program.Main.mnuConvYW2Scn.PerformClick()
+            Dim Chapter As clsChapter = Program.Project.Chapters.ChapterByIndex(2)
+            Assert.Equal(3, Chapter.SceneCount)
+            Dim Closing As clsScene = Program.Project.SceneByID(Chapter.SceneIDByIndex(3))
+            Assert.Equal("Opening", Program.Project.SceneByID(Chapter.SceneIDByIndex(2)).Title)
+            Assert.Equal("Closing", Closing.Title)
+            Assert.Equal("It ended.", Closing.ConvertedToPlainText.Trim)
+            Assert.Equal("Ann", Program.Project.CharByID(Closing.ViewPointID).Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IM9_AppendAnotherProject()
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.AnswerFile(MakeNovel(True))
+            Program.Main.AppendYWriter5ProjectToolStripMenuItem.PerformClick()
+            Dim cProject As clsProject = Program.Project
+            Assert.Equal({"Chapter 1", "Chapter 2", "Chapter 1", "Chapter 2"}, Titles(cProject))
+            Assert.Equal(4, Program.Main.ListChapters.Items.Count)
+            Assert.Equal(6, cProject.SceneCount)
+            Assert.Equal("Ann ran down the quay with the lantern.", SceneText(cProject, 4, 1))
+            ' Characters with the same ID and title count as the same character.
+            Assert.Equal(2, cProject.CharCount)
+            Assert.Equal("Ann", cProject.CharByID(cProject.SceneByID(cProject.Chapters.ChapterByIndex(4).SceneIDByIndex(1)).ViewPointID).Title)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IM10_FilesAsScenes()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Source As String = Path.Combine(NewFolder(), "Epilogue.txt")
+            File.WriteAllText(Source, "Years later they met again.")
+            SelectChapters(Program, 1)
+            Program.AnswerMessage("Select one or more txt/rtf files", "OK")
+            Program.AnswerFile(Source)
+            Program.Main.ScenesToolStripMenuItem.PerformClick()
+            Dim Chapter As clsChapter = Program.Project.Chapters.ChapterByIndex(2)
+            Assert.Equal(2, Chapter.SceneCount)
+            Assert.Equal("Epilogue", Program.Project.SceneByID(Chapter.SceneIDByIndex(2)).Title)
+            Assert.Equal("Years later they met again.", SceneText(Program.Project, 2, 2))
+        End Using
+    End Sub
+
+    ' A chapter exported for proofing (EX4), corrected outside, comes back into its scenes.
+    <Fact>
+    Public Sub IM11_ProofedChaptersBack()
+        Using Program As New ProgramWindow(MakeNovel())
+            SelectChapters(Program, 0)
+            Dim Proof As String = Path.Combine(NewFolder(), "Proof.rtf")
+            Program.AnswerMessage("unused", "No")
+            Program.AnswerFile(Proof)
+            Program.Main.ExportChapterToolStripMenuItem.PerformClick()
+            File.WriteAllText(Proof, File.ReadAllText(Proof).Replace("dusk", "dawn"))
+            Program.AnswerMessage("exported from the same project", "Yes")
+            Program.AnswerFile(Proof)
+            Program.Main.ImportChapterToolStripMenuItem.PerformClick()
+            Assert.Equal("Tom came to the harbour at dawn.", Program.Project.SceneByID(1).ConvertedToPlainText.Trim)
+            Assert.Equal("The storm broke over the town.", Program.Project.SceneByID(2).ConvertedToPlainText.Trim)
+            Assert.Contains("Imported content for 2 scene(s)", Program.Messages.Last)
+        End Using
+    End Sub
+
+    ' Records exported from one project (EX16-18) are added to another.
+    <Fact>
+    Public Sub IM12_14_RecordsFromXml()
+        Dim Folder As String
+        Using Source As New ProgramWindow(MakeNovel())
+            Source.Main.tsmExportChar.PerformClick()
+            Source.Main.tsmExportLocations.PerformClick()
+            Source.Main.tsmExportItems.PerformClick()
+            Folder = Source.Project.ExportFolder
+        End Using
+        Using Program As New ProgramWindow(MakeNovel())
+            Program.AnswerFile(Path.Combine(Folder, "ExportedCharacters.xml"))
+            Program.Main.ImportCharactersToolStripMenuItem.PerformClick()
+            Program.AnswerFile(Path.Combine(Folder, "ExportedLocations.xml"))
+            Program.Main.ImportLocationsToolStripMenuItem.PerformClick()
+            Program.AnswerFile(Path.Combine(Folder, "ExportedItems.xml"))
+            Program.Main.ImportItemsToolStripMenuItem.PerformClick()
+            Dim cProject As clsProject = Program.Project
+            Assert.Equal({"Tom", "Ann", "Tom", "Ann"}, cProject.Chars.Cast(Of clsCharacter).Select(Function(c) c.Title))
+            Assert.Equal(4, Program.Main.ListCharAll.Items.Count)
+            Assert.Equal({"Harbour", "Harbour"}, cProject.Locations.Cast(Of clsLocation).Select(Function(c) c.Title))
+            Assert.Equal({"Lantern", "Lantern"}, cProject.Items.Cast(Of clsItem).Select(Function(c) c.Title))
+        End Using
+    End Sub
+
+    ' A manuscript with no chapter heading is refused once the new empty project is made, and
+    ' that project is closed again.
+    <Fact>
+    Public Sub WorkWithoutChapterHeadingsIsRefused()
+        Using Program As New ProgramWindow(MakeNovel())
+            Dim Source As String = WriteWork("Just some text.|More text.")
+            Program.AnswerMessage("Importing a work in progress", "OK")
+            Program.Answer(Of yWriter6.frmImportWIP)(Sub(f)
+                                                         f.txtWipFile.Text = Source
+                                                         ProgramWindow.Press(f, "OK")
+                                                     End Sub)
+            Program.AnswerFile(Path.Combine(NewFolder(), "Work.yw5"))
+            Program.Main.mnuImportProject.PerformClick()
+            Assert.Contains(Program.Messages, Function(m) m.Contains("I can't see any chapter headings"))
+            Assert.True(Program.Project.IsEmpty)
+            Assert.Equal(0, Program.Main.ListChapters.Items.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportsOfTheWrongFileAreRefused()
+        Using Program As New ProgramWindow(MakeNovel())
+            ' An outline with a scene before any chapter is not applied.
+            Program.Answer(Of yWriter6.frmImportOutline)(Sub(f) f.BeginInvoke(Sub()
+                                                                                  f.txtMain.Text = "[scene] Early"
+                                                                                  ProgramWindow.Press(f, "Preview")
+                                                                                  Assert.False(f.cmdOkay.Enabled)
+                                                                                  ProgramWindow.Press(f, "Cancel")
+                                                                              End Sub))
+            Program.Main.ApplyOutlineToolStripMenuItem.PerformClick()
+            ' A project cannot be appended to itself.
+            Program.AnswerFile(Program.Project.FileWithPath)
+            Program.Main.AppendYWriter5ProjectToolStripMenuItem.PerformClick()
+            ' A file that holds no scene IDs is not a proofed chapter.
+            Dim Plain As String = Path.Combine(NewFolder(), "Plain.rtf")
+            File.WriteAllText(Plain, SceneRTF("Some other text."))
+            Program.AnswerMessage("exported from the same project", "Yes")
+            Program.AnswerFile(Plain)
+            Program.Main.ImportChapterToolStripMenuItem.PerformClick()
+            Assert.Equal({"Chapter 1", "Chapter 2"}, Titles(Program.Project))
+            Assert.Equal(3, Program.Project.SceneCount)
+            Assert.Equal("Tom came to the harbour at dusk.", Program.Project.SceneByID(1).ConvertedToPlainText.Trim)
+            For Each Message As String In {"1 error(s) in your outline", "You can't add a project to itself!", "no scene ids present"}
+                Assert.Contains(Program.Messages, Function(m) m.Contains(Message))
+            Next
+        End Using
+    End Sub
+End Class
