@@ -198,6 +198,10 @@ Public Class ChapterSceneJobTests
             Program.AnswerMessage("remove the selected chapter", "No")
             Choose(Program, Program.Main.mnuRemoveChapter)
             Assert.Equal(2, Program.Project.ChapterCount)
+            ' The Delete key on the chapter list asks the same.
+            Program.AnswerMessage("remove the selected chapter", "No")
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Program.Main.ListChapters, {New KeyEventArgs(Keys.Delete)})
+            Assert.Equal(2, Program.Messages.Where(Function(m) m.Contains("remove the selected chapter")).Count)
             Program.Project.AddNewChapter()
             SelectChapters(Program, "Chapter 1", "Chapter 2")
             Program.AnswerMessage("remove the selected chapter", "Yes")

@@ -59,7 +59,7 @@ UpdaterTickErr:
         Resume Next
     End Sub
 
-    Private Sub ListChapters_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub ListChapters_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles ListChapters.KeyUp
         Try
             If eventArgs.KeyCode = Keys.Delete Then
                 'We disabled the menu item to avoid an annoying split second flash so handle here
