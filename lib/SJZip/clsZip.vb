@@ -28,6 +28,7 @@ Public Class clsZip
     Public Function MakeZipFile() As Integer
         Dim Written As Boolean = Attempt(
             Sub()
+                File.Delete(ZipFilename)
                 Using Archive As ZipArchive = ZipFile.Open(ZipFilename, ZipArchiveMode.Create)
                     AddFiles(Archive, colFiles, "")
                 End Using
