@@ -91,7 +91,7 @@ Public Class ProjectJobTests
     End Sub
 
     <Fact>
-    Public Sub OpenRefusesALockedProjectAndAWrongPassword()
+    Public Sub OpenRefusesALockedProjectAWrongPasswordAndAnotherEncodingDeclined()
         Dim ProjectFile As String = MakeNovel()
         Dim Locked As String = MakeNovel()
         Dim Holder As New clsProject
@@ -102,6 +102,8 @@ Public Class ProjectJobTests
         cGuarded.UsePassword = True
         cGuarded.Password = "secret"
         cGuarded.CriticalSave()
+        Dim OtherEncoding As String = MakeNovel()
+        File.WriteAllText(OtherEncoding, File.ReadAllText(OtherEncoding).Replace("encoding=""utf-8""", "encoding=""windows-1252"""))
         Using Program As New ProgramWindow(ProjectFile)
             Program.AnswerMessage("load a different project", "OK")
             Program.AnswerFile(Locked)
@@ -124,6 +126,11 @@ Public Class ProjectJobTests
                                                        End Sub)
             Program.Main.mnuLoadProj.PerformClick()
             Assert.Equal(Guarded, Program.Project.FileWithPath)
+            Program.AnswerMessage("different project", "OK")
+            Program.AnswerFile(OtherEncoding)
+            Program.AnswerMessage("File was saved with encoding 'windows-1252'", "No")
+            Program.Main.mnuLoadProj.PerformClick()
+            Assert.True(Program.Project.IsEmpty)
         End Using
     End Sub
 
@@ -175,10 +182,18 @@ Public Class ProjectJobTests
     End Sub
 
     <Fact>
-    Public Sub CloseEmptiesTheWindowAndUnlocksTheProject()
+    Public Sub CloseWaitsForTheEditorsThenEmptiesTheWindowAndUnlocksTheProject()
         Dim ProjectFile As String = MakeNovel()
         Using Program As New ProgramWindow(ProjectFile)
             Program.Project.Title = "Closed"
+            Program.Main.ListScenes.Items(0).Focused = True
+            Program.Main.mnuEditScene.PerformClick()
+            ProgramWindow.Wait(300)
+            Program.Main.mnuCloseProject.PerformClick()
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Please close all editor windows first."))
+            Assert.False(Program.Project.IsEmpty)
+            Application.OpenForms.OfType(Of yWriter6.frmEditor).Single.Close()
+            ProgramWindow.Wait(300)
             Program.Main.mnuCloseProject.PerformClick()
             Assert.True(Program.Project.IsEmpty)
             Assert.Empty(Program.Main.ListChapters.Items)
@@ -273,7 +288,7 @@ Public Class ProjectJobTests
     End Sub
 
     <Fact>
-    Public Sub DailyBackupIsMadeOnOpeningWhenTheLastIsOlderThanToday()
+    Public Sub DailyBackupIsMadeOnOpeningWhenTheLastIsOlderThanTodayElseTheButtonWarns()
         Dim ProjectFile As String = MakeNovel()
         Dim Old As New clsProject
         Old.Load(ProjectFile, True)
@@ -283,11 +298,14 @@ Public Class ProjectJobTests
             Assert.True(File.Exists(FullBackup(Program.Project.TodaysBackupFolder)))
             Assert.True(Program.Main.DailyBackupToolStripMenuItem.Checked)
             Program.Main.DailyBackupToolStripMenuItem.PerformClick()
+            Assert.False(SJVars.clsShared.cSettings.sGet("AlwaysFullBackup", True))
         End Using
-        Dim Later As String = MakeNovel()
-        Using Program As New ProgramWindow(Later, "AlwaysFullBackup=False")
-            Assert.False(Directory.Exists(Program.Project.AutobackupsFolder) AndAlso File.Exists(FullBackup(Program.Project.TodaysBackupFolder)))
+        Dim NeverBackedUp As String = MakeNovel()
+        Using Program As New ProgramWindow(NeverBackedUp, "AlwaysFullBackup=False")
+            Assert.False(File.Exists(FullBackup(Program.Project.TodaysBackupFolder)))
             Assert.False(Program.Main.DailyBackupToolStripMenuItem.Checked)
+            Assert.True(Program.Main.tssBackupButton.Visible)
+            Assert.Equal(Drawing.Color.Red, Program.Main.tssBackupButton.ForeColor)
         End Using
     End Sub
 
@@ -404,8 +422,10 @@ Public Class ProjectJobTests
 
     ' The program run as its own process, as a user starts it, in the test's display: a settings
     ' folder of its own with the given INI lines, the arguments given. Exit and /EBOOK end the
-    ' process, so they are tested this way.
+    ' process, so they are tested this way; a program left running is ended at Dispose.
     Private NotInheritable Class ProgramProcess
+        Implements IDisposable
+
         Public ReadOnly DataPath As String = Path.Combine(NewFolder(), "yWriter6")
         Public ReadOnly Running As Process
 
@@ -444,25 +464,32 @@ Public Class ProjectJobTests
             Next
             Return Running.WaitForExit(30000)
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Not Running.HasExited Then Running.Kill()
+            Running.Dispose()
+        End Sub
     End Class
 
     <Fact>
     Public Sub FileOnTheCommandLineIsOpenedAndExitStoresTheLayout()
         Dim ProjectFile As String = MakeNovel()
-        Dim Program As New ProgramProcess("""" & ProjectFile & """", "")
-        Assert.True(Program.ExitFromTheMenu("Novel by A. Writer"))
-        Dim Settings As String = File.ReadAllText(Path.Combine(Program.DataPath, "yWriter6.ini"))
-        Assert.Contains("MainWidth=", Settings)
-        Assert.Contains("MainScnCol2=", Settings)
-        Assert.Contains("Recent0=" & ProjectFile, Settings)
+        Using Program As New ProgramProcess("""" & ProjectFile & """", "")
+            Assert.True(Program.ExitFromTheMenu("Novel by A. Writer"))
+            Dim Settings As String = File.ReadAllText(Path.Combine(Program.DataPath, "yWriter6.ini"))
+            Assert.Contains("MainWidth=", Settings)
+            Assert.Contains("MainScnCol2=", Settings)
+            Assert.Contains("Recent0=" & ProjectFile, Settings)
+        End Using
         Assert.False(File.Exists(ProjectFile & ".lock"))
     End Sub
 
     <Fact>
     Public Sub EbookSwitchExportsTheHtmlAndQuits()
         Dim ProjectFile As String = MakeNovel()
-        Dim Program As New ProgramProcess("/EBOOK """ & ProjectFile & """", "")
-        Assert.True(Program.Running.WaitForExit(60000))
+        Using Program As New ProgramProcess("/EBOOK """ & ProjectFile & """", "")
+            Assert.True(Program.Running.WaitForExit(60000))
+        End Using
         Dim Html As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(ProjectFile), "Export", "Novel.html"))
         Assert.Contains("<TITLE>Novel by A. Writer</TITLE>", Html)
         Assert.Contains("Ann ran down the quay with the lantern.", Html)
@@ -472,11 +499,13 @@ Public Class ProjectJobTests
     <Fact>
     Public Sub PreviousProjectIsOpenedAtStartUnlessSwitchedOff()
         Dim ProjectFile As String = MakeNovel()
-        Dim Program As New ProgramProcess("", "LastProjectFile=" & ProjectFile)
-        Assert.True(Program.ExitFromTheMenu("Novel by A. Writer"))
-        Program = New ProgramProcess("", "LoadPreviousProjectOnStartup=False" & vbCrLf & "LastProjectFile=" & ProjectFile)
-        Assert.True(Program.ExitFromTheMenu("Example Studio"))
-        Assert.DoesNotContain("LastProjectFile", File.ReadAllText(Path.Combine(Program.DataPath, "yWriter6.ini")))
+        Using Program As New ProgramProcess("", "LastProjectFile=" & ProjectFile)
+            Assert.True(Program.ExitFromTheMenu("Novel by A. Writer"))
+        End Using
+        Using Program As New ProgramProcess("", "LoadPreviousProjectOnStartup=False" & vbCrLf & "LastProjectFile=" & ProjectFile)
+            Assert.True(Program.ExitFromTheMenu("Example Studio"))
+            Assert.DoesNotContain("LastProjectFile", File.ReadAllText(Path.Combine(Program.DataPath, "yWriter6.ini")))
+        End Using
     End Sub
 
 End Class
