@@ -187,12 +187,13 @@ Public Class ProjectJobTests
         Using Program As New ProgramWindow(ProjectFile)
             Program.Project.Title = "Closed"
             Program.Main.ListScenes.Items(0).Focused = True
+            Dim Others As List(Of yWriter6.frmEditor) = Application.OpenForms.OfType(Of yWriter6.frmEditor).ToList
             Program.Main.mnuEditScene.PerformClick()
             ProgramWindow.Wait(300)
             Program.Main.mnuCloseProject.PerformClick()
             Assert.Contains(Program.Messages, Function(m) m.Contains("Please close all editor windows first."))
             Assert.False(Program.Project.IsEmpty)
-            Application.OpenForms.OfType(Of yWriter6.frmEditor).Single.Close()
+            Application.OpenForms.OfType(Of yWriter6.frmEditor).Except(Others).Single.Close()
             ProgramWindow.Wait(300)
             Program.Main.mnuCloseProject.PerformClick()
             Assert.True(Program.Project.IsEmpty)
@@ -234,14 +235,13 @@ Public Class ProjectJobTests
         Using Program As New ProgramWindow(ProjectFile)
             ProgramWindow.ShellOpened()
             Program.Main.OpenProjectFolderToolStripMenuItem.PerformClick()
+            Assert.Equal({Path.GetDirectoryName(ProjectFile)}, ProgramWindow.ShellOpened().Select(Function(o) o.TrimEnd("/"c)))
             Program.Main.OpenSettingsFolderToolStripMenuItem.PerformClick()
+            Assert.Equal({Program.DataPath}, ProgramWindow.ShellOpened().Select(Function(o) o.TrimEnd("/"c)))
             Program.Main.mnuViewLog.PerformClick()
-            Dim Opened() As String = ProgramWindow.ShellOpened()
-            Assert.Equal(3, Opened.Length)
-            Assert.Equal(Path.GetDirectoryName(ProjectFile), Opened(0).TrimEnd("/"c))
-            Assert.Equal(Program.DataPath, Opened(1).TrimEnd("/"c))
-            Assert.Equal(Path.Combine(Program.DataPath, "Log.txt"), Opened(2))
-            Assert.Contains("startup", File.ReadAllText(Opened(2)))
+            Dim Log As String = Path.Combine(Program.DataPath, "Log.txt")
+            Assert.Equal({Log}, ProgramWindow.ShellOpened())
+            Assert.Contains("startup", File.ReadAllText(Log))
         End Using
     End Sub
 
@@ -453,7 +453,7 @@ Public Class ProjectJobTests
         Public Function ExitFromTheMenu(ByVal Title As String) As Boolean
             Dim Window As String = ""
             For i As Integer = 1 To 100
-                Window = XDoTool("search --name """ & Title & """").Split(CChar(vbLf)).First
+                Window = XDoTool("search --onlyvisible --name """ & Title & """").Split(CChar(vbLf)).First
                 If Window <> "" Then Exit For
                 Threading.Thread.Sleep(200)
             Next
