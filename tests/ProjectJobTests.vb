@@ -208,14 +208,25 @@ Public Class ProjectJobTests
         Dim ProjectFile As String = MakeNovel()
         Using Program As New ProgramWindow(ProjectFile)
             Dim PanelShown As Boolean = True
-            Program.Answer(Of yWriter6.frmProjectSettings)(Sub(f)
-                                                              PanelShown = f.pnlPassword.Visible
-                                                              f.txtTitle.Text = "Retitled"
-                                                              f.txtAuthor.Text = "C. Writer"
-                                                              ProgramWindow.Press(f, "Save")
-                                                          End Sub)
+            Dim Deadline As Date = Date.Today.AddYears(2)
+            ' The deadline's date picker opens from the settings dialog, so the dialog is filled in
+            ' from its own message loop.
+            Program.Answer(Of yWriter6.frmProjectSettings)(
+                Sub(f) f.BeginInvoke(
+                    Sub()
+                        PanelShown = f.pnlPassword.Visible
+                        f.txtTitle.Text = "Retitled"
+                        f.txtAuthor.Text = "C. Writer"
+                        Program.Answer(Of SJVars.frmDateTime)(Sub(d)
+                                                                  ProgramWindow.AllControls(d).OfType(Of DateTimePicker).Single.Value = Deadline
+                                                                  ProgramWindow.Press(d, "OK")
+                                                              End Sub)
+                        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.lblDeadlineEnd4, {EventArgs.Empty})
+                        ProgramWindow.Press(f, "Save")
+                    End Sub))
             Program.Main.mnuSettings.PerformClick()
             Assert.False(PanelShown)
+            Assert.Equal(Deadline, Program.Project.DeadlineDate(5))
             Assert.Equal("Retitled", Program.Project.Title)
             Assert.StartsWith("Retitled by C. Writer", Program.Main.Text)
             Program.Main.mnuSaveProj.PerformClick()
