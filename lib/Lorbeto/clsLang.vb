@@ -108,7 +108,7 @@ Public Class clsLang
         ElseIf Replacements IsNot Nothing Then
             s = s.Replace("@1@", CStr(Replacements))
         End If
-        Return MsgBox(s, Style, If(Title = "", Nothing, GetTranslation(Title)))
+        Return MsgBox(s, Style, If(Title = "", App.Title, GetTranslation(Title)))
     End Function
 
     ''' <summary>

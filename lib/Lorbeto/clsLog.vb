@@ -46,12 +46,12 @@ Public Class clsLog
     ''' </summary>
     Public Sub ShowMinorError(ByVal Text As String, Optional ByVal Method As MethodBase = Nothing, Optional ByVal Show As Boolean = True)
         If Method Is Nothing Then AddAction(Text) Else AddAction(Text, Method)
-        If Show Then MsgBox(Text, MsgBoxStyle.Exclamation)
+        If Show Then MsgBox(Text, MsgBoxStyle.Exclamation, App.Title)
     End Sub
 
     Public Sub ShowMinorError(ByVal ex As Exception, Optional ByVal Method As MethodBase = Nothing, Optional ByVal Show As Boolean = True)
         AddAction(ex, Method)
-        If Show Then MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+        If Show Then MsgBox(ex.Message, MsgBoxStyle.Exclamation, App.Title)
     End Sub
 
     ''' <summary>

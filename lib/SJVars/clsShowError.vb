@@ -18,6 +18,6 @@ Public Class clsShowError
         clsShared.cLog.WriteActionsToLog()
         Dim Where As String = If(Method Is Nothing, "", If(Method.DeclaringType Is Nothing, "", Method.DeclaringType.Name & ".") & Method.Name)
         MsgBox(clsShared.cLang.GetTranslation(Text) & If(Extra = "", "", vbCrLf & Extra) & vbCrLf & vbCrLf &
-               "(" & Where & "; " & clsShared.cLog.CurrentLogFilename & ")", MsgBoxStyle.Critical)
+               "(" & Where & "; " & clsShared.cLog.CurrentLogFilename & ")", MsgBoxStyle.Critical, Lorbeto.App.Title)
     End Sub
 End Class
