@@ -306,7 +306,7 @@ Public Class ToolsHelpJobTests
 
     <Fact>
     Public Sub UpdateCheckWithoutAServerSaysSo()
-        Using Program As New ProgramWindow(Nothing, "UpdateSite=http://127.0.0.1:" & UpdateServer.FreePort & "/")
+        Using Program As New ProgramWindow(Nothing, "UpdateSite=http://127.0.0.1:" & CommsTests.FreePort & "/")
             Dim Said As String = ""
             Program.Answer(Of Lorbeto.frmUpdater)(Sub(f)
                                                       Said = ProgramWindow.AllControls(f).OfType(Of Label).First.Text
@@ -363,7 +363,7 @@ Friend NotInheritable Class UpdateServer
             Folder = Path.GetDirectoryName(Folder)
         Loop
         Folder = Path.Combine(Folder, "stubs", "update-server")
-        Dim Port As Integer = FreePort()
+        Dim Port As Integer = CommsTests.FreePort()
         Base = "http://127.0.0.1:" & Port & "/"
         Server = Process.Start(New ProcessStartInfo("bash", "serve.sh " & Port) With {.WorkingDirectory = Folder, .UseShellExecute = False, .RedirectStandardError = True})
         For i As Integer = 1 To 100
@@ -376,13 +376,6 @@ Friend NotInheritable Class UpdateServer
             End Try
         Next
     End Sub
-
-    Public Shared Function FreePort() As Integer
-        Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        Listener.Start()
-        FreePort = CType(Listener.LocalEndpoint, Net.IPEndPoint).Port
-        Listener.Stop()
-    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Server.Kill()
