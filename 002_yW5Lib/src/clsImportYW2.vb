@@ -19,7 +19,7 @@ Public Class clsImportYW2
             If Filename = "" Then Filename = SJVars.clsShared.cFileSel.GetFile(SJVars.clsShared.cSpecialFolders.MyDocsFolder, "Project.yw2", "Select the YW2 project you want to import", "*.yw2")
             If Filename = "" OrElse Not SJVars.clsShared.cFile.ReadTextAuto(Filename, strText) Then Return False
             If InStr(strText, yW2Lib.SCENE_MARKER) = 0 Then
-                SJVars.clsShared.cLog.AddAction(Filename & " holds no yWriter2 scenes", "", "")
+                SJVars.clsShared.cLog.AddAction(Filename & " holds no version-2 scenes", "", "")
                 Return False
             End If
             Dim cChapter As New clsChapter
