@@ -32,31 +32,20 @@ Public Class clsHtml
     End Function
 
     ''' <summary>
-    ''' "&lt;SCENE&gt;" (or "&lt;SCENE id=1&gt;") gives "&lt;/SCENE&gt;".
+    ''' The tag helpers are BelroZa's (XMLClasses.clsXml).
     ''' </summary>
+    Private ReadOnly cXml As New BelroZa.XMLClasses.clsXml
+
     Public Function ConvertToCloseTag(ByVal Tag As String) As String
-        Dim Name As String = Tag.Trim("<"c, ">"c, "/"c).Split(" "c)(0)
-        Return "</" & Name & ">"
+        Return cXml.ConvertToCloseTag(Tag)
     End Function
 
-    ''' <summary>
-    ''' The text between the first StartTag and the EndTag after it; "" when either is missing.
-    ''' </summary>
     Public Function ExtractBetweenTags(ByVal Text As String, ByVal StartTag As String, ByVal EndTag As String) As String
-        Dim s As String = ExtractWithTags(Text, StartTag, EndTag)
-        If s = "" Then Return ""
-        Return s.Substring(StartTag.Length, s.Length - StartTag.Length - EndTag.Length)
+        Return cXml.ExtractBetweenTags(Text, StartTag, EndTag)
     End Function
 
-    ''' <summary>
-    ''' As ExtractBetweenTags, with the two tags around it.
-    ''' </summary>
     Public Function ExtractWithTags(ByVal Text As String, ByVal StartTag As String, ByVal EndTag As String) As String
-        Dim i As Integer = Text.IndexOf(StartTag, StringComparison.Ordinal)
-        If i < 0 Then Return ""
-        Dim j As Integer = Text.IndexOf(EndTag, i + StartTag.Length, StringComparison.Ordinal)
-        If j < 0 Then Return ""
-        Return Text.Substring(i, j + EndTag.Length - i)
+        Return cXml.ExtractWithTags(Text, StartTag, EndTag)
     End Function
 
     ''' <summary>
