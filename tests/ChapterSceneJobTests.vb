@@ -55,7 +55,7 @@ Public Class ChapterSceneJobTests
     ''' Chooses a menu item as a user does: opens its menu (a context menu over its list) and the
     ''' sub-menus down to it, so that their Opening handlers enable what applies, then clicks it.
     ''' </summary>
-    Private Shared Sub Choose(ByVal Program As ProgramWindow, ByVal Item As ToolStripItem)
+    Friend Shared Sub Choose(ByVal Program As ProgramWindow, ByVal Item As ToolStripItem)
         Dim Parents As New List(Of ToolStripMenuItem)
         Dim Parent As ToolStripItem = Item.OwnerItem
         Do While Parent IsNot Nothing

@@ -254,12 +254,14 @@ Public Class EditorJobTests
     Public Sub GlobalReplaceChangesEveryUnlockedSceneAndRefusesWhileOneIsOpen()
         Dim ProjectFile As String = MakeNovel()
         Using Program As New ProgramWindow(ProjectFile)
+            ' Once the project is saved, no scene file waits to be written but what the replace changes.
+            ChapterSceneJobTests.Choose(Program, Program.Main.mnuSaveProj)
             Program.Answer(Of yWriter6.frmGlobalReplace)(Sub(f)
                                                              f.txtLookfor.Text = "the"
                                                              f.txtReplaceWith.Text = "a"
                                                              f.BeginInvoke(Sub() f.cmdOK.PerformClick())
                                                          End Sub)
-            Program.Main.mnuGlobalReplace.PerformClick()
+            ChapterSceneJobTests.Choose(Program, Program.Main.mnuGlobalReplace)
             ProgramWindow.Wait(100)
             Dim Storm As clsScene = SceneNamed(Program, "Storm")
             Assert.Equal("The storm broke over a town.", Plain(Storm))

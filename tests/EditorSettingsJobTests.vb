@@ -94,6 +94,12 @@ Public Class EditorSettingsJobTests
             Assert.Equal(Black, ColourOf(Editor, "harbuor"))
             Press(Editor, Keys.F7)
             Assert.Equal(Misspelt, ColourOf(Editor, "harbuor"))
+            ' Checks again and again leave the text as it was.
+            Press(Editor, Keys.F7)
+            Press(Editor, Keys.F7)
+            Editor.mnuSave.PerformClick()
+            Dim Saved As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(Program.Project.FileWithPath), "RTF5", Program.Project.SceneByID(Editor.ID).RTFFilename))
+            Assert.Equal("Tom came to the harbuor at dusk.", New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings).RtfToTxt(Saved))
         End Using
     End Sub
 

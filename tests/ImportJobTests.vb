@@ -15,6 +15,20 @@ Public Class ImportJobTests
         Return cProject.SceneByID(cProject.Chapters.ChapterByIndex(Chapter).SceneIDByIndex(Scene)).ConvertedToPlainText.Trim
     End Function
 
+    ''' <summary>
+    ''' Asserts that a scene made from plain text keeps its lines and accents in the main window,
+    ''' in the editor and in the file the editor saves.
+    ''' </summary>
+    Private Shared Sub AssertPlainTextKept(ByVal Program As ProgramWindow, ByVal Title As String)
+        Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, Title)
+        Assert.Equal("Des années plus tard" & vbLf & "Ils se revirent.", Program.Main.txtBody.Text.TrimEnd)
+        Assert.Equal("Des années plus tard" & vbLf & "Ils se revirent.", Editor.txtMain.Text.TrimEnd)
+        Editor.mnuSave.PerformClick()
+        Dim Saved As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(Program.Project.FileWithPath), "RTF5", Program.Project.SceneByID(Editor.ID).RTFFilename))
+        Assert.Equal("Des années plus tard" & vbCrLf & "Ils se revirent.", New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings).RtfToTxt(Saved).TrimEnd)
+        Editor.Dispose()
+    End Sub
+
     ' A manuscript: a title line, text before the first heading, two chapters and a scene break.
     Private Shared Function WriteWork(ByVal Text As String) As String
         Dim Source As String = Path.Combine(NewFolder(), "Work.txt")
@@ -151,17 +165,17 @@ Public Class ImportJobTests
     <Fact>
     Public Sub IM8_ConvertVersion2Scene()
         Using Program As New ProgramWindow(MakeNovel())
-            Program.Project.SceneByID(3).SetMarkup("Old book|<@@@>|Desc=Opening|Content=It began.|<@@@>|Desc=Closing|Actor=Ann|Content=It ended.".Replace("|", vbCrLf))
+            Program.Project.SceneByID(3).SetMarkup("Old book|<@@@>|Desc=Opening|Content=It began.|<@@@>|Desc=Closing|Actor=Ann|Content=Des années plus tard|Ils se revirent.".Replace("|", vbCrLf))
             SelectChapters(Program, 1)
             Program.Main.ListScenes.Items(0).Selected = True
-            Program.Main.mnuConvYW2Scn.PerformClick()
+            ChapterSceneJobTests.Choose(Program, Program.Main.mnuConvYW2Scn)
             Dim Chapter As clsChapter = Program.Project.Chapters.ChapterByIndex(2)
             Assert.Equal(3, Chapter.SceneCount)
             Dim Closing As clsScene = Program.Project.SceneByID(Chapter.SceneIDByIndex(3))
             Assert.Equal("Opening", Program.Project.SceneByID(Chapter.SceneIDByIndex(2)).Title)
             Assert.Equal("Closing", Closing.Title)
-            Assert.Equal("It ended.", Closing.ConvertedToPlainText.Trim)
             Assert.Equal("Ann", Program.Project.CharByID(Closing.ViewPointID).Title)
+            AssertPlainTextKept(Program, "Closing")
         End Using
     End Sub
 
@@ -185,7 +199,7 @@ Public Class ImportJobTests
     Public Sub IM10_FilesAsScenes()
         Using Program As New ProgramWindow(MakeNovel())
             Dim Source As String = Path.Combine(NewFolder(), "Epilogue.txt")
-            File.WriteAllText(Source, "Years later they met again.")
+            File.WriteAllText(Source, "Des années plus tard" & vbCrLf & "Ils se revirent.")
             SelectChapters(Program, 1)
             Program.AnswerMessage("Select one or more txt/rtf files", "OK")
             Program.AnswerFile(Source)
@@ -193,7 +207,7 @@ Public Class ImportJobTests
             Dim Chapter As clsChapter = Program.Project.Chapters.ChapterByIndex(2)
             Assert.Equal(2, Chapter.SceneCount)
             Assert.Equal("Epilogue", Program.Project.SceneByID(Chapter.SceneIDByIndex(2)).Title)
-            Assert.Equal("Years later they met again.", SceneText(Program.Project, 2, 2))
+            AssertPlainTextKept(Program, "Epilogue")
         End Using
     End Sub
 

@@ -46,18 +46,25 @@ Public Class ProjectJobTests
         Dim Folder As String = NewFolder()
         Using Program As New ProgramWindow(ProjectFile)
             Program.AnswerMessage("create a new project", "OK")
-            Program.Answer(Of yWriter6.frmProjectWizard)(Sub(f)
-                                                            f.txtProjTitle.Text = "Saga"
-                                                            f.txtAuthor.Text = "B. Author"
-                                                            f.txtProjectpath.Text = Folder
-                                                            f.optyw6.Checked = True
-                                                            ProgramWindow.Press(f, "OK")
-                                                        End Sub)
+            Dim Wizard As yWriter6.frmProjectWizard = Nothing
+            Program.Answer(Of yWriter6.frmProjectWizard)(Sub(f) f.BeginInvoke(Sub()
+                                                                                 Wizard = f
+                                                                                 ' Refused without a title.
+                                                                                 ProgramWindow.Press(f, "OK")
+                                                                                 f.txtProjTitle.Text = "Saga"
+                                                                                 f.txtAuthor.Text = "B. Author"
+                                                                                 f.txtProjectpath.Text = Folder
+                                                                                 f.optyw6.Checked = True
+                                                                                 ProgramWindow.Press(f, "OK")
+                                                                             End Sub))
             Program.Main.mnuProjectGen.PerformClick()
             Assert.Equal(Path.Combine(Folder, "Saga.yw6"), Program.Project.FileWithPath)
             Assert.Contains("<Title><![CDATA[Saga]]></Title>", File.ReadAllText(Path.Combine(Folder, "Saga.yw6")))
             Assert.False(File.Exists(ProjectFile & ".lock"))
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Please enter a title"))
             Assert.Contains(Program.Messages, Function(m) m.Contains("Hint: start by adding"))
+            ' Left to the finalizer, the wizard (owner of the refusal's message box) ends the program under Mono.
+            Assert.True(Wizard.IsDisposed)
             Program.AnswerMessage("create a new project", "OK")
             Program.Answer(Of yWriter6.frmProjectWizard)(Sub(f)
                                                             f.txtProjTitle.Text = "Other"

@@ -353,6 +353,7 @@ Public Class clsScene
             mvarMarkupNeverUseOutside = strMarkup
             mvarRTFNeverUseOutside = cRTF.MarkupToRTF(mvarMarkupNeverUseOutside)
             LastChangedRTF = Now
+            RTFNeedsSaving = True
         Catch ex As Exception
 
         End Try

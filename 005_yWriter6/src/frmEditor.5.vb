@@ -356,7 +356,7 @@ ErrHandler:
 
             ' The colouring is done on TBHidden and copied to txtMain in one step, so txtMain is
             ' rewritten once. ResetFontColour first clears earlier marks.
-            TBHidden.Rtf = txtMain.Rtf
+            TBHidden.Rtf = cRTF.GetRTF(txtMain)
             ResetFontColour(TBHidden)
             cSpell.SpellCheckRichText(TBHidden, FGColour, Spellingcolour)
             txtMain.SuspendLayout()

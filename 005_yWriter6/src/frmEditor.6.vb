@@ -165,7 +165,10 @@ Partial Friend Class frmEditor
 
             Try
                 ' The Rtf setter throws on text that is not valid RTF. The raw string is then
-                ' shown as plain text, so a scene stored without RTF markup still loads.
+                ' shown as plain text, so a scene stored without RTF markup still loads. Mono
+                ' reads any text as RTF, so text that does not start as RTF is shown as plain
+                ' text at once.
+                If Not FromScene.TextRTF.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
                 Me.txtMain.Rtf = FromScene.TextRTF
 
             Catch ex As Exception

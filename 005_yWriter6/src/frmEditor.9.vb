@@ -99,7 +99,7 @@ Partial Friend Class frmEditor
                 cSettings.sSet("EditorIndent", CurrentIndent)
                 ' The indent is applied to a copy of the RTF in TBHidden, and CopyTextBoxToMain
                 ' then writes the result back to txtMain.
-                TBHidden.Rtf = txtMain.Rtf
+                TBHidden.Rtf = cRTF.GetRTF(txtMain)
                 SetIndent(TBHidden)
                 CopyTextBoxToMain(TBHidden)
                 RaiseEvent SettingsChanged(LocalScID)

@@ -439,6 +439,7 @@ HandleErr:
                 ' opens.
                 If cProject.SceneByID(ScID).ContainsYW2Code Then
                     mnuConvYW2Scn.Visible = True
+                    mnuConvYW2Scn.Enabled = True
                 Else
                     mnuConvYW2Scn.Visible = False
                 End If

@@ -393,6 +393,8 @@ L0:
 				Else
 					cLog.LogEvent("Project wizard cancelled", False)
 				End If
+				' Mono finalizes an undisposed dialog off the UI thread, where its Dispose fails.
+				wizProject.Dispose()
 			End If
 
             cLog.WriteActionsToLog()

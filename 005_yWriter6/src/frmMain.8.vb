@@ -453,6 +453,8 @@ FillSLErr:
                 txtBody.Text = "" 'Run before RTF so we can DELETE other styles (the RTF load only applies if tags are present) and user options chosen
                 Try
                     'Supressing these dropped a crash report for RTFLoad
+                    ' Mono reads any text as RTF: text that does not start as RTF is shown as plain text.
+                    If Not ScC.TextRTF.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
                     RTBHidden.Rtf = ScC.TextRTF
                 Catch
                     Dim EditorFontName As String = clsShared.cSettings.sGet("EditorFontName", "Segoe UI")
