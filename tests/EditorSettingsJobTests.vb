@@ -125,6 +125,8 @@ Public Class EditorSettingsJobTests
     <Fact>
     Public Sub WithoutADictionaryTheSpellingMenuOffersTheDownloadThatOpensInTheBrowser()
         Using Program As New ProgramWindow(MakeNovel())
+            ' What the start does in the background, at once: the words an earlier test loaded go.
+            yWriter6.cSpell.InitDict()
             Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
             Editor.mnuSpellMenu.ShowDropDown()
             Assert.False(Editor.mnuCheckNow.Available)
@@ -300,11 +302,15 @@ Public Class EditorSettingsJobTests
                                                           End Sub)
             Program.Main.mnuSetupAutobackup.PerformClick()
             Assert.Equal("http://dict.test/@@@", Setting("DictionaryURL"))
+            InstallDictionary(Program)
             Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Arrival")
-            Editor.txtMain.Text = "Tom came home."
+            Editor.txtMain.Text = "Tom came home-late."
+            ' The dash is no punctuation now: the spell checker sees one word.
+            Press(Editor, Keys.F7)
+            Assert.Equal(Misspelt, ColourOf(Editor, "home-late"))
             Editor.mnuSave.PerformClick()
             Dim Folder As String = Path.GetDirectoryName(Program.Project.FileWithPath)
-            Assert.Equal("Tom came home.", File.ReadAllText(Path.Combine(Folder, "Data", "Plain_00001.txt")).Trim)
+            Assert.Equal("Tom came home-late.", File.ReadAllText(Path.Combine(Folder, "Data", "Plain_00001.txt")).Trim)
             Using Zip As ZipArchive = ZipFile.OpenRead(Path.Combine(Program.Project.TodaysBackupFolder, "SequentialSceneBackups.zip"))
                 Assert.Matches("^Sc1 \d\d\.\d\d\.\d\d Arrival RTF_00001\.rtf$", Zip.Entries.Single.Name)
             End Using

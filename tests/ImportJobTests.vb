@@ -38,7 +38,7 @@ Public Class ImportJobTests
 
     Private Shared Sub ImportWork(ByVal V6 As Boolean)
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Source As String = WriteWork("The Work|Opening words.|Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.|")
+            Dim Source As String = WriteWork("The Work|Opening words.|Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.")
             Dim NewProject As String = Path.Combine(NewFolder(), If(V6, "Work.yw6", "Work.yw5"))
             Program.AnswerMessage("Importing a work in progress", "OK")
             Program.Answer(Of yWriter6.frmImportWIP)(Sub(f)
@@ -79,11 +79,12 @@ Public Class ImportJobTests
             Program.AnswerMessage("Importing an outline", "OK")
             Program.AnswerFile(Outline)
             Program.AnswerFile(NewProject)
-            Program.Main.mnuImportSceneFile.PerformClick()
+            ChapterSceneJobTests.Choose(Program, Program.Main.mnuImportSceneFile)
             Dim cProject As clsProject = Program.Project
             Assert.Equal("Imported Project", cProject.Title)
             ' Three scenes a chapter, each titled with its first sentence.
             Assert.Equal({"Chapter 1", "Chapter 2"}, Titles(cProject))
+            Assert.Equal(2, Program.Main.ListChapters.Items.Count)
             Dim First As clsScene = cProject.SceneByID(cProject.Chapters.ChapterByIndex(1).SceneIDByIndex(1))
             Assert.Equal("Tom arrives.", First.Title)
             Assert.Equal("Tom arrives. He is tired.", First.DescText)
@@ -117,7 +118,7 @@ Public Class ImportJobTests
     Private Shared Sub ImportFile(ByVal Program As ProgramWindow, ByVal Item As ToolStripItem, ByVal Question As String, ByVal FileName As String)
         Program.AnswerMessage(Question, "OK")
         Program.AnswerFile(FileName)
-        Item.PerformClick()
+        ChapterSceneJobTests.Choose(Program, Item)
     End Sub
 
     <Fact>
@@ -135,6 +136,7 @@ Public Class ImportJobTests
     Private Shared Sub AssertOldProjectOpen(ByVal Program As ProgramWindow, ByVal Title As String, ByVal OldFile As String)
         Assert.Equal(Title, Program.Project.Title)
         Assert.Equal({"Start"}, Titles(Program.Project))
+        Assert.Equal(1, Program.Main.ListChapters.Items.Count)
         Assert.Equal("The first scene.", SceneText(Program.Project, 1, 2))
         Assert.Equal(Path.ChangeExtension(OldFile, ".yw5"), Program.Project.FileWithPath)
         Assert.True(File.Exists(Program.Project.FileWithPath))

@@ -57,6 +57,26 @@ Public Class NetworkJobTests
         End Using
     End Sub
 
+    ' The program run as a user starts it: an error that a handler leaves unhandled is shown, and
+    ' the program goes on. (Start Server on a port in use fails the same way.)
+    <Fact>
+    Public Sub MailServerWithAPortThatIsNoNumberShowsTheErrorAndGoesOn()
+        Dim ProjectFile As String = MakeNovel()
+        Using Program As New ProjectJobTests.ProgramProcess("""" & ProjectFile & """", "")
+            ' Tools, Backups, Configure SMTP Server.
+            ProjectJobTests.ProgramProcess.Keys("Novel by A. Writer", "alt+t", "Up", "Up", "Up", "Up", "Up", "Up", "Right", "Up", "Up", "Up", "Return")
+            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("25"))
+            ProjectJobTests.ProgramProcess.Keys("Edit Server", "ctrl+a", "a", "b", "c")
+            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Ok"))
+            ' The error's window, whose Ignore goes on.
+            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("&Ignore"))
+            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Cancel"))
+            Threading.Thread.Sleep(1000)
+            Assert.NotEqual("", ProjectJobTests.ProgramProcess.FindWindow("Novel by A. Writer"))
+            Assert.False(Program.Running.HasExited)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BackupAddressMustHoldAnAt()
         Using Program As New ProgramWindow(MakeNovel())
@@ -91,6 +111,9 @@ Public Class NetworkJobTests
             Assert.Contains("To: writer@example.org", sReceived)
             Assert.Contains(Path.GetFileName(sZip), sReceived)
             Assert.Contains(Convert.ToBase64String(File.ReadAllBytes(sZip)), sReceived.Replace(vbCr, "").Replace(vbLf, ""))
+            ' A second backup in the same run rewrites the zip that the first one sent.
+            Click(m.mnuTools, m.mnuBackupMenu, m.BackupToEmailToolStripMenuItem)
+            Assert.Equal(2, Directory.GetFiles(Path.Combine(sMail, "new")).Length)
         End Using
     End Sub
 

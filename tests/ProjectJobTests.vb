@@ -441,7 +441,7 @@ Public Class ProjectJobTests
     ' The program run as its own process, as a user starts it, in the test's display: a settings
     ' folder of its own with the given INI lines, the arguments given. Exit and /EBOOK end the
     ' process, so they are tested this way; a program left running is ended at Dispose.
-    Private NotInheritable Class ProgramProcess
+    Friend NotInheritable Class ProgramProcess
         Implements IDisposable
 
         Public ReadOnly DataPath As String = Path.Combine(NewFolder(), "yWriter6")
@@ -466,20 +466,38 @@ Public Class ProjectJobTests
             End Using
         End Function
 
-        ' Waits for the main window with this title to show and chooses Project, Exit from its menu
-        ' with the keyboard; True when the program has ended.
-        Public Function ExitFromTheMenu(ByVal Title As String) As Boolean
+        ' Waits up to 20 s for a shown window (each control is one) whose name matches Name; "" if none.
+        Public Shared Function FindWindow(ByVal Name As String) As String
             Dim Window As String = ""
             For i As Integer = 1 To 100
-                Window = XDoTool("search --onlyvisible --name """ & Title & """").Split(CChar(vbLf)).First
+                Window = XDoTool("search --onlyvisible --name """ & Name & """").Split(CChar(vbLf)).First
                 If Window <> "" Then Exit For
                 Threading.Thread.Sleep(200)
             Next
+            Return Window
+        End Function
+
+        ' Presses the keys one after another in the window with this title, as a user does.
+        Public Shared Sub Keys(ByVal Title As String, ByVal ParamArray Pressed() As String)
+            Dim Window As String = FindWindow(Title)
             XDoTool("mousemove 0 0")
-            For Each Key As String In {"alt+p", "Up", "Return"}
+            For Each Key As String In Pressed
                 Threading.Thread.Sleep(500)
                 XDoTool("key --window " & Window & " " & Key)
             Next
+        End Sub
+
+        ' Clicks the shown control whose text is Text; False when none shows.
+        Public Shared Function ClickOn(ByVal Text As String) As Boolean
+            Dim Window As String = FindWindow("^" & Text & "$")
+            If Window <> "" Then XDoTool("mousemove --window " & Window & " 3 3 click 1")
+            Return Window <> ""
+        End Function
+
+        ' Waits for the main window with this title to show and chooses Project, Exit from its menu
+        ' with the keyboard; True when the program has ended.
+        Public Function ExitFromTheMenu(ByVal Title As String) As Boolean
+            Keys(Title, "alt+p", "Up", "Return")
             Return Running.WaitForExit(30000)
         End Function
 

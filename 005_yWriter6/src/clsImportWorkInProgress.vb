@@ -125,7 +125,8 @@ Public Class clsImportWorkInProgress
                             ' start at iChapLoc - 1. The first chapter starts at 0.
                             rtfA.Select(iChapLoc, iChapEnd - iChapLoc - 1)
                         Else
-                            rtfA.Select(iChapLoc - 1, iChapEnd - iChapLoc - 1)
+                            ' The last chapter, with no heading after it, runs to the end of the text.
+                            rtfA.Select(iChapLoc - 1, iChapEnd - iChapLoc - If(iChapEnd = rtfA.Text.Length, -1, 1))
                         End If
 
                         ' Scenes are cut out of this copy, so rtfA and the positions taken from it

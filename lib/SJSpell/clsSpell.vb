@@ -12,8 +12,16 @@ Imports SJVars.clsShared
 ''' </summary>
 Public Class clsSpell
     Private Const CUSTOM_DICT As String = "Custom.dic"
-    ' A word: letters with apostrophes inside it, as in "don't".
-    Private Shared ReadOnly WordPattern As New Regex("\p{L}+(?:['’]\p{L}+)*")
+
+    ''' <summary>
+    ''' A word: letters, joined inside it by what is neither a space nor one of the punctuation
+    ''' characters of the editor settings (PunctuationChars), as the apostrophe in "don't". The
+    ''' punctuation characters are not seen by the spell checker.
+    ''' </summary>
+    Private Shared Function WordPattern() As Regex
+        Dim Punctuation As String = cSettings.sGet("PunctuationChars", "!,.:;{}[]\|~`@#$%^&*()_+-=<>?/¿¡‘’")
+        Return New Regex("\p{L}+(?:[^\s\p{L}" & String.Concat(Punctuation.Select(Function(c) "\u" & AscW(c).ToString("X4"))) & "]+\p{L}+)*")
+    End Function
 
     Private mvarFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Dict")
     Private Words As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
@@ -40,11 +48,12 @@ Public Class clsSpell
     Public Function InitDict() As Boolean
         Dim Loaded As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Try
+            Dim Pattern As Regex = WordPattern()
             If Directory.Exists(mvarFolder) Then
                 For Each f As String In Directory.GetFiles(mvarFolder, "*", SearchOption.AllDirectories)
                     Select Case Path.GetExtension(f).ToLowerInvariant()
                         Case "", ".txt", ".dic"
-                            For Each m As Match In WordPattern.Matches(File.ReadAllText(f))
+                            For Each m As Match In Pattern.Matches(File.ReadAllText(f))
                                 Loaded.Add(m.Value.Replace("’", "'"))
                             Next
                     End Select
@@ -65,7 +74,7 @@ Public Class clsSpell
         If Not DictAvailable Then Exit Sub
         Box.Select(0, Box.TextLength)
         Box.SelectionColor = KnownColour
-        For Each m As Match In WordPattern.Matches(Box.Text)
+        For Each m As Match In WordPattern().Matches(Box.Text)
             If Not Words.Contains(m.Value.Replace("’", "'")) Then
                 Box.Select(m.Index, m.Length)
                 Box.SelectionColor = SpellingColour

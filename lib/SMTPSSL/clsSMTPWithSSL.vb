@@ -29,7 +29,8 @@ Public Class clsSMTPWithSSL
 
     Public Function SendEmail(Message As clsMessage) As Boolean
         Try
-            Using mail As New MailMessage(New clsSender(Message.Sender).MailAddress, New clsRecipient(Message.To_Email).MailAddress)
+            ' The attachments are disposed on their own: Mono's MailMessage leaves their files open.
+            Using mail As New MailMessage(New clsSender(Message.Sender).MailAddress, New clsRecipient(Message.To_Email).MailAddress), Files As AttachmentCollection = mail.Attachments
                 mail.Subject = Message.Subject
                 mail.Body = Message.MessageBody
                 For Each sFile As String In Message.Attachments
