@@ -240,7 +240,11 @@ Public Class EditorSettingsJobTests
             Editor.txtMain.Select(Editor.txtMain.Text.IndexOf("came"), 11)
             Editor.tsbReadAloud.PerformClick()
             Assert.True(Editor.tsbStopReading.Available)
-            ProgramWindow.Wait(1500)
+            ' The reading ends within a few seconds, sooner or later as the machine is loaded.
+            For i As Integer = 1 To 100
+                ProgramWindow.Wait(100)
+                If Editor.tsbReadAloud.Available Then Exit For
+            Next
             Assert.True(Editor.tsbReadAloud.Available)
             Assert.False(Editor.tsbStopReading.Available)
             Editor.txtMain.Select(Editor.txtMain.Text.IndexOf("dusk"), 0)
