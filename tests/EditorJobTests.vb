@@ -21,7 +21,7 @@ Public Class EditorJobTests
     End Function
 
     ''' <summary>Clicks the scene's chapter and then the scene in the main window's lists.</summary>
-    Private Shared Function SelectScene(ByVal Program As ProgramWindow, ByVal Title As String) As clsScene
+    Friend Shared Function SelectScene(ByVal Program As ProgramWindow, ByVal Title As String) As clsScene
         Dim Scene As clsScene = SceneNamed(Program, Title)
         Program.Main.ListChapters.FocusedItem = Program.Main.ListChapters.Items(CStr(Scene.BelongsToChID))
         For Each Chapter As ListViewItem In Program.Main.ListChapters.Items

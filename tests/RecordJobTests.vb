@@ -8,19 +8,6 @@ Imports yW5Lib
 ' scene grid, tension chart, word counts, word target, daily log and variables, as a user runs them.
 Public Class RecordJobTests
 
-    ''' <summary>Selects the scene with the given title in the main window's lists.</summary>
-    Private Shared Function SelectScene(ByVal Program As ProgramWindow, ByVal Title As String) As clsScene
-        Dim Scene As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = Title)
-        Program.Main.ListChapters.Items.Cast(Of ListViewItem).First(Function(i) CInt(i.Tag) = Scene.BelongsToChID).Selected = True
-        ProgramWindow.Wait(200)
-        Dim Row As ListViewItem = Program.Main.ListScenes.Items.Cast(Of ListViewItem).First(Function(i) CInt(i.Tag) = Scene.ID)
-        Program.Main.ListScenes.SelectedItems.Clear()
-        Program.Main.ListScenes.FocusedItem = Row
-        Row.Selected = True
-        ProgramWindow.Wait(200)
-        Return Scene
-    End Function
-
     ''' <summary>
     ''' Answers the next form of type T with a script that may open further dialogs: it runs once the
     ''' answering tick is over, so that those dialogs are answered too.
@@ -222,7 +209,7 @@ Public Class RecordJobTests
     <Fact>
     Public Sub SelectionInTheEditorBecomesACharacterLocationOrItem()
         Using Program As New ProgramWindow(MakeNovel())
-            SelectScene(Program, "Arrival")
+            EditorJobTests.SelectScene(Program, "Arrival")
             Program.Main.mnuEditScene.PerformClick()
             ProgramWindow.Wait(300)
             Dim Editor As yWriter6.frmEditor = OpenEditor()
@@ -285,7 +272,7 @@ Public Class RecordJobTests
     <Fact>
     Public Sub RecordsPickedFromAListAreAttachedToTheScene()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Storm As clsScene = SelectScene(Program, "Storm")
+            Dim Storm As clsScene = EditorJobTests.SelectScene(Program, "Storm")
             Dim Choose = Sub(Names() As String)
                              Program.Answer(Of yWriter6.frmList)(Sub(f)
                                                                     Pick(f.ListItems, Names)
@@ -309,7 +296,7 @@ Public Class RecordJobTests
     <Fact>
     Public Sub RightClickOnAnAllListAddsToAndRemovesFromTheSelectedScenes()
         Using Program As New ProgramWindow(MakeNovel())
-            SelectScene(Program, "Arrival")
+            EditorJobTests.SelectScene(Program, "Arrival")
             Dim Scenes As ListView = Program.Main.ListScenes
             For Each Row As ListViewItem In Scenes.Items
                 Row.Selected = True
@@ -334,10 +321,10 @@ Public Class RecordJobTests
     <Fact>
     Public Sub RightClickOnAUsedListRemovesFromTheSceneAndSetsTheViewpoint()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Arrival As clsScene = SelectScene(Program, "Arrival")
+            Dim Arrival As clsScene = EditorJobTests.SelectScene(Program, "Arrival")
             Arrival.AddCharByID(Program.Project.Chars.Cast(Of clsCharacter).Last.ID)
-            SelectScene(Program, "Storm")
-            SelectScene(Program, "Arrival")
+            EditorJobTests.SelectScene(Program, "Storm")
+            EditorJobTests.SelectScene(Program, "Arrival")
             Assert.Equal({"Tom", "Ann"}, Program.Main.ListCharUsed.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
             Pick(Program.Main.ListCharUsed, "Ann")
             RightClick(Program.Main.ListCharUsed, Program.Main.ctxSetVP)
@@ -362,7 +349,7 @@ Public Class RecordJobTests
     <Fact>
     Public Sub RecordsDraggedBetweenTheAllAndUsedListsJoinAndLeaveTheScenes()
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Storm As clsScene = SelectScene(Program, "Storm")
+            Dim Storm As clsScene = EditorJobTests.SelectScene(Program, "Storm")
             Dim Main As yWriter6.frmMain = Program.Main
             Pick(Main.ListCharAll, "Tom", "Ann")
             Drag(Main, "DraggingChar", Main.ListCharAll, Main.ListCharUsed, DragDropEffects.Copy)
