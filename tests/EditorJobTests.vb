@@ -303,14 +303,16 @@ Public Class EditorJobTests
         Dim ProjectFile As String = MakeNovel()
         Using Program As New ProgramWindow(ProjectFile)
             Dim Editor = OpenEditor(Program, "Storm")
-            Editor.txtMain.Text = "The storm passed."
+            Dim Said As String = ChrW(&H201C) & "The storm passed," & ChrW(&H201D) & " she said… — then silence."
+            Editor.txtMain.Text = Said
             Editor.txtDesc.Text = "Calm again."
             Editor.mnuSaveAndExit.PerformClick()
             ProgramWindow.Wait(200)
             Dim Storm As clsScene = SceneNamed(Program, "Storm")
             Assert.False(Editor.Visible)
             Assert.False(Storm.Locked)
-            Assert.Equal("The storm passed.", SavedText(ProjectFile, Storm))
+            Assert.Equal(Said, SavedText(ProjectFile, Storm))
+            Assert.Equal(Said, Program.Main.txtBody.Text.TrimEnd)
             Assert.Equal("Calm again.", Storm.DescText)
             Program.Main.mnuSaveProj.PerformClick()
             Assert.Contains("Calm again.", File.ReadAllText(ProjectFile))

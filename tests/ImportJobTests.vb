@@ -17,10 +17,11 @@ Public Class ImportJobTests
 
     ''' <summary>
     ''' Asserts that a scene made from plain text keeps its lines and accents in the main window,
-    ''' in the editor and in the file the editor saves.
+    ''' in its count of 7 words, in the editor and in the file the editor saves.
     ''' </summary>
     Private Shared Sub AssertPlainTextKept(ByVal Program As ProgramWindow, ByVal Title As String)
         Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, Title)
+        Assert.Equal("7", Program.Main.ListScenes.Items(CStr(Editor.ID)).SubItems(Program.Main.colWords.Index).Text)
         Assert.Equal("Des années plus tard" & vbLf & "Ils se revirent.", Program.Main.txtBody.Text.TrimEnd)
         Assert.Equal("Des années plus tard" & vbLf & "Ils se revirent.", Editor.txtMain.Text.TrimEnd)
         Editor.mnuSave.PerformClick()
@@ -29,16 +30,19 @@ Public Class ImportJobTests
         Editor.Dispose()
     End Sub
 
-    ' A manuscript: a title line, text before the first heading, two chapters and a scene break.
-    Private Shared Function WriteWork(ByVal Text As String) As String
-        Dim Source As String = Path.Combine(NewFolder(), "Work.txt")
-        File.WriteAllText(Source, Text.Replace("|", vbCrLf))
+    ' A manuscript: a title line, text before the first heading, two chapters and scene breaks,
+    ' ending without a line break; as RTF, each line ends with \par but the last.
+    Private Shared Function WriteWork(ByVal Text As String, Optional ByVal Rtf As Boolean = False) As String
+        Dim Source As String = Path.Combine(NewFolder(), If(Rtf, "Work.rtf", "Work.txt"))
+        File.WriteAllText(Source, If(Rtf, "{\rtf1\ansi\ansicpg1252{\fonttbl{\f0 Arial;}}\f0 " & Text.Replace("è", "\'e8").Replace("|", "\par ") & "}", Text.Replace("|", vbCrLf)))
         Return Source
     End Function
 
+    ' The .yw5 import reads a text manuscript, the .yw6 import an RTF one; the saved project is
+    ' read back.
     Private Shared Sub ImportWork(ByVal V6 As Boolean)
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Source As String = WriteWork("The Work|Opening words.|Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.")
+            Dim Source As String = WriteWork("The Work|Opening words.|Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.|* * *|Fourth scène.", V6)
             Dim NewProject As String = Path.Combine(NewFolder(), If(V6, "Work.yw6", "Work.yw5"))
             Program.AnswerMessage("Importing a work in progress", "OK")
             Program.Answer(Of yWriter6.frmImportWIP)(Sub(f)
@@ -47,16 +51,17 @@ Public Class ImportJobTests
                                                      End Sub)
             Program.AnswerFile(NewProject)
             If V6 Then Program.Main.ImportWIPToV6.PerformClick() Else Program.Main.mnuImportProject.PerformClick()
-            Dim cProject As clsProject = Program.Project
-            Assert.Equal(NewProject, cProject.FileWithPath)
-            Assert.True(File.Exists(NewProject))
+            Assert.Equal(NewProject, Program.Project.FileWithPath)
+            Dim cProject As New clsProject
+            Assert.True(cProject.Load(NewProject, True))
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(cProject))
             ' The first line (the title) and each chapter's heading line are left out.
             Assert.Equal("Opening words.", SceneText(cProject, 1, 1))
             Assert.Equal("First scene.", SceneText(cProject, 2, 1))
             Assert.Equal("Second scene.", SceneText(cProject, 2, 2))
             Assert.Equal("Third scene.", SceneText(cProject, 3, 1))
-            Assert.Equal("First scene.", cProject.SceneByID(cProject.Chapters.ChapterByIndex(2).SceneIDByIndex(1)).Title)
+            Assert.Equal("Fourth scène.", SceneText(cProject, 3, 2))
+            Assert.Equal("First scene.", Program.Project.SceneByID(Program.Project.Chapters.ChapterByIndex(2).SceneIDByIndex(1)).Title)
         End Using
     End Sub
 
@@ -210,6 +215,16 @@ Public Class ImportJobTests
             Assert.Equal(2, Chapter.SceneCount)
             Assert.Equal("Epilogue", Program.Project.SceneByID(Chapter.SceneIDByIndex(2)).Title)
             AssertPlainTextKept(Program, "Epilogue")
+            ' An RTF file's formatting stays on its accented words through each save in the editor.
+            Source = Path.Combine(NewFolder(), "Retour.rtf")
+            File.WriteAllText(Source, "{\rtf1\ansi\ansicpg1252{\fonttbl{\f0 Arial;}}\f0 Le gar\'e7on rentra \b tard\b0 , \i d\'e9\'e7u\i0 .}")
+            ImportFile(Program, Program.Main.ScenesToolStripMenuItem, "Select one or more txt/rtf files", Source)
+            For Each Opening As Integer In {1, 2}
+                Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Retour")
+                Editor.mnuSaveAndExit.PerformClick()
+                Dim Saved As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(Program.Project.FileWithPath), "RTF5", Program.Project.SceneByID(Editor.ID).RTFFilename))
+                Assert.Equal("Le garçon rentra [b]tard[/b], [i]déçu[/i].", New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings).RTFToMarkup(Saved).TrimEnd)
+            Next
         End Using
     End Sub
 

@@ -58,23 +58,30 @@ Public Class NetworkJobTests
     End Sub
 
     ' The program run as a user starts it: an error that a handler leaves unhandled is shown, and
-    ' the program goes on. (Start Server on a port in use fails the same way.)
+    ' the program goes on, or ends when the user quits. (Start Server on a port in use fails the
+    ' same way.)
     <Fact>
-    Public Sub MailServerWithAPortThatIsNoNumberShowsTheErrorAndGoesOn()
-        Dim ProjectFile As String = MakeNovel()
-        Using Program As New ProjectJobTests.ProgramProcess("""" & ProjectFile & """", "")
-            ' Tools, Backups, Configure SMTP Server.
-            ProjectJobTests.ProgramProcess.Keys("Novel by A. Writer", "alt+t", "Up", "Up", "Up", "Up", "Up", "Up", "Right", "Up", "Up", "Up", "Return")
-            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("25"))
-            ProjectJobTests.ProgramProcess.Keys("Edit Server", "ctrl+a", "a", "b", "c")
-            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Ok"))
-            ' The error's window, whose Ignore goes on.
-            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("&Ignore"))
-            Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Cancel"))
-            Threading.Thread.Sleep(1000)
-            Assert.NotEqual("", ProjectJobTests.ProgramProcess.FindWindow("Novel by A. Writer"))
-            Assert.False(Program.Running.HasExited)
-        End Using
+    Public Sub MailServerWithAPortThatIsNoNumberShowsTheErrorAndGoesOnOrQuits()
+        For Each Choice As String In {"&Ignore", "&Abort"}
+            Dim ProjectFile As String = MakeNovel()
+            Using Program As New ProjectJobTests.ProgramProcess("""" & ProjectFile & """", "")
+                ' Tools, Backups, Configure SMTP Server.
+                ProjectJobTests.ProgramProcess.Keys("Novel by A. Writer", "alt+t", "Up", "Up", "Up", "Up", "Up", "Up", "Right", "Up", "Up", "Up", "Return")
+                Assert.True(ProjectJobTests.ProgramProcess.ClickOn("25"))
+                ProjectJobTests.ProgramProcess.Keys("Edit Server", "ctrl+a", "a", "b", "c")
+                Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Ok"))
+                ' The error's window: Ignore goes on, Abort quits.
+                Assert.True(ProjectJobTests.ProgramProcess.ClickOn(Choice))
+                If Choice = "&Abort" Then
+                    Assert.True(Program.Running.WaitForExit(30000))
+                Else
+                    Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Cancel"))
+                    Threading.Thread.Sleep(1000)
+                    Assert.NotEqual("", ProjectJobTests.ProgramProcess.FindWindow("Novel by A. Writer"))
+                    Assert.False(Program.Running.HasExited)
+                End If
+            End Using
+        Next
     End Sub
 
     <Fact>

@@ -303,11 +303,13 @@ Public Class clsScene
     End Function
     ''' <summary>
     ''' If the string is not valid RTF, setting Rtf throws and the string is taken as plain text
-    ''' instead.
+    ''' instead. Mono reads any text as RTF, so text that does not start as RTF is taken as plain
+    ''' text at once.
     ''' </summary>
     Public Function ConvertToPlain(ByVal strRTF As String) As String
         Dim cRTB As New System.Windows.Forms.RichTextBox
         Try
+            If Not strRTF.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
             cRTB.Rtf = strRTF
         Catch ex As Exception
             cRTB.Text = strRTF

@@ -120,6 +120,9 @@ Public Class clsImportWorkInProgress
 
                         'Find each scene in the current chapter...
 
+                        ' Under Mono a selection that follows the previous chapter's can come out
+                        ' empty, so the caret goes to the start first.
+                        rtfA.Select(0, 0)
                         If iChapLoc = 0 Then
                             ' InStr positions are 1-based and Select is 0-based, so later chapters
                             ' start at iChapLoc - 1. The first chapter starts at 0.

@@ -464,7 +464,8 @@ FillSLErr:
                     RTBHidden.Text = ScC.TextRTF
                 End Try
 
-                txtBody.Rtf = RTBHidden.Rtf
+                ' Mono's own RTF writer corrupts characters above 127, so the text goes across through clsRTF.
+                txtBody.Rtf = New clsRTF(clsShared.cLog, clsShared.cSettings).GetRTF(RTBHidden)
                 ' The whole body is selected so the editor foreground colour from settings is
                 ' applied to every character, then the caret is put back at the start.
                 txtBody.SelectAll()

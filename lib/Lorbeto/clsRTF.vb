@@ -361,7 +361,7 @@ Public Class clsRTF
     End Function
 
     ''' <summary>The text and formatting of a RichTextBox, read character by character.</summary>
-    Private Shared Function BoxToDoc(ByVal Box As RichTextBox) As Doc
+    Private Function BoxToDoc(ByVal Box As RichTextBox) As Doc
         Dim d As New Doc, p As New Para, s As String = Box.Text
         Dim SelStart As Integer = Box.SelectionStart, SelLength As Integer = Box.SelectionLength
         For i As Integer = 0 To s.Length - 1
@@ -376,7 +376,14 @@ Public Class clsRTF
             If p.Runs.Count = 0 Then p.Align = "lrc"(Box.SelectionAlignment)
             Dim f As Font = If(Box.SelectionFont, Box.Font), Back As Color = Box.SelectionBackColor
             Dim h As Integer = If(Back.ToArgb = Box.BackColor.ToArgb, 0, ColourIndex(d, Back))
-            AddText(p, s(i), {If(f.Bold, 1, 0), If(f.Italic, 1, 0), If(f.Underline, 1, 0), If(f.Strikeout, 1, 0), h, ColourIndex(d, Box.SelectionColor)}, f.Name, f.Size)
+            Dim Style() As Integer = {If(f.Bold, 1, 0), If(f.Italic, 1, 0), If(f.Underline, 1, 0), If(f.Strikeout, 1, 0)}
+            ' Mono gives the text's last character the font of the one before it, where the RTF that
+            ' Mono writes of that character has its own style.
+            If i = s.Length - 1 Then
+                Dim r As Run = Parse(Box.SelectedRtf).Paras(0).Runs.LastOrDefault
+                If r IsNot Nothing Then Style = r.F.Take(4).ToArray
+            End If
+            AddText(p, s(i), Style.Concat({h, ColourIndex(d, Box.SelectionColor)}).ToArray, f.Name, f.Size)
         Next
         d.Paras.Add(p)
         Box.Select(SelStart, SelLength)
@@ -426,14 +433,25 @@ Public Class clsRTF
         Return sb.Append("}").ToString
     End Function
 
+    ''' <summary>
+    ''' A character of code page 1252 above 127 is written as \'xx, any other as \uN?: Mono's reader
+    ''' puts a group's formatting in the wrong place next to a \uN among its first characters.
+    ''' </summary>
     Private Shared Function RTFText(ByVal Text As String) As String
-        Dim sb As New StringBuilder
+        Dim sb As New StringBuilder, Ansi As Encoding = Encoding.GetEncoding(1252)
         For Each c As Char In Text
+            Dim b() As Byte = Ansi.GetBytes(c)
             Select Case c
                 Case "\"c, "{"c, "}"c : sb.Append("\" & c)
                 Case vbTab : sb.Append("\tab ")
                 Case Else
-                    If AscW(c) < 128 Then sb.Append(c) Else sb.Append("\u" & CShort(AscW(c) - If(AscW(c) > 32767, 65536, 0)) & "?")
+                    If AscW(c) < 128 Then
+                        sb.Append(c)
+                    ElseIf Ansi.GetString(b) = c Then
+                        sb.Append("\'" & Hex(b(0)).ToLower)
+                    Else
+                        sb.Append("\u" & CShort(AscW(c) - If(AscW(c) > 32767, 65536, 0)) & "?")
+                    End If
             End Select
         Next
         Return sb.ToString

@@ -8,11 +8,12 @@ Namespace My
             Me.EnableVisualStyles = True
             Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
             ' An exception that a handler leaves unhandled is shown, and the program goes on unless
-            ' the user quits, as the framework does on Windows (Mono would end the program).
+            ' the user quits, which closes the windows and ends the process, as the framework does on
+            ' Windows (Mono would end the program).
             AddHandler Global.System.Windows.Forms.Application.ThreadException,
                 Sub(sender, e)
                     Using Dialog As New Global.System.Windows.Forms.ThreadExceptionDialog(e.Exception)
-                        If Dialog.ShowDialog() = Global.System.Windows.Forms.DialogResult.Abort Then Global.System.Windows.Forms.Application.Exit()
+                        If Dialog.ShowDialog() = Global.System.Windows.Forms.DialogResult.Abort Then Global.System.Windows.Forms.Application.Exit() : Global.System.Environment.Exit(0)
                     End Using
                 End Sub
         End Sub
