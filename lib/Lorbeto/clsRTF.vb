@@ -440,14 +440,16 @@ Public Class clsRTF
     Private Shared Function RTFText(ByVal Text As String) As String
         Dim sb As New StringBuilder, Ansi As Encoding = Encoding.GetEncoding(1252)
         For Each c As Char In Text
-            Dim b() As Byte = Ansi.GetBytes(c)
             Select Case c
                 Case "\"c, "{"c, "}"c : sb.Append("\" & c)
                 Case vbTab : sb.Append("\tab ")
                 Case Else
                     If AscW(c) < 128 Then
                         sb.Append(c)
-                    ElseIf Ansi.GetString(b) = c Then
+                        Continue For
+                    End If
+                    Dim b() As Byte = Ansi.GetBytes(c)
+                    If Ansi.GetString(b) = c Then
                         sb.Append("\'" & Hex(b(0)).ToLower)
                     Else
                         sb.Append("\u" & CShort(AscW(c) - If(AscW(c) > 32767, 65536, 0)) & "?")
