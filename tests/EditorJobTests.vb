@@ -45,14 +45,14 @@ Public Class EditorJobTests
         Return Application.OpenForms.OfType(Of yWriter6.frmEditor).FirstOrDefault(Function(f) f.Visible AndAlso f.ID = Scene.ID)
     End Function
 
-    Private Shared ReadOnly Reader As New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings)
+    Friend Shared ReadOnly Reader As New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings)
 
-    Private Shared Function SavedRTF(ByVal ProjectFile As String, ByVal Scene As clsScene) As String
+    Friend Shared Function SavedRTF(ByVal ProjectFile As String, ByVal Scene As clsScene) As String
         Return File.ReadAllText(Path.Combine(Path.GetDirectoryName(ProjectFile), "RTF5", Scene.RTFFilename))
     End Function
 
     ''' <summary>The scene's text as saved in its RTF file, read back as plain text.</summary>
-    Private Shared Function SavedText(ByVal ProjectFile As String, ByVal Scene As clsScene) As String
+    Friend Shared Function SavedText(ByVal ProjectFile As String, ByVal Scene As clsScene) As String
         Return Reader.RtfToTxt(SavedRTF(ProjectFile, Scene)).TrimEnd
     End Function
 

@@ -98,8 +98,8 @@ Public Class EditorSettingsJobTests
             Press(Editor, Keys.F7)
             Press(Editor, Keys.F7)
             Editor.mnuSave.PerformClick()
-            Dim Saved As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(Program.Project.FileWithPath), "RTF5", Program.Project.SceneByID(Editor.ID).RTFFilename))
-            Assert.Equal("Tom came to the harbuor at dusk.", New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings).RtfToTxt(Saved))
+            Dim Saved As String = EditorJobTests.SavedRTF(Program.Project.FileWithPath, Program.Project.SceneByID(Editor.ID))
+            Assert.Equal("Tom came to the harbuor at dusk.", EditorJobTests.Reader.RtfToTxt(Saved))
         End Using
     End Sub
 

@@ -25,8 +25,7 @@ Public Class ImportJobTests
         Assert.Equal("Des années plus tard" & vbLf & "Ils se revirent.", Program.Main.txtBody.Text.TrimEnd)
         Assert.Equal("Des années plus tard" & vbLf & "Ils se revirent.", Editor.txtMain.Text.TrimEnd)
         Editor.mnuSave.PerformClick()
-        Dim Saved As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(Program.Project.FileWithPath), "RTF5", Program.Project.SceneByID(Editor.ID).RTFFilename))
-        Assert.Equal("Des années plus tard" & vbCrLf & "Ils se revirent.", New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings).RtfToTxt(Saved).TrimEnd)
+        Assert.Equal("Des années plus tard" & vbCrLf & "Ils se revirent.", EditorJobTests.SavedText(Program.Project.FileWithPath, Program.Project.SceneByID(Editor.ID)))
         Editor.Dispose()
     End Sub
 
@@ -222,8 +221,8 @@ Public Class ImportJobTests
             For Each Opening As Integer In {1, 2}
                 Dim Editor As yWriter6.frmEditor = EditorJobTests.OpenEditor(Program, "Retour")
                 Editor.mnuSaveAndExit.PerformClick()
-                Dim Saved As String = File.ReadAllText(Path.Combine(Path.GetDirectoryName(Program.Project.FileWithPath), "RTF5", Program.Project.SceneByID(Editor.ID).RTFFilename))
-                Assert.Equal("Le garçon rentra [b]tard[/b], [i]déçu[/i].", New Lorbeto.clsRTF(SJVars.clsShared.cLog, SJVars.clsShared.cSettings).RTFToMarkup(Saved).TrimEnd)
+                Dim Saved As String = EditorJobTests.SavedRTF(Program.Project.FileWithPath, Program.Project.SceneByID(Editor.ID))
+                Assert.Equal("Le garçon rentra [b]tard[/b], [i]déçu[/i].", EditorJobTests.Reader.RTFToMarkup(Saved).TrimEnd)
             Next
         End Using
     End Sub
