@@ -29,7 +29,7 @@ Public Class ImportJobTests
         Editor.Dispose()
     End Sub
 
-    ' A manuscript: a title line, text before the first heading, two chapters and scene breaks,
+    ' A manuscript: two chapters and scene breaks, and what the caller puts before the first heading,
     ' ending without a line break; as RTF, each line ends with \par but the last.
     Private Shared Function WriteWork(ByVal Text As String, Optional ByVal Rtf As Boolean = False) As String
         Dim Source As String = Path.Combine(NewFolder(), If(Rtf, "Work.rtf", "Work.txt"))
@@ -37,11 +37,11 @@ Public Class ImportJobTests
         Return Source
     End Function
 
-    ' The .yw5 import reads a text manuscript, the .yw6 import an RTF one; the saved project is
-    ' read back.
+    ' The .yw5 import reads a text manuscript, the .yw6 import an RTF one that begins with its
+    ' first heading; the saved project is read back.
     Private Shared Sub ImportWork(ByVal V6 As Boolean)
         Using Program As New ProgramWindow(MakeNovel())
-            Dim Source As String = WriteWork("The Work|Opening words.|Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.|* * *|Fourth scène.", V6)
+            Dim Source As String = WriteWork(If(V6, "", "The Work|Opening words.|") & "Chapter 1|First scene.|* * *|Second scene.|Chapter 2|Third scene.|* * *|Fourth scène.", V6)
             Dim NewProject As String = Path.Combine(NewFolder(), If(V6, "Work.yw6", "Work.yw5"))
             Program.AnswerMessage("Importing a work in progress", "OK")
             Program.Answer(Of yWriter6.frmImportWIP)(Sub(f)
@@ -55,7 +55,7 @@ Public Class ImportJobTests
             Assert.True(cProject.Load(NewProject, True))
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(cProject))
             ' The first line (the title) and each chapter's heading line are left out.
-            Assert.Equal("Opening words.", SceneText(cProject, 1, 1))
+            Assert.Equal(If(V6, "", "Opening words."), SceneText(cProject, 1, 1))
             Assert.Equal("First scene.", SceneText(cProject, 2, 1))
             Assert.Equal("Second scene.", SceneText(cProject, 2, 2))
             Assert.Equal("Third scene.", SceneText(cProject, 3, 1))

@@ -193,9 +193,9 @@ Public Class clsImportWorkInProgress
                             cProject.SceneByID(Chap.SceneIDByIndex(iScnCount)).Title = "Scene " & iScnCount
                         Next iScnCount
 
-                        ' Starting one past iChapLoc skips the heading just used. When no heading
-                        ' is left, the result is the text length, which ends the loop.
-                        iChapLoc = FindClosestChapter(rtfA, iChapLoc + 1)
+                        ' The next chapter starts at the heading that ended this one. When no heading
+                        ' is left, that is the text length, which ends the loop.
+                        iChapLoc = iChapEnd
                     Loop Until iChapLoc = rtfA.Text.Length
 
 
