@@ -54,7 +54,7 @@ Public Class ImportJobTests
             Dim cProject As New clsProject
             Assert.True(cProject.Load(NewProject, True))
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(cProject))
-            ' The first line (the title) and each chapter's heading line are left out.
+            ' The prologue's first line (the title) and each chapter's heading line are left out.
             Assert.Equal(If(V6, "", "Opening words."), SceneText(cProject, 1, 1))
             Assert.Equal("First scene.", SceneText(cProject, 2, 1))
             Assert.Equal("Second scene.", SceneText(cProject, 2, 2))

@@ -309,7 +309,7 @@ Public Class clsScene
     Public Function ConvertToPlain(ByVal strRTF As String) As String
         Dim cRTB As New System.Windows.Forms.RichTextBox
         Try
-            If Not strRTF.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
+            If Not clsRTF.IsRTF(strRTF) Then Throw New ArgumentException("Not RTF")
             cRTB.Rtf = strRTF
         Catch ex As Exception
             cRTB.Text = strRTF

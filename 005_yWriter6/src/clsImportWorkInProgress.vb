@@ -72,7 +72,7 @@ Public Class clsImportWorkInProgress
                     ' loaded as plain text. Mono reads any text as RTF, so text that does not start
                     ' as RTF is loaded as plain text at once.
                     Try
-                        If Not WIPContent.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
+                        If Not clsRTF.IsRTF(WIPContent) Then Throw New ArgumentException("Not RTF")
                         rtfA.Rtf = WIPContent
                     Catch ex As Exception
                         rtfA.Text = WIPContent

@@ -168,7 +168,7 @@ Partial Friend Class frmEditor
                 ' shown as plain text, so a scene stored without RTF markup still loads. Mono
                 ' reads any text as RTF, so text that does not start as RTF is shown as plain
                 ' text at once.
-                If Not FromScene.TextRTF.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
+                If Not clsRTF.IsRTF(FromScene.TextRTF) Then Throw New ArgumentException("Not RTF")
                 Me.txtMain.Rtf = FromScene.TextRTF
 
             Catch ex As Exception

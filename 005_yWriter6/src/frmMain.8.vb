@@ -454,7 +454,7 @@ FillSLErr:
                 Try
                     'Supressing these dropped a crash report for RTFLoad
                     ' Mono reads any text as RTF: text that does not start as RTF is shown as plain text.
-                    If Not ScC.TextRTF.TrimStart.StartsWith("{\rtf") Then Throw New ArgumentException("Not RTF")
+                    If Not clsRTF.IsRTF(ScC.TextRTF) Then Throw New ArgumentException("Not RTF")
                     RTBHidden.Rtf = ScC.TextRTF
                 Catch
                     Dim EditorFontName As String = clsShared.cSettings.sGet("EditorFontName", "Segoe UI")

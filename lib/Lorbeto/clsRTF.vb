@@ -480,7 +480,7 @@ Public Class clsRTF
         Public Length As Integer ' including the space that ends a control word
     End Structure
 
-    Private Shared Function IsRTF(ByVal Text As String) As Boolean
+    Public Shared Function IsRTF(ByVal Text As String) As Boolean
         Return Text IsNot Nothing AndAlso Text.TrimStart.StartsWith("{\rtf")
     End Function
 
