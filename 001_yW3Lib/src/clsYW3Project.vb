@@ -348,7 +348,7 @@ Public Class clsYW3Project
         ' AuthorBio came back empty.
         LoadBackwardCompatData(data)
 
-        bResult = cChapters.ImportYW3(mvarProjectPath, mvarChapterfile)
+        If bResult Then bResult = cChapters.ImportYW3(mvarProjectPath, mvarChapterfile)
         If bResult Then
             bResult = cScenes.ImportYW3(mvarProjectPath, mvarScenefile)
 
