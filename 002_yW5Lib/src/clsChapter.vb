@@ -42,7 +42,7 @@ Public Class clsChapter
         If SceneIDs.Contains(OldID) Then
             ' The new ID is added before the old key is removed, so the scene count never drops
             ' during the swap.
-            SceneIDs.Add(NewID, CStr(OldID))
+            SceneIDs.Add(NewID, CStr(NewID), , SceneIndex(OldID))
             SceneIDs.Remove(CStr(OldID))
             ChangeSceneID = True
         Else
@@ -123,9 +123,10 @@ Public Class clsChapter
     Public Sub InsertSceneBeforeID(ByVal ScID As Integer, ByVal BeforeScID As Integer)
         Dim intIdx As Integer
 
-        ' SceneIndex returns -1 when BeforeScID is not in this chapter, and that value is passed
-        ' on as it is.
+        ' SceneIndex returns -1 when BeforeScID is not in this chapter; that case appends at the
+        ' end.
         intIdx = Me.SceneIndex(BeforeScID)
+        If intIdx = -1 Then intIdx = 0
 
         Call InsertSceneIDBeforeIndex(ScID, intIdx)
     End Sub
@@ -336,7 +337,7 @@ Public Class clsChapter
             End If
 
         Catch ex As System.Exception
-
+            clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
     End Function
 
