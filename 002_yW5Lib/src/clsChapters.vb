@@ -168,6 +168,7 @@ Public Class clsChapters
     Public Function InsertChapter(ByRef Chapter As clsChapter, ByVal BeforeIndex As Integer) As Boolean
 
         If MyBase.Inserted(Chapter, BeforeIndex) Then
+            AddHandler Chapter.Saved, AddressOf Chapter_Saved
             Chapter.AddedToProject = True
             InsertChapter = True
         Else
@@ -199,6 +200,7 @@ Public Class clsChapters
                     Me.RemoveByID(chNext.ID)
                     If Not Me.Inserted(chNext, i) Then
                         'major error - put it back!
+                        RemoveHandler chNext.Saved, AddressOf Chapter_Saved
                         Me.AddChapter(chNext)
                         clsShared.cLog.AddAction("Error while sorting Chapters - could not put " & chNext.Title & " back.", "", "")
                         ' Leaves without renumbering, with the chapter appended at the end.
