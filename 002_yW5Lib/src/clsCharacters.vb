@@ -198,7 +198,7 @@ Public Class clsCharacters
                         If Not Inserted(iNextLoc, i) Then
                             ' Put the moved entry back so it isn't lost from the collection before
                             ' giving up.
-                            AddChar(iNextLoc)
+                            MyBase.Added(iNextLoc)
                             clsShared.cLog.AddAction("Error while sorting characters - could not put " & iNextLoc.Title & " back.")
                             Return False
                         End If
@@ -276,7 +276,7 @@ Public Class clsCharacters
                         bRetry = False
                         RemoveByID(iNextChar.ID)
                         If Not Inserted(iNextChar, i) Then
-                            AddChar(iNextChar)
+                            MyBase.Added(iNextChar)
                             clsShared.cLog.AddAction("Error while sorting characters - could not put " & iNextChar.Title & " back.")
                             Return False
                         End If
