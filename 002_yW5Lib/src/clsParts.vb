@@ -51,7 +51,11 @@ Public Class clsParts
             For l As Integer = 0 To MyPartsArray.Length - 1
                 If InStr(1, MyPartsArray(l), "<PROJECTPART>", vbTextCompare) > 0 Then
                     Part = New clsPart
-                    Part.CreateFromXML((MyPartsArray(l)))
+                    If Part.CreateFromXML((MyPartsArray(l))) = False Then
+                        CreateFromXML = False
+                        cLog.AddAction("Unable to read Part " & (l + 1) & " from project data.")
+                        Exit Function
+                    End If
                     ' A SortOrder of 0 becomes the 1-based fragment position, so the second
                     ' fragment gets 2.
                     If Part.SortOrder = 0 Then Part.SortOrder = l + 1
