@@ -58,6 +58,7 @@ Public Class clsPreserveHTM
         Loop
 
         RTF = cfColor.Rtf
+        cfColor.Dispose()
     End Sub
 
     Public Sub RestoreHtml(ByRef RTF As String)
