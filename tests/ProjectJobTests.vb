@@ -109,6 +109,12 @@ Public Class ProjectJobTests
         cGuarded.UsePassword = True
         cGuarded.Password = "secret"
         cGuarded.CriticalSave()
+        Dim GuardedV6 As String = MakeNovel(True)
+        Dim cGuardedV6 As New clsProject
+        cGuardedV6.Load(GuardedV6, True)
+        cGuardedV6.UsePassword = True
+        cGuardedV6.Password = "secret"
+        cGuardedV6.CriticalSave()
         Dim OtherEncoding As String = MakeNovel()
         File.WriteAllText(OtherEncoding, File.ReadAllText(OtherEncoding).Replace("encoding=""utf-8""", "encoding=""windows-1252"""))
         Using Program As New ProgramWindow(ProjectFile)
@@ -136,6 +142,14 @@ Public Class ProjectJobTests
             Program.AnswerMessage("different project", "OK")
             Program.AnswerFile(OtherEncoding)
             Program.AnswerMessage("File was saved with encoding 'windows-1252'", "No")
+            Program.Main.mnuLoadProj.PerformClick()
+            Assert.True(Program.Project.IsEmpty)
+            ' A .yw6 project asks for its password too.
+            Program.AnswerFile(GuardedV6)
+            Program.Answer(Of Lorbeto.frmPasswordEntry)(Sub(f)
+                                                           f.Controls.OfType(Of TextBox).Single.Text = "guess"
+                                                           ProgramWindow.Press(f, "OK")
+                                                       End Sub)
             Program.Main.mnuLoadProj.PerformClick()
             Assert.True(Program.Project.IsEmpty)
         End Using

@@ -292,8 +292,10 @@ Partial Public Class clsProject
         ' Every failure leads here, including a project already locked, a declined encoding prompt
         ' and a wrong password. Data is cleared so no half-loaded project stays in memory.
         If Not LoadOK Then
-            ' Something's gone wrong - Better unlock the project!
-            cProjectIO.UnlockProject(ProjectFilename)
+            If Not IgnoreLock AndAlso Not LockAlreadyExists Then
+                ' Something's gone wrong - Better unlock the project!
+                cProjectIO.UnlockProject(ProjectFilename)
+            End If
             Clear(True)
             cSubs.NormalMouse()
             ' A lock held elsewhere gets its own message and no error report.
@@ -395,6 +397,17 @@ err_Handler:
                 TempXML = cProjectIO.LoadProjV6(Me.FileWithPath)
                 mvarV6 = True
                 blnFinalLoadOK = LoadProjectFromXML(TempXML)
+                ' A wrong or cancelled password fails the load as a user cancel, as in LoadYW5.
+                If blnFinalLoadOK AndAlso UsePassword Then
+                    Dim Frm As New Lorbeto.frmPasswordEntry(Password)
+                    Frm.ShowDialog()
+                    If Frm.PasswordOk = False Then
+                        blnFinalLoadOK = False
+                        blnUserCancelledLoad = True
+                        cLog.AddAction("Project load cancelled - password protected, user did not enter the password.", "", "")
+                        MsgBox("Project load cancelled.")
+                    End If
+                End If
             End If
 
             ' Unlike the yw5 path, the lock is taken only after the XML has parsed. A failed lock
@@ -407,8 +420,10 @@ err_Handler:
                 End If
             End If
             If Not blnFinalLoadOK Then
-                ' Something's gone wrong - Better unlock the project!
-                UnlockProject(ProjectFilename)
+                If Not IgnoreLock AndAlso Not LockAlreadyExists Then
+                    ' Something's gone wrong - Better unlock the project!
+                    UnlockProject(ProjectFilename)
+                End If
                 Clear(True)
                 cSubs.NormalMouse()
                 If LockAlreadyExists Then
@@ -430,8 +445,15 @@ err_Handler:
 
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
-            ' Any exception counts as a failed load. The failure branch above is not run for it.
+            ' Any exception counts as a failed load. The project is cleared and an error report is asked for.
             blnFinalLoadOK = False
+            mvarLoading = False
+            cSubs.NormalMouse()
+            Clear(True)
+            RaiseEvent HideSplash()
+            cShowError.ShowErr("There was an error loading this project. " &
+                               "Please submit an error report - and if " &
+                               "possible, email your YW6 project file to support @ mail.example", System.Reflection.MethodBase.GetCurrentMethod, "")
         End Try
 
         Return blnFinalLoadOK
@@ -454,11 +476,6 @@ err_Handler:
             If Not CreateFromXML(XMLWork) Then
                 cLog.AddError("Load failed ... unable to extract project data from " & FileWithPath, System.Reflection.MethodBase.GetCurrentMethod)
                 RetVal = False
-            End If
-
-            ' For yw6 a set password is only logged and no prompt is shown.
-            If RetVal AndAlso UsePassword Then
-                cLog.AddAction("Passwords not yet implemented on yw6 files", "", "")
             End If
 
             ' extract book data
