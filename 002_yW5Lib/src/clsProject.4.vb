@@ -53,6 +53,7 @@ Partial Public Class clsProject
                 SJVars.clsShared.cLog.AddAction("Unable to rename current project to a .bak file", "", "")
             End If
         Catch ex As Exception
+            SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
 
         End Try
 
@@ -275,6 +276,8 @@ ResetVars:
                                     strLogfile = ""
                                 End If
                             End If
+                        Else
+                            strLogfile = ""
                         End If
                         strXML = Nothing
                         If strLogfile <> "" Then
