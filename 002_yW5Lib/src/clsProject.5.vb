@@ -128,7 +128,7 @@ Partial Public Class clsProject
 			' UpdateFromXML sets only the shared fields. The fields below are loaded here and
 			' nowhere else, so an update leaves the password, collaboration, last viewed scene and
 			' LaTeX/HTML settings as they were.
-			UpdateFromXML(XMLData)
+			rtnValue = UpdateFromXML(XMLData)
 
 			mvarLastViewedScID = cXml.ExtractInt(XMLData, "LastViewedScID")
 			mvarUsePassword = cXml.ExtractBool(XMLData, "UsePassword")
