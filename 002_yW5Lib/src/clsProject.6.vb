@@ -167,6 +167,7 @@ Partial Public Class clsProject
 
             blnRecalculatingProg = False
         Catch ex As Exception
+            blnRecalculatingProg = False
             RecalcProgressive = 0
             clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
