@@ -22,7 +22,7 @@ Public Class clsProjectIO
     End Function
 
     Public Function ReadTextAuto(ByVal Filename As String, ByRef Content As String, ByVal UseSysEncoding As Boolean) As Boolean
-        ReadTextAuto = cFile.ReadTextAuto(Filename, Content, True)
+        ReadTextAuto = cFile.ReadTextAuto(Filename, Content, UseSysEncoding)
     End Function
 
     Public Function ReadUnicodeForced(ByVal Filename As String, ByRef TextString As String) As Boolean
@@ -38,6 +38,7 @@ Public Class clsProjectIO
         frmPass.ShowDialog()
 
         PasswordOk = frmPass.PasswordOk
+        frmPass.Dispose()
 
     End Function
 
