@@ -463,6 +463,10 @@ Public Class ChapterSceneJobTests
             Dim Copy As clsScene = Loaded.SceneByID(Loaded.Chapters.Cast(Of clsChapter).First.SceneIDByIndex(4))
             Assert.Equal("The storm broke over the town.", Copy.ConvertedToPlainText.Trim)
             Assert.NotEqual(SceneNamed(Loaded, "Storm").RTFFilename, Copy.RTFFilename)
+            ' The copy's links are its own: Tom taken off the copy of Arrival stays in Arrival.
+            Dim Chapter1 As clsChapter = Program.Project.Chapters.Cast(Of clsChapter).First
+            Program.Project.SceneByID(Chapter1.SceneIDByIndex(3)).RemoveCharByID(1)
+            Assert.Equal(1, Program.Project.SceneByID(Chapter1.SceneIDByIndex(1)).CharCount)
         End Using
     End Sub
 

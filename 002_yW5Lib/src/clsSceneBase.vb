@@ -171,7 +171,7 @@ Public MustInherit Class clsSceneBase
     Public ReadOnly Property StartDate As Date
         Get
             Dim NewDate As Date
-            NewDate = New Date(0, 0, Day_Renamed, Hour_Renamed, Minute_Renamed, 0)
+            NewDate = Date.MinValue.AddDays(Day_Renamed).AddHours(Hour_Renamed).AddMinutes(Minute_Renamed)
             StartDate = NewDate
         End Get
     End Property
@@ -582,7 +582,7 @@ Public MustInherit Class clsSceneBase
                     CharIDs.Add(NewViewpointID, NewViewpointID)
                 End If
 
-            Else
+            ElseIf NewViewpointID > 0 Then
                 CharIDs.Add(NewViewpointID, NewViewpointID, 1)
 
             End If
@@ -1071,6 +1071,10 @@ Public MustInherit Class clsSceneBase
         Try
 
             NewScene = MemberwiseClone()
+            NewScene.CharIDs = CopyIDs(CharIDs)
+            NewScene.LocIDs = CopyIDs(LocIDs)
+            NewScene.ItemIDs = CopyIDs(ItemIDs)
+            NewScene.mvarField = CType(mvarField.Clone(), Integer())
 
             NewScene.ForceNewRTFFile()
 
@@ -1085,6 +1089,15 @@ Public MustInherit Class clsSceneBase
 
         End Try
 
+    End Function
+
+    Private Shared Function CopyIDs(ByVal Source As BelroZa.XMLClasses.clsCollection(Of Integer)) As BelroZa.XMLClasses.clsCollection(Of Integer)
+        Dim Result As New BelroZa.XMLClasses.clsCollection(Of Integer)
+        Dim i As Integer
+        For i = 1 To Source.Count
+            Result.Add(Source.Item(i), Source.Item(i))
+        Next i
+        Return Result
     End Function
 
     ''' <summary>
