@@ -31,13 +31,13 @@ Public Class clsSceneIO
     Public Function WriteTextFile(Filename As String, Content As String, _
                                   UseSysEncoding As Boolean) As Boolean
 
-        WriteTextFile = clsShared.cFile.WriteTextFile(Filename, Content, False)
+        WriteTextFile = clsShared.cFile.WriteTextFile(Filename, Content, UseSysEncoding)
 
     End Function
 
     Public Function LoadTextFile(Filename As String, ByRef Content As String, _
                                  UseSysEncoding As Boolean) As Boolean
-        LoadTextFile = clsShared.cFile.LoadTextFile(Filename, Content, False)
+        LoadTextFile = clsShared.cFile.LoadTextFile(Filename, Content, UseSysEncoding)
     End Function
 
     Public Sub MkMissingdir(Folder As String)
@@ -122,6 +122,7 @@ Public Class clsSceneRTF
         End Try
 
         ConvertToPlain = Rich1.Text
+        Rich1.Dispose()
 
     End Function
 
