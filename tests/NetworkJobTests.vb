@@ -58,29 +58,38 @@ Public Class NetworkJobTests
     End Sub
 
     ' The program run as a user starts it: an error that a handler leaves unhandled is shown, and
-    ' the program goes on, or ends when the user quits. (Start Server on a port in use fails the
-    ' same way.)
+    ' the program goes on, or ends when the user quits. Start Server on a port in use fails so.
     <Fact>
-    Public Sub MailServerWithAPortThatIsNoNumberShowsTheErrorAndGoesOnOrQuits()
+    Public Sub StartServerOnAPortInUseShowsTheErrorAndGoesOnOrQuits()
         For Each Choice As String In {"&Ignore", "&Abort"}
             Dim ProjectFile As String = MakeNovel()
-            Using Program As New ProjectJobTests.ProgramProcess("""" & ProjectFile & """", "")
-                ' Tools, Backups, Configure SMTP Server.
-                ProjectJobTests.ProgramProcess.Keys("Novel by A. Writer", "alt+t", "Up", "Up", "Up", "Up", "Up", "Up", "Right", "Up", "Up", "Up", "Return")
-                Assert.True(ProjectJobTests.ProgramProcess.ClickOn("25"))
-                ProjectJobTests.ProgramProcess.Keys("Edit Server", "ctrl+a", "a", "b", "c")
-                Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Ok"))
-                ' The error's window: Ignore goes on, Abort quits.
-                Assert.True(ProjectJobTests.ProgramProcess.ClickOn(Choice))
-                If Choice = "&Abort" Then
-                    Assert.True(Program.Running.WaitForExit(30000))
-                Else
-                    Assert.True(ProjectJobTests.ProgramProcess.ClickOn("Cancel"))
-                    Threading.Thread.Sleep(1000)
-                    Assert.NotEqual("", ProjectJobTests.ProgramProcess.FindWindow("Novel by A. Writer"))
-                    Assert.False(Program.Running.HasExited)
-                End If
-            End Using
+            Dim cShared As New yW5Lib.clsProject
+            cShared.Load(ProjectFile, True)
+            cShared.Collab = True
+            cShared.CriticalSave()
+            cShared.UnlockProject(ProjectFile)
+            Dim Busy As New Net.Sockets.TcpListener(Net.IPAddress.Any, 0)
+            Busy.Start()
+            Try
+                Using Program As New ProjectJobTests.ProgramProcess("""" & ProjectFile & """", "ServerPort=" & CType(Busy.LocalEndpoint, Net.IPEndPoint).Port, Collab:=True)
+                    ' Tools, Collaboration, and a click on the newest menu's first item, Start Server
+                    ' (Mono would end the program on an error in an item chosen with the keyboard).
+                    ProjectJobTests.ProgramProcess.Keys("Novel by A. Writer", "alt+t", "Up", "Up", "Up", "Up", "Up", "Up", "Right")
+                    Dim Submenu As String = ProjectJobTests.ProgramProcess.XDoTool("search --onlyvisible --name """"").Split(CChar(vbLf)).Last
+                    ProjectJobTests.ProgramProcess.XDoTool("mousemove --window " & Submenu & " 20 10 click 1")
+                    ' The error's window: Ignore goes on, Abort quits.
+                    Assert.True(ProjectJobTests.ProgramProcess.ClickOn(Choice))
+                    If Choice = "&Abort" Then
+                        Assert.True(Program.Running.WaitForExit(30000))
+                    Else
+                        Threading.Thread.Sleep(1000)
+                        Assert.NotEqual("", ProjectJobTests.ProgramProcess.FindWindow("Novel by A. Writer"))
+                        Assert.False(Program.Running.HasExited)
+                    End If
+                End Using
+            Finally
+                Busy.Stop()
+            End Try
         Next
     End Sub
 

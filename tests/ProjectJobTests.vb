@@ -453,17 +453,19 @@ Public Class ProjectJobTests
     End Sub
 
     ' The program run as its own process, as a user starts it, in the test's display: a settings
-    ' folder of its own with the given INI lines, the arguments given. Exit and /EBOOK end the
-    ' process, so they are tested this way; a program left running is ended at Dispose.
+    ' folder of its own with the given INI lines (and EnableCollab.ini with Collab), the arguments
+    ' given. Exit and /EBOOK end the process, so they are tested this way; a program left running is
+    ' ended at Dispose.
     Friend NotInheritable Class ProgramProcess
         Implements IDisposable
 
         Public ReadOnly DataPath As String = Path.Combine(NewFolder(), "yWriter6")
         Public ReadOnly Running As Process
 
-        Public Sub New(ByVal Arguments As String, ByVal Settings As String)
+        Public Sub New(ByVal Arguments As String, ByVal Settings As String, Optional ByVal Collab As Boolean = False)
             Directory.CreateDirectory(DataPath)
             File.WriteAllText(Path.Combine(DataPath, "yWriter6.ini"), Settings)
+            If Collab Then File.WriteAllText(Path.Combine(DataPath, "EnableCollab.ini"), "")
             ProgramWindow.ShellOpened()
             Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "yWriter6.exe") & """ " & Arguments) With {.UseShellExecute = False}
             Info.EnvironmentVariables("XDG_CONFIG_HOME") = Path.GetDirectoryName(DataPath)

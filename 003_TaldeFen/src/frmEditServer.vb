@@ -48,10 +48,15 @@ Partial Public Class frmEditServer
     End Sub
 
     Private Sub cmdOk_Click(sender As System.Object, e As System.EventArgs) Handles cmdOk.Click
+        Dim newPort As Integer
+        If Not Integer.TryParse(txtPort.Text, newPort) Then
+            txtPort.Focus()
+            Exit Sub
+        End If
         cServer.Address = txtAddress.Text
         cServer.AuthorisationRqd = chkAuth.Checked
         cServer.Password = txtPassword.Text
-        cServer.Port = CInt(txtPort.Text)
+        cServer.Port = newPort
         cServer.SSLRqd = chkSSL.Checked
         cServer.Title = txtTitle.Text
         cServer.Username = txtUsername.Text
