@@ -37,7 +37,7 @@ Public Class clsNetClient
             If GetClientSocket() Then
                 ' Now we have to login
                 Dim strResponse = GetString()
-                If Not strResponse.StartsWith("+OK", StringComparison.CurrentCultureIgnoreCase) Then
+                If strResponse Is Nothing OrElse Not strResponse.StartsWith("+OK", StringComparison.CurrentCultureIgnoreCase) Then
                     Throw New Exception("Invalid server response: " + strResponse)
                 End If
 
@@ -79,7 +79,7 @@ Public Class clsNetClient
         SendString("user " & m_credential.User)
         SendString("pass " & m_credential.Password)
         Dim strResponse As String = GetString()
-        If Not strResponse.StartsWith("+OK", StringComparison.CurrentCultureIgnoreCase) Then
+        If strResponse Is Nothing OrElse Not strResponse.StartsWith("+OK", StringComparison.CurrentCultureIgnoreCase) Then
             Throw New Exception("Name not accepted")
         End If
         Return True
