@@ -93,6 +93,8 @@ Public Class clsSocket
     Public Function Connect(ByVal Username As String, ByVal Password As String, ByVal Server As String, ByVal Port As Integer) As Boolean
 
         ' Cleared first so that a failed attempt leaves the instance reported as closed.
+        If mSocket IsNot Nothing Then mSocket.Close()
+        If TCP1 IsNot Nothing Then TCP1.Close()
         mSocket = Nothing
 
         mCredential = New clsCredentials(Username, Password, Server, CStr(Port), False)
@@ -172,6 +174,7 @@ Public Class clsSocket
             End If
         End While
         mSocket.Flush()
+        retVal = True
         Return retVal
     End Function
 
