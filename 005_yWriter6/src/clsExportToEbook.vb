@@ -179,7 +179,7 @@ Public Class clsExportToEbook
                                 Try
                                     TextBox.Rtf = modSubs.RTFWithParsedVars(cProject, scIn, modVariables.eFinalExportType.Ebook)
                                 Catch ex As Exception
-                                    TextBox.Text = scIn.TextRTF
+                                    If clsRTF.IsRTF(scIn.TextRTF) Then TextBox.Rtf = scIn.TextRTF Else TextBox.Text = scIn.TextRTF
                                 End Try
                                 strText = TextBox.Rtf
                                 ' Scenes whose plain text starts with "<tex>" (any case) are left
