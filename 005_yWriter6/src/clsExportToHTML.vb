@@ -166,6 +166,7 @@ Public Class clsExportToHTML
             SJVars.clsShared.cFile.RunFile(sFileName)
 
         Catch ex As Exception
+            SJVars.clsShared.cSubs.NormalMouse()
             SJVars.clsShared.cLog.ShowMinorError(ex, System.Reflection.MethodBase.GetCurrentMethod, False)
         End Try
 
