@@ -50,6 +50,7 @@ Public Class clsExportToText
         StrmFile.WriteLine(cProject.ExportAsText(boolSaveSummaries, boolSaveUnused))
 
         StrmFile.Close()
+        StrmFile = Nothing
 
         ' Opens the project folder, which is not necessarily the folder of the chosen file.
         Call clsShared.cFile.RunFile(cProject.ProjectPath())
@@ -59,8 +60,21 @@ L0:
 
         clsShared.cLog.AddAction(Err.Number & " " & Err.Description & " in CombineFiles", "", "")
 
-        Resume Next
+        DiscardOutput(StrmFile, Filename)
+        Exit Sub
 
+    End Sub
+
+    Private Sub DiscardOutput(StrmFile As System.IO.StreamWriter, Filename As String)
+        If StrmFile Is Nothing Then Exit Sub
+        Try
+            StrmFile.Close()
+        Catch
+        End Try
+        Try
+            System.IO.File.Delete(Filename)
+        Catch
+        End Try
     End Sub
 
 End Class
