@@ -332,8 +332,8 @@ Public Class PrintJobTests
             Program.Project.WordTargetEndDate = Now.Date.AddDays(4)
             Program.Main.mnuDailyWritingTargetToolStripMenuItem.PerformClick()
             Dim Rows = Report("Daily Writing Target").SkipWhile(Function(l) Not l.StartsWith("Date ")).Skip(1).TakeWhile(Function(l) Not l.StartsWith("Lorbeto")).ToArray
-            ' 21 words written; 1000 more over four days, and one more row for the day after.
-            Assert.Equal(Enumerable.Range(0, 5).Select(Function(i) CStr(Now.Date.AddDays(1 + i)) & " 250 " & (250 * (i + 1))), Rows)
+            ' 21 words written; 1000 more over four days, one row each.
+            Assert.Equal(Enumerable.Range(0, 4).Select(Function(i) CStr(Now.Date.AddDays(1 + i)) & " 250 " & (250 * (i + 1))), Rows)
 
             Program.AnswerMessage("How many words do you want to write today?", "OK", Input:="1200")
             Program.AnswerMessage("How many words per hour?", "OK", Input:="500")

@@ -49,8 +49,8 @@ Public Class clsPrintDailyWritingTarget
     ' For example, a 50000 target with 5000 written and 10 days gives 4500 a day. A DaysLeft of 0
     ' makes CInt raise, so DailyTarget stays 0.
     DailyTarget = CInt((TotalWords - WordsLeft) / DaysLeft)
-    ' Runs from 0 to DaysLeft, so the table has DaysLeft+1 rows.
-    For I = 0 To DaysLeft
+    ' Runs from 0 to DaysLeft-1, so the table has DaysLeft rows.
+    For I = 0 To DaysLeft - 1
       CumulativeTotal += DailyTarget
       Report.OpenRow("")
       Report.AddCell(StartDate.AddDays(I).Date, "")
