@@ -17,11 +17,13 @@ Public Class clsPrintFullSynopsis
     F.EnableTagFilter()
     F.EnableVPFilter()
     F.ShowDialog()
-    If F.Cancelled Then Exit Sub
+    If F.Cancelled Then
+      F.Dispose()
+      Exit Sub
+    End If
     ChapIDs = F.PickedIDs
     clsShared.cSubs.BusyMouse()
     Dim cReport As New clsReport(clsShared.cLog, clsShared.cSettings, "Expanded Synopsis of " + cProject.Title)
-    Dim CurrentChapterTitle As String = ""
     cReport.AddTitle()
     If F.WithUnused = False Then cReport.AddCentered("Does not include any scenes or chapters marked as 'Unused'")
     If F.VPID > 0 Then cReport.AddCentered("Only includes scenes with '" + cProject.CharByID(F.VPID).Title + "' as viewpoint character")
@@ -31,6 +33,7 @@ Public Class clsPrintFullSynopsis
     ' Chapters follow the picked order. An empty chapter always gets a row, whatever the filters.
     For Each ChapID As Integer In ChapIDs
       Dim cChapter As clsChapter = cProject.Chapters.ChapterByID(ChapID)
+      Dim ChapterRowAdded As Boolean = False
       If cChapter.SceneCount = 0 Then
         cReport.OpenRow("")
         cReport.AddCell(cChapter.ShortTitle(), "")
@@ -48,12 +51,12 @@ Public Class clsPrintFullSynopsis
           Dim cVPChar As clsCharacter = cProject.CharByID(cScene.ViewPointID)
           ' The chapter row is added only before the first scene that passes the filters, so a
           ' chapter whose scenes are all filtered out gets no row.
-          If CurrentChapterTitle <> cChapter.Title Then
+          If Not ChapterRowAdded Then
             cReport.OpenRow("")
             cReport.AddCell(cChapter.ShortTitle(), "")
             cReport.AddCell(cProject.ChapterWordcount(cChapter.ID, False) & " words<br />" & cChapter.Notes, "")
             cReport.AddCell("", "")
-            CurrentChapterTitle = cChapter.Title
+            ChapterRowAdded = True
             cReport.CloseRow()
           End If
           cReport.OpenRow("")
@@ -78,6 +81,7 @@ Public Class clsPrintFullSynopsis
     cReport.Show()
     RaiseEvent PrintProgress("Printing Complete")
     clsShared.cSubs.NormalMouse()
+    F.Dispose()
     Exit Sub
 ErrHandler:
     clsShared.cLog.AddAction(Err, MethodBase.GetCurrentMethod)
