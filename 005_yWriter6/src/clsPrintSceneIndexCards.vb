@@ -90,6 +90,7 @@ Public Class clsPrintSceneIndexCards
   End Sub
 
   Private Sub PrintDoc_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDoc.BeginPrint
+    ResetVariables()
   End Sub
   Private Sub PrintDoc_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles PrintDoc.Disposed
   End Sub
@@ -227,7 +228,7 @@ Public Class clsPrintSceneIndexCards
       G.DrawRectangle(P, L, T, CardW, CardH)
       Heading = Chapter.Title + "." + Chapter.SceneIndex(Scene.ID).ToString + ") "
       If SceneTitle <> "" Then Heading += SceneTitle.Trim + " "
-      If Heading = "" Then Heading = "(No title)"
+      If SceneTitle = "" Then Heading += "(No title) "
       Heading += "(" + Wordcount.ToString + " words)" + vbCrLf + "---" + vbCrLf
       Heading += Summary
       Dim ValSize As SizeF = G.MeasureString(Heading, F)
