@@ -97,7 +97,7 @@ Public Class clsPrintSceneList
         Dim frmPick As frmPickChapters
         frmPick = New frmPickChapters(cProject)
         frmPick.ShowDialog()
-        If frmPick.Cancelled Then Exit Sub
+        If frmPick.Cancelled Then frmPick.Dispose() : Exit Sub
         Dim cIDs As clsCollection(Of Integer) = frmPick.PickedIDs
 
         clsShared.cSubs.BusyMouse()
@@ -148,8 +148,7 @@ Public Class clsPrintSceneList
                 Next
             End If
         Next
-        cRep.CloseCell()
-        cRep.CloseRow()
+        frmPick.Dispose()
         cRep.CloseTable()
         cRep.AddFooter(Lorbeto.App.Title)
         ' Printed stays False when every scene was filtered out, so no empty report is shown.
