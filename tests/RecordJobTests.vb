@@ -709,6 +709,16 @@ Public Class RecordJobTests
             ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
             Done()
             Assert.DoesNotContain("Hero", File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML")))
+            ' Okay after a deletion keeps it deleted.
+            Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
+                                                              f.ListVar.SelectedItems.Clear()
+                                                              f.ListVar.SelectedIndex = f.ListVar.FindStringExact("Villain")
+                                                              ProgramWindow.Press(f, "Delete Selected")
+                                                              ProgramWindow.Press(f, "Okay")
+                                                          End Sub)
+            ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
+            Done()
+            Assert.DoesNotContain("Villain", File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML")))
         End Using
     End Sub
 

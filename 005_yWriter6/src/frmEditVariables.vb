@@ -114,6 +114,8 @@ Public Class frmEditVariables
         Next
         ' Rebuilding the list also clears and refills the combo.
         FillList()
+        txtVariable.Text = ""
+        txtValue.Text = ""
     End Sub
 
     Private Sub cmdOkay_Click(sender As Object, e As EventArgs) Handles cmdOkay.Click
