@@ -219,6 +219,8 @@ Partial Friend Class frmEditor
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
             Exit Sub
+        Finally
+            rTmp.Dispose()
         End Try
     End Sub
 
@@ -253,6 +255,8 @@ Partial Friend Class frmEditor
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
             Exit Sub
+        Finally
+            rTmp.Dispose()
         End Try
     End Sub
 
@@ -567,10 +571,10 @@ Partial Friend Class frmEditor
         Dim sClipboard As String = txtMain.SelectedRtf
         Call StoreSnap(True)
         Try
-            ' The selection is removed before the clipboard is written.
-            txtMain.SelectedText = ""
+            ' The clipboard is written before the selection is removed.
             Clipboard.Clear()
             Clipboard.SetText(sClipboard)
+            txtMain.SelectedText = ""
         Catch ex As Exception
         End Try
     End Sub
