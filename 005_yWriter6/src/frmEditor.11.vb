@@ -84,7 +84,9 @@ Partial Friend Class frmEditor
         Dim tmp As String = My.Computer.FileSystem.GetTempFileName
         ' GetTempFileName supplies a unique name, and its extension is replaced with .txt before
         ' writing.
+        Dim sEmptyTmp As String = tmp
         tmp = clsShared.cFile.FileWithoutExt(tmp) & ".txt"
+        System.IO.File.Delete(sEmptyTmp)
         clsShared.cFile.WriteTextFile(tmp, sReverse.ToString, True)
         clsShared.cFile.RunFile(tmp)
     End Sub
