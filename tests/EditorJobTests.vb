@@ -444,6 +444,11 @@ Public Class EditorJobTests
             ' Nothing further to redo: the text stays.
             Raise(Editor.txtMain, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.Y))
             Assert.Equal("Version two, a good deal longer than the first one was.", Editor.txtMain.Text.TrimEnd)
+            ' With the right Ctrl key left for DBCS entry, Ctrl+Z still undoes.
+            Editor.UseRightctrlForDBCSEntryToolStripMenuItem.PerformClick()
+            Raise(Editor.txtMain, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.Z))
+            Raise(Editor.txtMain, "OnKeyUp", New KeyEventArgs(Keys.Control Or Keys.Z))
+            Assert.Equal("Version one.", Editor.txtMain.Text.TrimEnd)
         End Using
     End Sub
 

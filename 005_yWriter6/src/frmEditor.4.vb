@@ -115,6 +115,7 @@ DoSplit_Error:
         HashList.Clear()
         cSubs.NormalMouse()
         Call cFrmTop20.ShowDialog()
+        cFrmTop20.Dispose()
 
         Exit Sub
 mnuTop20_Click_Error:
@@ -541,7 +542,7 @@ ShowSceneWordCount_Error:
     Private Sub txtMain_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMain.KeyDown
 
         ' When the right Control key is not in use, its keystrokes are ignored entirely.
-        If UseRightControl = False And ((eventArgs.KeyData And Keys.RControlKey) <> 0) Then
+        If UseRightControl = False And eventArgs.KeyCode = Keys.RControlKey Then
             Exit Sub
         End If
         Try
@@ -601,10 +602,10 @@ ShowSceneWordCount_Error:
     Private Sub txtMain_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMain.KeyUp
 
 
-        If UseRightControl = False And ((eventArgs.KeyData And Keys.RControlKey) <> 0) Then
+        If UseRightControl = False And eventArgs.KeyCode = Keys.RControlKey Then
             Exit Sub
         End If
-        If UseRightControl = False And ((eventArgs.KeyData And Keys.RMenu) <> 0) Then
+        If UseRightControl = False And eventArgs.KeyCode = Keys.RMenu Then
             Exit Sub
         End If
         If eventArgs.Alt Then Exit Sub
@@ -622,7 +623,10 @@ ShowSceneWordCount_Error:
                 Case Keys.W
                     'Handy Word function, including the preceding space. Always hated selecting that sometimes.
                     eventArgs.SuppressKeyPress = True
-                    txtMain.Find(" ,;:.?!", RichTextBoxFinds.None)
+                    If txtMain.SelectionStart < txtMain.TextLength Then
+                        Dim WordEnd As Integer = txtMain.Find(" ,;:.?!".ToCharArray(), txtMain.SelectionStart + 1)
+                        If WordEnd > txtMain.SelectionStart Then txtMain.Select(txtMain.SelectionStart, WordEnd - txtMain.SelectionStart)
+                    End If
                 Case Else
                     'Do nothing
             End Select
@@ -695,15 +699,15 @@ ShowSceneWordCount_Error:
         CurrentSensitive = Sensitive
         StartPos = txtMain.SelectionStart
         If StartPos = Len(txtMain.Text) Then AtEnd = True
-        ' A caret at index 0 or 1 leaves nothing to search before it, so this counts as not found.
-        If StartPos > 1 Then
+        ' A caret at index 0 leaves nothing to search before it, so this counts as not found.
+        If StartPos > 0 Then
             If Sensitive Then
-                ' Searching from one before the caret skips the match that is currently selected.
-                ' A selection at index 10 is a match at 1-based position 11; searching from 9 only
-                ' allows matches inside characters 1 to 9.
-                StartPos = InStrRev(txtMain.Text, SearchString, StartPos - 1)
+                ' Searching from the caret skips the match that is currently selected.
+                ' A selection at index 10 is a match at 1-based position 11; searching from 10 only
+                ' allows matches inside characters 1 to 10.
+                StartPos = InStrRev(txtMain.Text, SearchString, StartPos)
             Else
-                StartPos = InStrRev(LCase(txtMain.Text), LCase(SearchString), StartPos - 1)
+                StartPos = InStrRev(LCase(txtMain.Text), LCase(SearchString), StartPos)
             End If
         Else
             StartPos = 0
