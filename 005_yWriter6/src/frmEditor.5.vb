@@ -15,6 +15,8 @@ Partial Friend Class frmEditor
         CurrentSearchString = SearchString
         CurrentSensitive = Sensitive
         found = start
+        ' With the caret at the very top and nothing selected, the search starts at the first character.
+        If start = 1 And txtMain.SelectionLength = 0 Then found = 0
         If Sensitive Then
             found = InStr(found + 1, txtMain.Text, SearchString)
         Else
@@ -27,7 +29,7 @@ Partial Friend Class frmEditor
             ' offering to wrap.
             If start > 2 Then
                 If cLang.TransMsgBox("Search string not found. Start at top?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    txtMain.SelectionStart = 1
+                    txtMain.Select(0, 0)
                     Find_DoFind(SearchString, Sensitive)
                 End If
             Else
@@ -60,6 +62,8 @@ ErrHandler:
 
         start = txtMain.SelectionStart + 1
         found = start
+        ' With the caret at the very top and nothing selected, the search starts at the first character.
+        If start = 1 And txtMain.SelectionLength = 0 Then found = 0
         If Sensitive Then
             found = InStr(found + 1, txtMain.Text, SearchString)
         Else
@@ -69,11 +73,11 @@ ErrHandler:
         If found > 0 Then
             ReplaceAt(found - 1, SearchString, ReplaceWith)
         Else
-            ' After a wrap, SelectionStart is 1, so start is 2. A second miss therefore reports
+            ' After a wrap, SelectionStart is 0, so start is 1. A second miss therefore reports
             ' "No more matches" instead of asking again, which ends the recursion.
             If start > 2 Then
                 If cLang.TransMsgBox("Search string not found. Start at top?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    txtMain.SelectionStart = 1
+                    txtMain.Select(0, 0)
                     Find_DoReplace(SearchString, ReplaceWith, Sensitive)
                 End If
             Else
@@ -124,8 +128,8 @@ ErrHandler:
                 Else
                     found = InStr(found + len_search, txtMain.Text, SearchString, CompareMethod.Text)
                 End If
-                ' This stops the loop if a search ever fails to move forward.
-                If found <= LastFound Then
+                ' This stops the loop if a search ever moves backward.
+                If found < LastFound Then
                     Exit While
                 End If
             End While
