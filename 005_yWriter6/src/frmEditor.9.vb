@@ -391,6 +391,7 @@ Partial Friend Class frmEditor
                     SJVars.cHtml.StripBetweenTags(strText, "<rtf url", "/url>")
 
                     TempSpch.StoreTextFile(strText)
+                    RemoveHandler TempSpch.SpeakCompleted, AddressOf TempSpch_SpeakCompleted
                     AddHandler TempSpch.SpeakCompleted, AddressOf TempSpch_SpeakCompleted
                     TempSpch.Start()
 
@@ -500,7 +501,7 @@ Partial Friend Class frmEditor
         Try
             Dim dttNew As Date, dttDefault As Date
             dttDefault = cProject.MRUSpecificDate
-            If dttDefault.Year = 0 Then dttDefault = Now
+            If dttDefault = Date.MinValue Then dttDefault = Now
             dttNew = cGetDate.GetDate("Date of scene", dttDefault)
             ' Date.FromOADate(0) is treated here as "no date chosen", and the label and MRU date
             ' are then left unchanged.
