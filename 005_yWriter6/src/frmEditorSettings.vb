@@ -72,6 +72,6 @@ Friend Class frmEditorSettings
 	End Sub
 
 	Private Sub cmdDefaultThes_Click(sender As Object, e As EventArgs) Handles cmdDefaultThes.Click
-		txtThesURL.Text = "http://thesaurus.reference.com/search?q=@@@&db=roget"
+		txtThesURL.Text = "http://thesaurus.reference.com/search?q=@@@"
 	End Sub
 End Class
