@@ -60,7 +60,7 @@ Public Class frmExportCustom
 			arrID = Strings.Split(e.Data.GetData(DataFormats.Text), Chr(9))
 			For Each strID As String In arrID
 				If strID.Length > 0 Then
-					intID = CType(strID, Integer)
+					If Not Integer.TryParse(strID, intID) Then Continue For
 					' IDs not belonging to a chapter of this project are ignored.
 					If cProject.Chapters.Contains(intID) Then
 						' Dragging within the export list drops IDs already present, so this check
@@ -138,7 +138,7 @@ Public Class frmExportCustom
 			arrID = Strings.Split(e.Data.GetData(DataFormats.Text), Chr(9))
 			For Each strID As String In arrID
 				If strID.Length > 0 Then
-					intID = CType(strID, Integer)
+					If Not Integer.TryParse(strID, intID) Then Continue For
 					If cProject.Chapters.Contains(intID) Then
 						If colExpIDs.Contains(strID) Then
 							colExpIDs.Remove(strID)
