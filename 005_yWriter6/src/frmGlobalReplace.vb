@@ -85,15 +85,14 @@ LoadError:
 
                     'Just to show how many matches we've found
                     Try
-                        Dim i As Integer = sMarkup.IndexOf(txtLookfor.Text)
+                        Dim i As Integer = sMarkup.IndexOf(txtLookfor.Text, If(Sensitive, StringComparison.Ordinal, StringComparison.CurrentCultureIgnoreCase))
                         ' The length check stops the count at once for an empty search text, which
                         ' would otherwise match at every position.
                         While i >= 0 AndAlso txtLookfor.Text.Length > 0
                             iCount += 1
-                            ' Searching again from i + 1 counts overlapping matches: "aa" in "aaa"
-                            ' counts 2, though Replace changes only 1. The count also matches case
-                            ' exactly, whatever the checkbox says.
-                            i = sMarkup.IndexOf(txtLookfor.Text, i + 1)
+                            ' Searching again after the end of the match skips overlapping matches,
+                            ' as Replace does, and the count follows the checkbox for case.
+                            i = sMarkup.IndexOf(txtLookfor.Text, i + txtLookfor.Text.Length, If(Sensitive, StringComparison.Ordinal, StringComparison.CurrentCultureIgnoreCase))
                         End While
 
                     Catch ex As Exception
@@ -130,6 +129,7 @@ LoadError:
             clsShared.cLang.TransMsgBox("Replaced @1@ occurrences", MsgBoxStyle.OkOnly, "", CStr(iCount))
 
         Catch ex As Exception
+            clsShared.cSubs.NormalMouse()
             MsgBox("Error during search/replace. Please check the log for more info.")
             clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
