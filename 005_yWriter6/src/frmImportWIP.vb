@@ -3,7 +3,8 @@ Imports SJVars
 Friend Class frmImportWIP
 	Inherits System.Windows.Forms.Form
 
-	Public Cancelled As Boolean
+	' Closing the dialog any way but OK counts as cancelled.
+	Public Cancelled As Boolean = True
 
     Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
         If WIPOK() Then
