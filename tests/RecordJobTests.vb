@@ -357,6 +357,10 @@ Public Class RecordJobTests
             Pick(Main.ListItemsAll, "Lantern")
             Drag(Main, "DraggingItems", Main.ListItemsAll, Main.ListItemsUsed, DragDropEffects.Copy)
             Assert.Equal(1, Storm.ItemCount)
+            ' A character dragged onto the items is refused (Tom and Lantern share ID 1).
+            Pick(Main.ListCharUsed, "Tom")
+            Drag(Main, "DraggingChar", Main.ListCharUsed, Main.ListItemsAll, DragDropEffects.Move)
+            Assert.Equal(1, Storm.ItemCount)
             Pick(Main.ListItemsUsed, "Lantern")
             Drag(Main, "DraggingItems", Main.ListItemsUsed, Main.ListItemsAll, DragDropEffects.Move)
             Assert.Equal(0, Storm.ItemCount)

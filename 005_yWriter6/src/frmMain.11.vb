@@ -166,6 +166,7 @@ HandleErr:
             For i = 0 To ItemKeys.Length - 1
                 Sc.RemoveItemByID(ItemKeys(i))
             Next
+            Sc.TriggerSaveEvent()
         Next
         cFill.FillItemsInScene(cProject, ListItemsUsed, DisplayedSceneID)
         Exit Sub
@@ -176,7 +177,10 @@ HandleErr:
 
     Private Sub ListItemsAll_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListItemsAll.DragOver
         Try
-            If DraggingItems = False Then e.Effect = DragDropEffects.None
+            If DraggingItems = False Then
+                e.Effect = DragDropEffects.None
+                Exit Sub
+            End If
             If e.Data.GetDataPresent(DataFormats.StringFormat, False) Then e.Effect = DragDropEffects.Move
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
