@@ -187,14 +187,27 @@ Public Class ImportJobTests
 
     <Fact>
     Public Sub IM9_AppendAnotherProject()
+        ' The appended project has three chapters, so the new ID of its first (3) is the ID its
+        ' third had.
+        Dim Source As String = MakeNovel(True)
+        Dim cSource As New clsProject
+        cSource.Load(Source, True)
+        cSource.SceneByID(cSource.AddNewScene(cSource.AddNewChapter())).Title = "Epilogue"
+        cSource.CriticalSave()
+        cSource.UnlockProject(Source)
         Using Program As New ProgramWindow(MakeNovel())
-            Program.AnswerFile(MakeNovel(True))
+            Program.AnswerFile(Source)
             Program.Main.AppendYWriter5ProjectToolStripMenuItem.PerformClick()
             Dim cProject As clsProject = Program.Project
-            Assert.Equal({"Chapter 1", "Chapter 2", "Chapter 1", "Chapter 2"}, Titles(cProject))
-            Assert.Equal(4, Program.Main.ListChapters.Items.Count)
-            Assert.Equal(6, cProject.SceneCount)
+            Assert.Equal({"Chapter 1", "Chapter 2", "Chapter 1", "Chapter 2", "Chapter 3"}, Titles(cProject))
+            Assert.Equal(5, Program.Main.ListChapters.Items.Count)
+            Assert.Equal(7, cProject.SceneCount)
             Assert.Equal("Ann ran down the quay with the lantern.", SceneText(cProject, 4, 1))
+            ' Each appended scene belongs to the chapter that lists it.
+            For k As Integer = 3 To 5
+                Dim Chapter As clsChapter = cProject.Chapters.ChapterByIndex(k)
+                Assert.Equal(Chapter.ID, cProject.SceneByID(Chapter.SceneIDByIndex(1)).BelongsToChID)
+            Next
             ' Characters with the same ID and title count as the same character.
             Assert.Equal(2, cProject.CharCount)
             Assert.Equal("Ann", cProject.CharByID(cProject.SceneByID(cProject.Chapters.ChapterByIndex(4).SceneIDByIndex(1)).ViewPointID).Title)

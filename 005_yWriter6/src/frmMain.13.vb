@@ -326,6 +326,7 @@ Partial Friend Class frmMain
                 For Each cTempChapter2 In cChapCol
                     If cTempScene.BelongsToChID = cTempChapter2.ID Then
                         cTempScene.BelongsToChID = cTempChapter2.Tags
+                        Exit For
                     End If
                 Next
             End If
