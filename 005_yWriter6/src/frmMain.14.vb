@@ -395,8 +395,9 @@ EndSub:
 
     Private Sub DisplaySceneGridToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSceneGrid.Click
 
-        Dim fSceneGrid As New frmSceneGrid(cProject)
-        fSceneGrid.ShowDialog()
+        Using fSceneGrid As New frmSceneGrid(cProject)
+            fSceneGrid.ShowDialog()
+        End Using
 
     End Sub
 
