@@ -222,6 +222,7 @@ Partial Friend Class frmMain
         Dim SceneText As New RichTextBox
 
         If SearchString = "" Then
+            SceneText.Dispose()
             ShowFind()
             Exit Sub
         End If
@@ -271,15 +272,15 @@ Partial Friend Class frmMain
                     If Stepping = -1 Then
                         ' Zero means a fresh scene, so the backward search starts from the end of
                         ' the text.
-                        If SearchLoc = 0 Then SearchLoc = sSearchText.Length
+                        If SearchLoc = 0 Then SearchLoc = sSearchText.Length + 1
                         ' At position 1 or less there is no earlier text left to search, so the
                         ' scene counts as exhausted.
                         If SearchLoc > 1 Then
                             If UseRegex Then
                                 Dim myRegex = SearchString.Substring(7)
-                                Dim match = New Regex(myRegex, RegexOptions.RightToLeft).Match(sSearchText, SearchLoc)
+                                Dim match = New Regex(myRegex, RegexOptions.RightToLeft).Match(sSearchText, SearchLoc - 1)
                                 If match.Success Then
-                                    SearchLoc = match.Index - 1
+                                    SearchLoc = match.Index + 1
                                     SearchRegexFound = match.Value
                                 Else
                                     SearchLoc = 0
@@ -388,6 +389,9 @@ Partial Friend Class frmMain
             SuppressUpdate = False
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod())
+        Finally
+            SuppressUpdate = False
+            SceneText.Dispose()
         End Try
     End Sub
 
