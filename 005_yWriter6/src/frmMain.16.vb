@@ -55,6 +55,7 @@ Partial Friend Class frmMain
                     If (Chapter.Unused = False And Chapter.Type = ChapterTypes.ChapterNormal) Then
                         'Write its title & chapter number to the chapter...
                         ChapterCount += 1
+                        SceneCount = 0
                         rtfTitle.Text = vbCrLf & vbCrLf & vbCrLf & Chapter.Title & vbCrLf & vbCrLf
                         ' Every exported chapter after the first gets a page break ahead of its
                         ' title. This stops the document from opening on a blank page.
@@ -82,8 +83,8 @@ Partial Friend Class frmMain
                                 ' The title was inserted above, so TextLength is at least 1 here
                                 ' and the insertion point is never negative.
                                 rtfChapter.Select(rtfChapter.TextLength - 1, 0)
-                                ' SceneCount is shared across all chapters. The "* * *" separator
-                                ' is therefore left out only before the very first exported scene
+                                ' SceneCount restarts for each chapter. The "* * *" separator
+                                ' is therefore left out before each chapter's first exported scene
                                 ' and before scenes flagged to append to the previous one.
                                 If SceneCount >= 1 AndAlso o_Scene.AppendToPrevious = False Then
                                     rtfTitle.Text = vbCrLf & "* * *" & vbCrLf & vbCrLf
@@ -226,6 +227,7 @@ Partial Friend Class frmMain
     Private Sub HideProjectSplash()
         Try
             RemoveHandler cProject.Progress, AddressOf ProjectProgress
+            RemoveHandler cProject.HideSplash, AddressOf HideProjectSplash
             Splash.Hide()
         Catch ex As Exception
             cLog.AddAction(ex, MethodInfo.GetCurrentMethod)
