@@ -285,6 +285,7 @@ L0:
             ' DoDragDrop blocks until the drop ends and DragOver/DragDrop run inside it, so
             ' DraggingNote has to be set before this call.
             DoDragDrop(New DataObject(DataFormats.StringFormat, NoteIDs), DragDropEffects.Move)
+            DraggingNote = False
         Catch ex As Exception
             cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
 
@@ -452,7 +453,7 @@ Done:
 
     Private Sub ListScenes_MouseDown(eventSender As Object, eventArgs As MouseEventArgs) Handles ListScenes.MouseDown
         Try
-            If eventArgs.Button = MouseButtons.Left AndAlso ((Control.ModifierKeys And Keys.ShiftKey) Or (Control.ModifierKeys And Keys.LControlKey)) <> 0 Then
+            If eventArgs.Button = MouseButtons.Left AndAlso (Control.ModifierKeys And (Keys.Shift Or Keys.Control)) <> 0 Then
                 SuppressUpdate = True
             End If
         Catch ex As Exception
@@ -705,7 +706,10 @@ L0:
             If Not cProject.IsEmpty Then
                 cLog.AddAction("Saving current project " & cProject.FileWithPath)
                 ' Saves before unlocking so the lock is held until the data is written.
-                SaveProject(True)
+                If Not SaveProject(True) Then
+                    cLog.AddAction("Could not close project - save failed.")
+                    Exit Function
+                End If
                 CloseExternalWindows()
 
                 cProject.UnlockProject(cProject.FileWithPath)

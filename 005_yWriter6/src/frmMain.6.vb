@@ -323,7 +323,7 @@ Partial Friend Class frmMain
     Private Sub ImportSceneFileToProject(ByVal V6File As Boolean)
         Try
             If SaveAndContinue("Importing an outline will save the current project and create a new one. Are you sure?") Then
-                CloseProject()
+                If Not CloseProject() Then Exit Sub
                 ' If the outline import fails, the project is closed.
                 If ImportOutlineToScenes(cProject, V6File) Then
                     Dim fnt As String
@@ -353,7 +353,7 @@ Partial Friend Class frmMain
             Dim c As New yW5Lib.clsImportYW3
             If strFilename <> "" Then
                 CloseExternalWindows()
-                CloseProject()
+                If Not CloseProject() Then Exit Sub
                 If c.ImportYW3(cProject, strFilename) Then
                     SaveProject(True)
                     ' Any older .bak is erased first because Rename fails when the target already
@@ -386,7 +386,7 @@ ErrorHandler:
 
                 If strFilename <> "" Then
                     Dim cYW4 As New yW5Lib.clsImportYW4
-                    CloseProject()
+                    If Not CloseProject() Then Exit Sub
                     If cYW4.ImportYW4(cProject, strFilename) Then
                         CloseExternalWindows()
                         SaveProject(True)
@@ -506,7 +506,7 @@ ErrorHandler:
             If SaveAndContinue("Importing a work in progress will save the current project and create a new one. Are you sure?") Then
                 ' The current project is closed before importing, and closed again if the import
                 ' fails.
-                CloseProject()
+                If Not CloseProject() Then Exit Sub
                 If c.ImportWorkInProgress(cProject, V6) Then
                     CloseExternalWindows()
                     Dim fnt As String
