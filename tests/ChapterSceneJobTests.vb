@@ -97,6 +97,7 @@ Public Class ChapterSceneJobTests
             Choose(Program, Program.Main.mnuChapterMultiNew)
             Assert.Equal({"Chapter 1", "Chapter 2", "Chapter 3", "Chapter 4", "Chapter 5"}, ChapterTitles(SavedProject(Program)))
             Assert.Equal(5, Program.Main.ListChapters.Items.Count)
+            Assert.Equal({1, 2, 3, 4, 5}, Program.Project.Chapters.Cast(Of clsChapter).Select(Function(c) c.SortOrder))
             ' More than 100 is refused; a reply that is no number adds none.
             Program.AnswerMessage("How many chapters", "OK", Input:="101")
             Choose(Program, Program.Main.mnuChapterMultiNew)

@@ -212,12 +212,13 @@ Partial Friend Class frmMain
                 Catch
                 End Try
 
+                Dim lngExisting As Integer = cProject.Chapters.Count
                 For i = 1 To lngChapters
                     cChapter = New yW5Lib.clsChapter
                     ' + binds tighter than &, so the number is summed before it is joined. With x
                     ' = 12 and i = 1 the title is "Chapter 13".
                     cChapter.Title = s & x + i
-                    cChapter.SortOrder = lngChapters + i
+                    cChapter.SortOrder = lngExisting + i
                     cProject.AddChapter(cChapter)
                 Next
                 SaveProject(False)
@@ -396,7 +397,7 @@ ErrorHandler:
 
             End If
         Catch ex As Exception
-
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
     End Sub
 
