@@ -119,6 +119,7 @@ Partial Friend Class frmMain
             cHelp.ShowHelp()
 
         Catch ex As Exception
+            cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
 		End Try
 	End Sub
 
@@ -594,6 +595,7 @@ L0:
 
         Catch ex As Exception
 			cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+			If strSingleFile <> "" Then cProject.FileWithPath = strSingleFile
 		End Try
 	End Sub
 
@@ -707,7 +709,7 @@ L0:
                 Storyboard = New frmStoryBoard(cProject)
                 Storyboard.Show()
             Catch ex As Exception
-                cLog.AddAction(exUnableToShow, System.Reflection.MethodBase.GetCurrentMethod())
+                cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
             End Try
 
         End Try
