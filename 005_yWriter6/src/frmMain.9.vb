@@ -123,7 +123,7 @@ Partial Friend Class frmMain
 
         Try
             ChId = SelectedChapterID()
-            If ChId = 0 Then Exit Sub
+            If ChId <= 0 Then Exit Sub
             If EditChapter(cProject, ChId, 0) Then
                 ' List update events are suppressed while the list is rebuilt, then turned back
                 ' on.
@@ -346,6 +346,7 @@ Partial Friend Class frmMain
                     End If
                 Next ListIndex
             End If
+            NewDialog.Dispose()
             NewDialog = Nothing
 
             ' The scene details are redrawn even when the dialog was cancelled.
@@ -379,6 +380,7 @@ Partial Friend Class frmMain
                     cProject.SceneByID(ScID).AddLocationByID(LocID)
                 Next ListIndex
             End If
+            NewDialog.Dispose()
             NewDialog = Nothing
 
             DisplaySelectedScene()
@@ -411,6 +413,7 @@ Partial Friend Class frmMain
                     cProject.SceneByID(ScID).AddItemByID(ItemID)
                 Next ListIndex
             End If
+            NewDialog.Dispose()
             NewDialog = Nothing
 
             DisplaySelectedScene()
