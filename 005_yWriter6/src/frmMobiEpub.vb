@@ -55,6 +55,7 @@ Public Class frmMobiEpub
         ' them.
         txtBlurb.Text = cProjectLocal.DescText
         txtAuthor.Text = cProjectLocal.AuthorName
+        txtPublisher.Text = txtAuthor.Text
         txtTitle.Text = cProjectLocal.Title
         txtAuthorSort.Text = NameToSort(txtAuthor.Text)
     End Sub
