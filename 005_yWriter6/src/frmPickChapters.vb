@@ -149,7 +149,7 @@ Friend Class frmPickChapters
             FillSelectedIDs()
         End If
 
-		If LastFile < FirstFile Then
+		If Not UsePreset AndAlso LastFile < FirstFile Then
 			cLang.TransMsgBox("Last file must come after first file. Please change one or the other.")
 			' cmdOk carries DialogResult.OK from the designer, so resetting it to None keeps the
 			' dialog open for the user to correct the range.
@@ -273,6 +273,7 @@ Friend Class frmPickChapters
 
     Private Sub optChapters_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optChapters.CheckedChanged
         If optChapters.Checked Then
+            cmdAll.Visible = True
             GroupBoxChapters.Visible = True
             GroupBoxPresets.Visible = False
         Else
