@@ -223,6 +223,7 @@ Public Class frmPresets
         Try
             Dim frmEx = New frmMobiEpub(cProject)
             frmEx.ShowDialog()
+            frmEx.Dispose()
             Dim wasExporter = cmbExporters.Text
             ' The exporter list is reread after the settings dialog, because exporters may have
             ' been added or renamed there.
