@@ -510,6 +510,7 @@ procError:
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim f As New WelvoTix.frmClientSettings
         f.ShowDialog()
+        f.Dispose()
         ' Settings are saved after the dialog closes whatever the user chose in it.
         SJVars.clsShared.cSettings.SaveSettings(SETTINGS_FILE)
     End Sub
@@ -517,6 +518,7 @@ procError:
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim f As New WelvoTix.frmServerSettings
         f.ShowDialog()
+        f.Dispose()
         SJVars.clsShared.cSettings.SaveSettings(SETTINGS_FILE)
     End Sub
 End Class
