@@ -34,6 +34,14 @@ Public Class frmSceneGrid
 
     End Sub
 
+    Private Sub frmSceneGrid_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' A closed grid no longer follows the project.
+        RemoveHandler cProject.AddedNewScene, AddressOf cProject_AddedNewScene
+        RemoveHandler cProject.AddedNewChapter, AddressOf cProject_AddedNewChapter
+        RemoveHandler cProject.SavedScene, AddressOf cProject_SavedScene
+        RemoveHandler cProject.SavedChar, AddressOf cProject_SavedChar
+    End Sub
+
     Private Sub FillList()
         On Error GoTo L0
 
@@ -97,7 +105,7 @@ L0:
 
     Private Sub cProject_SavedScene(ByVal ID As Integer)
 
-        SceneToRow(cProject.SceneByID(ID))
+        FillList()
 
     End Sub
 
