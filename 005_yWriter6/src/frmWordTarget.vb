@@ -127,7 +127,7 @@ PROC_ERR:
         ' E.g. (50,000 - 12,500) / 30 days = 1,250 per day. Exactly meeting the target shows 0;
         ' only going past it is reported as achieved.
         wordseach = (SessionAim - WordsDone) / numdays
-        If wordseach < 0 Then
+        If SessionAim - WordsDone < 0 Then
             lblStatus.Text = "Word count achieved"
             g = False
             Exit Sub
