@@ -33,7 +33,11 @@ Module modExportDescriptions
 			Dim File As String = IO.Path.Combine(cProject.ProjectPath, "Auto_Descriptions.txt")
 
 			' The title is written first. Chapter and scene lines are then appended.
-			cFile.SaveTextFile(File, cProject.Title & vbCrLf & vbCrLf, False)
+			If Not cFile.SaveTextFile(File, cProject.Title & vbCrLf & vbCrLf, False) Then
+				cSubs.NormalMouse()
+				cLang.TransMsgBox("Unable to save output file", MsgBoxStyle.Exclamation)
+				Exit Sub
+			End If
 
 			For Each ChID As Integer In ChapterIDList
 				Dim ch As clsChapter = cProject.ChapterByID(ChID)
@@ -64,6 +68,7 @@ Module modExportDescriptions
 
 FuncFailed:
         cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
-        Resume Next
+        cSubs.NormalMouse()
+        Exit Sub
     End Sub
 End Module
