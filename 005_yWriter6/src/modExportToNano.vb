@@ -19,6 +19,10 @@ Module modExportToNano
         fIncludeAll = SJVars.clsShared.cLang.TransMsgBox("Include unused chapters and scenes?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes
 
         swToFile = SJVars.clsShared.cFile.OpenOutputStream(sFileName)
+        If swToFile Is Nothing Then
+            SJVars.clsShared.cLang.TransMsgBox("Could not create output file. Already open in another program?")
+            Exit Sub
+        End If
 
         For Each cChapter In cProject.AllChapters
             If fIncludeAll Or Not cChapter.Unused Then
