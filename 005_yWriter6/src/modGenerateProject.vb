@@ -63,7 +63,7 @@ Module modGenerateProject
                 ' The title ends at the first "." when that comes before the first line break;
                 ' otherwise the first line is the title. For example, "[scene]Arrival. She lands."
                 ' gives the title "Arrival" and the description "She lands.".
-                If InStr(StrScenes(SceneCount), ".") <> 0 And InStr(StrScenes(SceneCount), ".") < InStr(StrScenes(SceneCount), vbCrLf) Then
+                If InStr(StrScenes(SceneCount), ".") <> 0 And (InStr(StrScenes(SceneCount), vbCrLf) = 0 Or InStr(StrScenes(SceneCount), ".") < InStr(StrScenes(SceneCount), vbCrLf)) Then
                     StrSceneBits = Split(StrScenes(SceneCount), ".", 2)
                 Else
                     StrSceneBits = Split(StrScenes(SceneCount), vbCrLf, 2)
