@@ -28,6 +28,7 @@ Module modSaveSynopsis
         oWrite.WriteLine("")
         For Each ChID In IDList
             Ch = cProject.ChapterByID(ChID)
+            ScnUnderWay += 1
             oWrite.WriteLine("")
             oWrite.WriteLine(Ch.Title)
             oWrite.WriteLine("")
