@@ -64,14 +64,15 @@ Public Class ExportJobTests
     <Fact>
     Public Sub EX3_SelectedChaptersWithVariablesFilled()
         Using Program As New ProgramWindow(MakeNovel())
-            Program.Project.cVars.Added(New clsVar With {.Title = "Hero", .DescText = "Captain Tom"})
+            ' A value that holds its own placeholder is put in once.
+            Program.Project.cVars.Added(New clsVar With {.Title = "Hero", .DescText = "Captain [hero]"})
             Program.Project.SceneByID(3).TextRTF = SceneRTF("[Hero] ran down the quay.")
             SelectChapters(Program, 1)
             Dim Target As String = Path.Combine(NewFolder(), "Chosen.rtf")
             Program.AnswerFile(Target)
             Program.Main.ToRTFToolStripMenuItem.PerformClick()
             Dim Text As String = PlainText(Target)
-            InOrder(Text, "Chapter 2", "Captain Tom ran down the quay.")
+            InOrder(Text, "Chapter 2", "Captain [hero] ran down the quay.")
             Assert.DoesNotContain(Arrival, Text)
         End Using
     End Sub

@@ -91,7 +91,9 @@ Module modSubs
         ' run after a failed load.
         On Error GoTo L0
 
+        Dim OldImage As Image = Image2.Image
         Image2.Image = Nothing
+        If OldImage IsNot Nothing Then OldImage.Dispose()
 
         If cFile.FileOnly(Filename) = "" Then Exit Sub
 
@@ -166,6 +168,7 @@ L0:
                 fRTF.Text = RTFContent
             End Try
             RTFWordcount = cText.Wordcount(fRTF.Text, True)
+            fRTF.Dispose()
         Catch ex As Exception
             cLog.AddAction(ex, MethodInfo.GetCurrentMethod)
         End Try
@@ -265,10 +268,10 @@ L0:
             includefile = Mid(includefile, InStr(includefile, "=") + 1)
             includefile = Left(includefile, InStr(includefile, "]") - 1)
             ' Comma-separated parts are expected: file name, "between=(" plus start tag, then end
-            ' tag. More than three parts are refused, so the tags cannot contain commas.
+            ' tag. Any other number of parts is refused, so the tags cannot contain commas.
             If includefile.Contains("between=") Then
                 Dim includefilearray() As String = Split(includefile, ",")
-                If includefilearray.Length > 3 Then
+                If includefilearray.Length <> 3 Then
                     MsgBox("Please don't include extra commas when using the 'between=' keyword")
                     RTFWithParsedVars = Retval
                     Exit Function
@@ -277,7 +280,8 @@ L0:
                 includebefore = includefilearray(1)
                 includeafter = includefilearray(2)
                 includebefore = Replace(includebefore, "between=(", "").Trim
-                includeafter = includeafter.Substring(0, includeafter.Length - 2).Trim
+                includeafter = includeafter.Trim
+                If includeafter.EndsWith(")") Then includeafter = includeafter.Substring(0, includeafter.Length - 1).Trim
                 isselectiveinclude = True
             End If
             If cFile.LoadTextFile(includefile, includefiletext, False) = True Then
@@ -321,8 +325,9 @@ L0:
             If Not (cVar.Title.ToLower.StartsWith("epub_") Or cVar.Title.ToLower.StartsWith("mobi_")) Then
                 ' Repeats until Find returns -1, so every occurrence is replaced. Find without
                 ' options ignores case.
+                Dim SearchStart As Integer = 0
                 Do
-                    idx = RTFHold.Find("[" & cVar.Title & "]")
+                    idx = RTFHold.Find("[" & cVar.Title & "]", SearchStart, RichTextBoxFinds.None)
                     If idx >= 0 Then
                         If cVar.Tags = "1" Then
                             '  Handle inline if
@@ -348,6 +353,7 @@ L0:
                         Else
                             RTFHold.SelectedText = VarContent
                         End If
+                        SearchStart = RTFHold.SelectionStart
 
 
                         RTFHold.SelectionAlignment = AlignHold
@@ -365,7 +371,7 @@ L0:
         Retval = RTFHold.Rtf
 
         'Now parse out current SceneName
-        Retval = Replace(Retval, "[SceneTitle]", Scene.Title)
+        Retval = Replace(Retval, "[SceneTitle]", clsRTF.RTFText(Scene.Title))
 
         RTFWithParsedVars = Retval
 

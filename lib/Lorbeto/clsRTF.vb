@@ -437,7 +437,7 @@ Public Class clsRTF
     ''' A character of code page 1252 above 127 is written as \'xx, any other as \uN?: Mono's reader
     ''' puts a group's formatting in the wrong place next to a \uN among its first characters.
     ''' </summary>
-    Private Shared Function RTFText(ByVal Text As String) As String
+    Public Shared Function RTFText(ByVal Text As String) As String
         Dim sb As New StringBuilder, Ansi As Encoding = Encoding.GetEncoding(1252)
         For Each c As Char In Text
             Select Case c
