@@ -40,6 +40,8 @@ Module modWordUsageCount
 
 		Catch ex As Exception
 			cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
+		Finally
+			cSubs.NormalMouse()
 		End Try
 
 	End Sub
