@@ -144,7 +144,7 @@ Module Compat
 				InstrRev = String1.LastIndexOf(String2)
 			End If
 		Catch ex As Exception
-			InstrRev = 0
+			InstrRev = -1
 		End Try
 
 	End Function
