@@ -315,6 +315,7 @@ Namespace XMLClasses
                 End Try
                 mvarImageFile = cXml.ExtractCData(XMLData, "ImageFile")
                 mvarNotes = cXml.ExtractCData(XMLData, "Notes")
+                mvarSortOrder = cXml.ExtractInt(XMLData, "SortOrder")
 
 
                 ' True only if every extraction ran. On an exception, fields read so far keep
