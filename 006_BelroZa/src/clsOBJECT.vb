@@ -49,14 +49,14 @@ Public Class clsOBJECT
 	'''   Basic function for populating from an XML save file data
 	''' </summary>
 	Public Function CreateFromXML(ByVal XMLData As String) As Boolean
-		' If the base parse throws, False is returned and nothing is logged.
+		' If the base parse throws, False is returned and the exception is logged.
 		CreateFromXML = False
 		Try
 			' Clearing first stops fields from an earlier load surviving a partial parse.
 			Me.Clear()
 			Return Me.BaseCreateFromXML(XMLData)
 		Catch ex As Exception
-
+			cLog.AddAction(ex, GetCurrentMethod)
 		End Try
 	End Function
 End Class
