@@ -95,7 +95,7 @@ Public Class clsOBJECTS
 			Next
 			ItemData = Nothing
 		Catch ex As Exception
-			cLog.AddAction(Err, GetCurrentMethod)
+			cLog.AddAction(ex, GetCurrentMethod)
 			Return False
 		End Try
 	End Function
