@@ -11,7 +11,7 @@ Module modConstXML
     Public Const XMLOpenNoteSetTag As String = "<PROJECTNOTES>"
     Public Const XMLCloseNoteSetTag As String = "</PROJECTNOTES>"
 
-    Public Const XMLOpenWCTag As String = ">:>"
+    Public Const XMLOpenWCTag As String = "<WC>"
     Public Const XMLCloseWCTag As String = "</WC>"
 
     Public Const XMLOpenWCSetTag As String = "<WCLog>"
