@@ -128,7 +128,7 @@ Public Class clsNotes
                     ' to position t.
                     Me.RemoveByID(Note1.ID)
                     If Not Me.Inserted(Note1, t) Then
-                        Me.AddNote(Note1)
+                        Me.Added(Note1)
                         cLog.AddAction("Error while sorting Notes - could not put " & Note1.Title & " back.")
                         Exit Sub
                     End If
