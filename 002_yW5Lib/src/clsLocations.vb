@@ -163,7 +163,7 @@ Public Class clsLocations
                             ' If the insert fails, the entry is appended at the end so it
                             ' stays in the list. The order is left partial and SortOrder is
                             ' not renumbered.
-                            Me.AddLocation(Loc1)
+                            Me.Added(Loc1)
                             cLog.AddAction("Error while sorting Locs - could not put " & Loc1.Title & " back.")
                             Exit Function
                         End If
@@ -193,7 +193,7 @@ Public Class clsLocations
                     Change = False
                     Me.RemoveByID(Loc1.ID)
                     If Not Me.Inserted(Loc1, t) Then
-                        Me.AddLocation(Loc1)
+                        Me.Added(Loc1)
                         cLog.AddAction("Error while sorting Locations - could not put " & Loc1.Title & " back.")
                         Exit Sub
                     End If
