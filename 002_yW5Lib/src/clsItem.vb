@@ -169,7 +169,7 @@ Public Class clsItems
                         RemoveByID(iNextLoc.ID)
                         If Not Inserted(iNextLoc, i) Then
                             ' Put the item back so it isn't lost before giving up.
-                            AddItem(iNextLoc)
+                            MyBase.Added(iNextLoc)
                             clsShared.cLog.AddAction("Error while sorting Items - could not put " & iNextLoc.Title & " back.")
                             Return False
                         End If
@@ -215,7 +215,7 @@ Public Class clsItems
                     bRetry = False
                     RemoveByID(iNextLoc.ID)
                     If Not Inserted(iNextLoc, i) Then
-                        AddItem(iNextLoc)
+                        MyBase.Added(iNextLoc)
                         clsShared.cLog.AddAction("Error while sorting - could not put " & iNextLoc.Title & " back.")
                         Exit Sub
                     End If
