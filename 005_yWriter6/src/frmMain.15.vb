@@ -538,8 +538,13 @@ Partial Friend Class frmMain
         Dim myRandomID As Date = Now
         Randomize(myRandomID.ToOADate)
         ' Int(Rnd() * 100) gives 0 to 99, padded to three digits. For example, 42 becomes
-        ' "ExportedChapters_042.ywc5".
-        NewFile = IO.Path.Combine(ExportPath, "ExportedChapters_" & Format(Int(Rnd() * 100), "000") & ".ywc5")
+        ' "ExportedChapters_042.ywc5"; the number is raised past any name already in the folder.
+        Dim nIdx As Integer = Int(Rnd() * 100)
+        NewFile = IO.Path.Combine(ExportPath, "ExportedChapters_" & Format(nIdx, "000") & ".ywc5")
+        Do While IO.File.Exists(NewFile)
+            nIdx = nIdx + 1
+            NewFile = IO.Path.Combine(ExportPath, "ExportedChapters_" & Format(nIdx, "000") & ".ywc5")
+        Loop
         Dim ChapterIDs As New Collection
         Dim SceneIDs As New Collection
         Dim LocationIDs As New Collection
