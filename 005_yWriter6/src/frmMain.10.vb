@@ -451,7 +451,7 @@ ErrHandler:
 
 		Try
 			intCh = SelectedChapterID()
-			If intCh = 0 Then Exit Sub
+			If intCh <= 0 Then Exit Sub
 
 			For Each ctx As ListViewItem In ListChapters.SelectedItems
 				intCh = ctx.Tag

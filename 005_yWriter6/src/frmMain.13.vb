@@ -106,7 +106,7 @@ Partial Friend Class frmMain
     Private Sub ScenesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ScenesToolStripMenuItem.Click
         Try
             Dim lngChID As Integer = SelectedChapterID()
-            If lngChID = 0 Then
+            If lngChID <= 0 Then
                 cLang.TransMsgBox("Select a chapter first")
                 Exit Sub
             End If

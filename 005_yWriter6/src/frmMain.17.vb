@@ -564,7 +564,7 @@ Partial Friend Class frmMain
     Try
       ID = SelectedChapterID()
 
-      If ID = 0 Then Exit Sub
+      If ID <= 0 Then Exit Sub
 
       cProject.EndFrontmatterChID = ID
 

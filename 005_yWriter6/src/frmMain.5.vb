@@ -617,8 +617,8 @@ L0:
 
 
         Dim thisChapterID As Integer = SelectedChapterID()
-        ' A zero chapter ID means no chapter is selected, and the scene is not created.
-        If thisChapterID = 0 Then Exit Sub
+        ' A chapter ID of zero or less means no chapter is selected, and the scene is not created.
+        If thisChapterID <= 0 Then Exit Sub
 
         'add new scene to this chapter
         CreateNewScene(cProject, thisChapterID, 0, 0)

@@ -158,7 +158,7 @@ Partial Friend Class frmMain
 			Dim lngChapterID As Integer
 
 			lngChapterID = SelectedChapterID()
-			If lngChapterID = 0 Then Exit Sub
+			If lngChapterID <= 0 Then Exit Sub
 
 			cProject.EndBeginningChID = lngChapterID
 
@@ -174,7 +174,7 @@ Partial Friend Class frmMain
 			Dim lngChapterID As Integer
 
 			lngChapterID = SelectedChapterID()
-			If lngChapterID = 0 Then Exit Sub
+			If lngChapterID <= 0 Then Exit Sub
 
 			cProject.EndMiddleChID = lngChapterID
 
@@ -498,7 +498,7 @@ L0:
 			' removed come from SelectedItems below.
 			lngChID = SelectedChapterID()
 
-			If lngChID = 0 Then Exit Sub
+			If lngChID <= 0 Then Exit Sub
 
             If cLang.TransMsgBox("This will remove the selected chapter(s) and their scenes from your project. Are you sure?", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
