@@ -607,9 +607,7 @@ ErrHandler:
 					Dim objScene As clsScene = cProject.SceneByID(intScene)
 
 					objScene.RemoveLocationByID(intLocation)
-
-					' Only the scene currently displayed gets its save event raised.
-					If objScene.ID = mvarSelectedSceneID Then objScene.TriggerSaveEvent()
+					objScene.TriggerSaveEvent()
 
 					UpdateListItemFromScene(ListScenes.Items(CStr(intScene)), intScene)
 				Next
