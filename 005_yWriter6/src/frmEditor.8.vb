@@ -263,6 +263,7 @@ Partial Friend Class frmEditor
             ' targets check that flag before accepting a drop.
             DraggingWhat = True
             DoDragDrop(New DataObject(DataFormats.StringFormat, IDs), Effect)
+            DraggingWhat = False
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try

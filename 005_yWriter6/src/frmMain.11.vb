@@ -264,6 +264,7 @@ HandleErr:
         Next
         ' DoDragDrop returns only when the drag ends, and the drop handlers run before it returns.
         Me.DoDragDrop(New DataObject(DataFormats.StringFormat, selected), Effect)
+        ResetDraggingWhat()
         Exit Sub
 HandleErr:
         cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod())
