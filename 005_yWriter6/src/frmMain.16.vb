@@ -602,10 +602,10 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
             Dim HelpFile As String
             HelpFile = Path.Combine(Lorbeto.App.Path, "help")
             HelpFile = Path.Combine(HelpFile, "index_ger.htm")
-            ' A missing help file or any other error is silently ignored.
+            ' A missing help file or any other error is only logged.
             cHelp.ShowHelp(HelpFile)
         Catch expError As Exception
-
+            cLog.AddAction(expError, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
     End Sub
 #End Region
