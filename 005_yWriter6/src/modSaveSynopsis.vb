@@ -24,6 +24,10 @@ Module modSaveSynopsis
         Dim Sc As clsScene
         Dim Sc2 As clsScene
         Dim oWrite As IO.StreamWriter = cFile.OpenOutputStream(SynopsisFile)
+        If oWrite Is Nothing Then
+            cLang.TransMsgBox("Could not create output file. Already open in another program?")
+            Exit Sub
+        End If
         oWrite.WriteLine(cProject.Title & " synopsis")
         oWrite.WriteLine("")
         For Each ChID In IDList
