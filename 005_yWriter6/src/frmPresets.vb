@@ -68,13 +68,15 @@ Public Class frmPresets
     Private Sub lstExport_DragDrop(sender As Object, e As DragEventArgs) Handles lstExport.DragDrop
         If e.Effect = DragDropEffects.Move Then
             Dim chapString() As String = Split(e.Data.GetData(DataFormats.Text), vbTab)
+            Dim ChapID As Integer
             ' Only IDs that still exist in the project are added. An ID that is already present is
             ' not added again.
             For Each Chap As String In chapString
                 If Chap.Length > 0 Then
-                    If cProject.Chapters.Contains(CInt(Chap)) Then
+                    If Not Integer.TryParse(Chap, ChapID) Then Continue For
+                    If cProject.Chapters.Contains(ChapID) Then
                         If Not colExpIDs.Contains(Chap) Then
-                            colExpIDs.Add(CInt(Chap), Chap, Nothing, Nothing)
+                            colExpIDs.Add(ChapID, Chap, Nothing, Nothing)
                         End If
                     End If
                 End If
@@ -166,11 +168,13 @@ Public Class frmPresets
     Private Sub lstDoNotExport_DragDrop(sender As Object, e As DragEventArgs) Handles lstDoNotExport.DragDrop
         If e.Effect = DragDropEffects.Move Then
             Dim chapString() As String = Split(e.Data.GetData(DataFormats.Text), vbTab)
+            Dim ChapID As Integer
             ' Removes the dropped IDs from the export set. The list the chapter was dragged from
             ' does not matter.
             For Each Chap As String In chapString
                 If Chap.Length > 0 Then
-                    If cProject.Chapters.Contains(CInt(Chap)) Then
+                    If Not Integer.TryParse(Chap, ChapID) Then Continue For
+                    If cProject.Chapters.Contains(ChapID) Then
                         If colExpIDs.Contains(Chap) Then
                             colExpIDs.Remove(Chap)
                         End If
