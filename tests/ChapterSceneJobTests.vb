@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports Xunit
 Imports yW5Lib
 
-' Chapters and scenes in the main window (jobs CS1-CS32).
+' Chapters and scenes in the main window.
 Public Class ChapterSceneJobTests
 
     ''' <summary>Selects the chapters with these titles in the chapter list, the first focused.</summary>

@@ -28,7 +28,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX1_ProjectToRtfWithSummaries()
+    Public Sub ProjectToRtfWithSummaries()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Project.SceneByID(1).DescText = "Tom arrives."
             ' A chapter title that starts with "@" is not written.
@@ -47,7 +47,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX2_RtfPerChapter()
+    Public Sub RtfPerChapter()
         Using Program As New ProgramWindow(MakeNovel())
             ProgramWindow.ShellOpened()
             PickAll(Program)
@@ -62,7 +62,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX3_SelectedChaptersWithVariablesFilled()
+    Public Sub SelectedChaptersWithVariablesFilled()
         Using Program As New ProgramWindow(MakeNovel())
             ' A value that holds its own placeholder is put in once.
             Program.Project.cVars.Added(New clsVar With {.Title = "Hero", .DescText = "Captain [hero]"})
@@ -78,7 +78,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX4_ChaptersForProofing()
+    Public Sub ChaptersForProofing()
         Using Program As New ProgramWindow(MakeNovel())
             SelectChapters(Program, 0, 1)
             Program.AnswerMessage("unused", "No")
@@ -92,7 +92,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX5_Html()
+    Public Sub HtmlOfTheProject()
         Using Program As New ProgramWindow(MakeNovel())
             PickAll(Program)
             Dim Target As String = Path.Combine(NewFolder(), "Book.html")
@@ -104,7 +104,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX6_PlainText()
+    Public Sub PlainTextOfTheProject()
         Using Program As New ProgramWindow(MakeNovel())
             Dim Target As String = Path.Combine(NewFolder(), "Book.txt")
             Program.AnswerFile(Target)
@@ -117,7 +117,7 @@ Public Class ExportJobTests
 
     ' The .tex file is compiled with latexmk (texlive-latex-base), as the user's TeX tools would.
     <Fact>
-    Public Sub EX7_LaTeXThatCompiles()
+    Public Sub LaTeXThatCompiles()
         Using Program As New ProgramWindow(MakeNovel())
             PickAll(Program)
             Program.Main.tsbExportToLaTeX.PerformClick()
@@ -140,7 +140,7 @@ Public Class ExportJobTests
 
     ' The MOBI and EPUB books are made by Calibre's ebook-convert (Debian's calibre) from the HTML.
     <Fact>
-    Public Sub EX8_EbookHtmlToMobiAndEpub()
+    Public Sub EbookHtmlToMobiAndEpub()
         Using Program As New ProgramWindow(MakeNovel(), "CalibrePath=/usr/bin")
             Dim Cover As String = Path.Combine(NewFolder(), "Cover.png")
             Using Art As New Bitmap(60, 80)
@@ -166,7 +166,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX9_EbookHtmlPerChapter()
+    Public Sub EbookHtmlPerChapter()
         Using Program As New ProgramWindow(MakeNovel())
             PickAll(Program)
             Program.Main.ToEbooktoChaptersToolStripMenuItem.PerformClick()
@@ -178,7 +178,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX10_NanoText()
+    Public Sub NanoText()
         Using Program As New ProgramWindow(MakeNovel())
             Program.AnswerMessage("unused", "No")
             InOrder(Exported(Program.Main.mnuExportNano, Program.Project.ProjectPath, "Exported Nano Text.txt"),
@@ -187,7 +187,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX11_Outline()
+    Public Sub OutlineOfTheScenes()
         Using Program As New ProgramWindow(MakeNovel())
             InOrder(Exported(Program.Main.mnuExportOutline, Program.Project.ProjectPath, "auto_outline.txt"),
                     "[chapter] Chapter 1.", "[scene] Arrival.", "[scene] Storm.", "[chapter] Chapter 2.", "[scene] Escape.")
@@ -195,7 +195,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX12_Synopsis()
+    Public Sub SynopsisOfThePickedChapters()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Project.SceneByID(1).DescText = "Tom arrives."
             Program.Project.SceneByID(3).DescText = "Ann flees."
@@ -206,7 +206,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX13_ChapterDescriptions()
+    Public Sub ChapterDescriptions()
         Using Program As New ProgramWindow(MakeNovel())
             PickAll(Program)
             InOrder(Exported(Program.Main.mnuExportDesc, Program.Project.ProjectPath, "Auto_Descriptions.txt"),
@@ -215,7 +215,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX14_TimelineOfTheChosenCharacters()
+    Public Sub TimelineOfTheChosenCharacters()
         Using Program As New ProgramWindow(MakeNovel())
             ProgramWindow.ShellOpened()
             Program.AnswerMessage("Select the character", "OK")
@@ -233,14 +233,14 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX15_ProjectNotes()
+    Public Sub ProjectNotes()
         Using Program As New ProgramWindow(MakeNovel())
             InOrder(Exported(Program.Main.ProjectNotesToolStripMenuItem, Program.Project.ExportFolder, "auto_project_notes.txt"), "Idea", "A twist at the end.")
         End Using
     End Sub
 
     <Fact>
-    Public Sub EX16_18_RecordsToXml()
+    Public Sub RecordsToXml()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Main.tsmExportChar.PerformClick()
             Program.Main.tsmExportLocations.PerformClick()
@@ -261,7 +261,7 @@ Public Class ExportJobTests
     End Function
 
     <Fact>
-    Public Sub EX19_SelectedScenesAsMiniProject()
+    Public Sub SelectedScenesAsMiniProject()
         Using Program As New ProgramWindow(MakeNovel())
             SelectChapters(Program, 0)
             Program.Main.ListScenes.SelectedItems.Clear()
@@ -277,7 +277,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX20_SelectedChaptersAsMiniProject()
+    Public Sub SelectedChaptersAsMiniProject()
         Using Program As New ProgramWindow(MakeNovel())
             SelectChapters(Program, 1)
             Program.Main.ToYWriter5FormatToolStripMenuItem.PerformClick()
@@ -290,7 +290,7 @@ Public Class ExportJobTests
 
     ' A preset saved in the presets window names the file that an export of all presets writes.
     <Fact>
-    Public Sub EX21_ExportPresetUsedByTheRtfExport()
+    Public Sub ExportPresetUsedByTheRtfExport()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Answer(Of yWriter6.frmPresets)(Sub(f)
                                                        f.txtExportName.Text = "Whole book"
@@ -311,7 +311,7 @@ Public Class ExportJobTests
     End Sub
 
     <Fact>
-    Public Sub EX22_EbookProfile()
+    Public Sub EbookProfile()
         Using Program As New ProgramWindow(MakeNovel())
             ' The profile window opens over the chapter picker, which is cancelled once it closes.
             Program.Answer(Of yWriter6.frmPickChapters)(Sub(f)

@@ -65,17 +65,17 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM1_WorkInProgressAsYw5()
+    Public Sub WorkInProgressAsYw5()
         ImportWork(False)
     End Sub
 
     <Fact>
-    Public Sub IM2_WorkInProgressAsYw6()
+    Public Sub WorkInProgressAsYw6()
         ImportWork(True)
     End Sub
 
     <Fact>
-    Public Sub IM3_OutlineFileIntoScenes()
+    Public Sub OutlineFileIntoScenes()
         Using Program As New ProgramWindow(MakeNovel())
             Dim Outline As String = Path.Combine(NewFolder(), "Outline.txt")
             File.WriteAllText(Outline, "Tom arrives. He is tired." & vbCrLf & vbCrLf & "A storm! It rains." & vbCrLf & "Ann flees." & vbCrLf & "The end." & vbCrLf)
@@ -99,7 +99,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM4_TypedOutline()
+    Public Sub TypedOutline()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Answer(Of yWriter6.frmImportOutline)(Sub(f)
                                                              f.txtMain.Text = "[chapter] Act One|[desc] The start|[scene] Meeting|[desc] They meet|[scene] Parting|[chapter] Act Two|[scene] Return".Replace("|", vbCrLf)
@@ -126,7 +126,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM5_Version2Project()
+    Public Sub Version2Project()
         Using Program As New ProgramWindow(MakeNovel())
             Dim OldFile As String = Path.Combine(NewFolder(), "Old.yw2")
             File.WriteAllText(OldFile, "Old book" & vbCrLf & "<@@@>" & vbCrLf & "Desc=Opening" & vbCrLf & "Content=It began.")
@@ -147,7 +147,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM6_Version3Project()
+    Public Sub Version3Project()
         Using Program As New ProgramWindow(MakeNovel())
             Dim OldFile As String = ModelTests.WriteYW3(NewFolder(), False)
             ImportFile(Program, Program.Main.mnuImportyWriter3, "yWriter3 project", OldFile)
@@ -160,7 +160,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM7_Version4Project()
+    Public Sub Version4Project()
         Using Program As New ProgramWindow(MakeNovel())
             Dim OldFile As String = ModelTests.WriteYW4(NewFolder(), True)
             ImportFile(Program, Program.Main.mnuImportyWriter4, "yWriter4 project", OldFile)
@@ -169,7 +169,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM8_ConvertVersion2Scene()
+    Public Sub ConvertVersion2Scene()
         Using Program As New ProgramWindow(MakeNovel())
             Program.Project.SceneByID(3).SetMarkup("Old book|<@@@>|Desc=Opening|Content=It began.|<@@@>|Desc=Closing|Actor=Ann|Content=Des années plus tard|Ils se revirent.".Replace("|", vbCrLf))
             SelectChapters(Program, 1)
@@ -186,7 +186,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM9_AppendAnotherProject()
+    Public Sub AppendAnotherProject()
         ' The appended project has three chapters, so the new ID of its first (3) is the ID its
         ' third had.
         Dim Source As String = MakeNovel(True)
@@ -215,7 +215,7 @@ Public Class ImportJobTests
     End Sub
 
     <Fact>
-    Public Sub IM10_FilesAsScenes()
+    Public Sub FilesAsScenes()
         Using Program As New ProgramWindow(MakeNovel())
             Dim Source As String = Path.Combine(NewFolder(), "Epilogue.txt")
             File.WriteAllText(Source, "Des années plus tard" & vbCrLf & "Ils se revirent.")
@@ -240,9 +240,9 @@ Public Class ImportJobTests
         End Using
     End Sub
 
-    ' A chapter exported for proofing (EX4), corrected outside, comes back into its scenes.
+    ' A chapter exported for proofing, corrected outside, comes back into its scenes.
     <Fact>
-    Public Sub IM11_ProofedChaptersBack()
+    Public Sub ProofedChaptersBack()
         Using Program As New ProgramWindow(MakeNovel())
             SelectChapters(Program, 0)
             Dim Proof As String = Path.Combine(NewFolder(), "Proof.rtf")
@@ -259,9 +259,9 @@ Public Class ImportJobTests
         End Using
     End Sub
 
-    ' Records exported from one project (EX16-18) are added to another.
+    ' Records exported from one project are added to another.
     <Fact>
-    Public Sub IM12_14_RecordsFromXml()
+    Public Sub RecordsFromXml()
         Dim Folder As String
         Using Source As New ProgramWindow(MakeNovel())
             Source.Main.tsmExportChar.PerformClick()

@@ -79,7 +79,7 @@ Public Class clsPrintBriefSynopsis
                 ' A scene is listed only if it passes all three filters: unused scenes need
                 ' WithUnused, a VPID of zero or less accepts any viewpoint, and an empty tag
                 ' string accepts any tags.
-                If frmPickChaps.WithUnused = True Or cScene.Unused = False Then ' #285
+                If frmPickChaps.WithUnused = True Or cScene.Unused = False Then
                     If frmPickChaps.VPID <= 0 Or frmPickChaps.VPID = cScene.ViewPointID Then
 
                         If frmPickChaps.Tags.Trim = "" Or cScene.PassesTagFilter(frmPickChaps.Tags) Then
