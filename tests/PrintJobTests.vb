@@ -78,7 +78,7 @@ Public Class PrintJobTests
             NewFiles = PdfFiles.Except(Before).OrderBy(Function(f) File.GetLastWriteTime(f)).ToList
         Loop Until (NewFiles.Count >= Jobs AndAlso Run("lpstat", "-o").Trim = "") OrElse Now > Until
         Assert.Equal(Jobs, NewFiles.Count)
-        Return NewFiles.Select(Function(f) Run("pdftotext", "-raw """ & f & """ -").TrimEnd(ChrW(12), " "c, ChrW(10)).Split(ChrW(12)).Select(Function(p) Regex.Replace(p, "\s+", " ").Trim) _
+        Return NewFiles.Select(Function(f) Run("pdftotext", "-raw """ & f & """ -").TrimEnd(ControlChars.FormFeed, " "c, ControlChars.Lf).Split(ControlChars.FormFeed).Select(Function(p) Regex.Replace(p, "\s+", " ").Trim) _
                                 .Concat({Regex.Match(Run("pdfinfo", """" & f & """"), "Page size:\s+(\S+ x \S+)").Groups(1).Value}).ToArray).ToList
     End Function
 

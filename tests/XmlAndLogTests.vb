@@ -38,7 +38,7 @@ Public Class XmlAndLogTests
         Logging.cLog.Clear()
         Logging.cLog.AddAction("first")
         Logging.cLog.AddError("second", "Caller")
-        Dim Lines() As String = Logging.cLog.EntireLog().TrimEnd(ChrW(10)).Split(ChrW(10))
+        Dim Lines() As String = Logging.cLog.EntireLog().TrimEnd(ControlChars.Lf).Split(ControlChars.Lf)
         Assert.Equal(2, Lines.Length)
         Assert.EndsWith(" first", Lines(0))
         Assert.EndsWith(" second in Caller", Lines(1))

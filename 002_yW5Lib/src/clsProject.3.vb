@@ -151,7 +151,7 @@ Partial Public Class clsProject
             ' encoding attribute gives 1.0, which never matches and always prompts.
             Dim sTempENC As String = cXml.Extract(TempXML, "<?xml", "?>")
             sTempENC = Mid(sTempENC, InStrRev(sTempENC, "=") + 1)
-            sTempENC = Replace(sTempENC, Chr(34), "")
+            sTempENC = Replace(sTempENC, ControlChars.Quote, "")
 
             ' Encoding.Default is the system ANSI code page on .NET Framework. A mismatch only
             ' warns, and the load goes on unless the user answers No.

@@ -230,11 +230,11 @@ Public Class clsExportRTFToLaTeX
                                 For Each line2 In arrTempLines
                                     If line2.Trim <> "" Then
 
-                                        If line2.Contains(ChrW(34)) Then
+                                        If line2.Contains(ControlChars.Quote) Then
 
                                             ' Straight double quotes alternate into LaTeX quotes,
                                             ' e.g. "Hi" becomes ``Hi''.
-                                            line2 = cText.ReplaceAlternatingMarkers(line2, ChrW(34), "``", "''")
+                                            line2 = cText.ReplaceAlternatingMarkers(line2, ControlChars.Quote, "``", "''")
 
                                             line2 = Replace(line2, "`` ", "``") ' clean up bug in above
 
@@ -345,7 +345,7 @@ ErrHandler:
             Markup = Replace(Markup, "ç", "\c ")
             Markup = Replace(Markup, "Œ", "\OE ")
             Markup = Replace(Markup, "œ", "\oe ")
-            Markup = Replace(Markup, "ï", "\" & ChrW(34) & "i ")
+            Markup = Replace(Markup, "ï", "\" & ControlChars.Quote & "i ")
 
             Markup = Replace(Markup, "...", "\ldots")
             ConvertMarkupFormatting(Markup, "[i]", "[/i]", "\emph{", "}")
@@ -413,7 +413,7 @@ ErrHandler:
 
         Markup = Replace(Markup, vbLf & NewOpenTag & " ", vbLf & NewOpenTag)
 
-        Markup = Replace(Markup, " " & NewOpenTag & " " & ChrW(34), " " & NewOpenTag & ChrW(34))
+        Markup = Replace(Markup, " " & NewOpenTag & " " & ControlChars.Quote, " " & NewOpenTag & ControlChars.Quote)
 
         ' A space after an opening moves before it: "\emph{ word" becomes " \emph{word".
         Markup = Replace(Markup, NewOpenTag & " ", " " & NewOpenTag)

@@ -282,7 +282,7 @@ ErrHandler:
 
     Private Sub frmEditor_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         'CHECK FOR KEY MODIFIERS
-        If (UseRightControl = False) And (CInt(eventArgs.KeyCode) = 163) Then Exit Sub
+        If (UseRightControl = False) And (eventArgs.KeyCode = Keys.RControlKey) Then Exit Sub
         LastKeypress = Now()
 
         If eventArgs.Control Then

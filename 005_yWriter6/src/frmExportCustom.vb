@@ -57,7 +57,7 @@ Public Class frmExportCustom
 		Dim arrID As String()
 
 		If e.Effect = DragDropEffects.Move Then
-			arrID = Strings.Split(e.Data.GetData(DataFormats.Text), Chr(9))
+			arrID = Strings.Split(e.Data.GetData(DataFormats.Text), vbTab)
 			For Each strID As String In arrID
 				If strID.Length > 0 Then
 					If Not Integer.TryParse(strID, intID) Then Continue For
@@ -80,7 +80,7 @@ Public Class frmExportCustom
 		Dim intID As Integer
 		For Each item As ListViewItem In List.SelectedItems
 			intID = CType(item.Name, Integer)
-			[string] &= intID & Chr(9)
+			[string] &= intID & vbTab
 		Next
 		' IDs are tab-joined with a trailing tab, e.g. chapters 3 and 7 give "3<tab>7<tab>", which
 		' splits to "3", "7" and "". The drop handlers skip that empty last element.
@@ -135,7 +135,7 @@ Public Class frmExportCustom
 		Dim arrID As String()
 
 		If e.Effect = DragDropEffects.Move Then
-			arrID = Strings.Split(e.Data.GetData(DataFormats.Text), Chr(9))
+			arrID = Strings.Split(e.Data.GetData(DataFormats.Text), vbTab)
 			For Each strID As String In arrID
 				If strID.Length > 0 Then
 					If Not Integer.TryParse(strID, intID) Then Continue For

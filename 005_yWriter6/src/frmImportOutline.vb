@@ -43,7 +43,7 @@ Public Class frmImportOutline
         End If
 
         sText = SJVars.clsShared.cText.CRLF2LF(sText)
-        Dim Rows() As String = Split(sText, Chr(10))
+        Dim Rows() As String = Split(sText, vbLf)
 
         Dim ChapterNode As TreeNode = Nothing
         Dim ProjectNode As TreeNode = TreeView1.Nodes.Add("Project")

@@ -484,8 +484,8 @@ Partial Friend Class frmMain
         End If
 
         'check for mismatched quotes
-        If strFirstLine.StartsWith(Chr(34)) And Not strFirstLine.EndsWith(Chr(34)) Then
-          strFirstLine &= Chr(34)
+        If strFirstLine.StartsWith(ControlChars.Quote) And Not strFirstLine.EndsWith(ControlChars.Quote) Then
+          strFirstLine &= ControlChars.Quote
         End If
         If strFirstLine.StartsWith(Chr(39)) And Not strFirstLine.EndsWith(Chr(39)) Then
           strFirstLine &= Chr(39)

@@ -652,8 +652,7 @@ Err_Handler:
     Private Sub DisplayChapterDesc(ByVal ChID As Integer)
 
         Try
-            ' Chr(13) & Chr(10) puts the description on its own line under the heading.
-            txtChapterDesc.Text = "[" & CStr(ChID) & "] " & cProject.ChapterByID(ChID).Title & " description: " & Chr(13) & Chr(10) & cProject.ChapterByID(ChID).DescText
+            txtChapterDesc.Text = "[" & CStr(ChID) & "] " & cProject.ChapterByID(ChID).Title & " description: " & vbCrLf & cProject.ChapterByID(ChID).DescText
         Catch ex As Exception
             clsShared.cLog.AddAction(ex, MethodInfo.GetCurrentMethod)
         End Try

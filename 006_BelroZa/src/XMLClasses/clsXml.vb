@@ -18,10 +18,7 @@ Public Class clsXml
     Public ReadOnly Property XMLHeaderV6() As String
         Get
 
-            ' Convert.ToChar(34) is the double quote, giving <?xml version="1.0"
-            ' encoding="utf-8"?>.
-            Dim strHeader As String = "<?xml version=""1.0"" encoding=" & Convert.ToChar(34) & "utf-8" & Convert.ToChar(34) & "?>"
-            Return strHeader
+            Return "<?xml version=""1.0"" encoding=""utf-8""?>"
         End Get
     End Property
 
