@@ -205,7 +205,7 @@ Public Class clsPrintSceneIndexCards
     Dim Heading As String = ""
     Try
       Dim G As Graphics = e.Graphics
-      Dim Wordcount As Integer = CInt(Scene.Wordcount)
+      Dim Wordcount As Integer = Scene.Wordcount
       Dim SceneTitle As String = Scene.Title.Trim
       Dim Summary As String = Scene.DescText.Trim
       Dim ChapterTitle As String = Chapter.Title.Trim

@@ -102,7 +102,7 @@ Friend Class frmEditCharacter
         txtAlternate.Text = cChr.AKA
         txtDesc.Text = cChr.DescText
         txtTags.Text = cChr.Tags
-        txtShortName.SelectionStart = Len(CType(txtShortName.Text, String))
+        txtShortName.SelectionStart = Len(txtShortName.Text)
         If cChr.Major = True Then
             optMajor.Checked = True
         Else

@@ -150,7 +150,7 @@ ErrHandler:
     Private Sub SwitchScene()
         'Switch to another scene
         Try
-            Dim ScID As Integer = ((CInt(CType(cmbScene.SelectedItem, clsComboItem).ID)))
+            Dim ScID As Integer = CType(cmbScene.SelectedItem, clsComboItem).ID
             ' Picking the scene already being edited does nothing, so the combo can be refilled
             ' without reloading the editor.
             If ScID = LocalScID Then Exit Sub
@@ -228,7 +228,7 @@ ErrHandler:
         If SuppressComboChange Then Exit Sub
 
         Dirty = True
-        Dim VPID As Integer = CInt(CType(cmbViewpoint.SelectedItem, clsComboItem).ID)
+        Dim VPID As Integer = CType(cmbViewpoint.SelectedItem, clsComboItem).ID
 
         ' The scene is updated and the character list refilled only when the viewpoint really
         ' changed. After a refill the first character is selected. The viewpoint's details are
@@ -456,7 +456,7 @@ ErrHandler:
         ' The current scene is saved before the owner creates the new one.
         SaveChanges(False)
         Dim SelItem As clsComboItem = CType(cmbChapter.SelectedItem, clsComboItem)
-        Dim ChapID As Integer = CInt(SelItem.ID)
+        Dim ChapID As Integer = SelItem.ID
         ' The new-scene and insert-scene items differ only in which argument carries the current
         ' scene ID.
         RaiseEvent CreateNewScene(ChapID, 0, LocalScID)
@@ -470,7 +470,7 @@ ErrHandler:
     Public Sub mnuInsertScene_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuInsertScene.Click
         SaveChanges(False)
         Try
-            Dim ChapID As Integer = CInt(CType(cmbChapter.SelectedItem, clsComboItem).ID)
+            Dim ChapID As Integer = CType(cmbChapter.SelectedItem, clsComboItem).ID
             RaiseEvent CreateNewScene(ChapID, LocalScID, 0)
         Catch ex As Exception
             SJVars.clsShared.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())

@@ -316,7 +316,7 @@ Partial Friend Class frmEditor
         Try
             ' The combo is only rebuilt when the new scene belongs to the displayed chapter. The
             ' displayed scene is then reselected without triggering a switch.
-            If CType(cProject.SceneByID(ID), yW5Lib.clsSceneBase).BelongsToChID = CType(cProject.SceneByID(LocalScID), yW5Lib.clsSceneBase).BelongsToChID Then
+            If cProject.SceneByID(ID).BelongsToChID = cProject.SceneByID(LocalScID).BelongsToChID Then
                 'only change if scene to added to displayed chapter
                 FillSceneCombo()
                 SuppressComboChange = True
@@ -363,7 +363,7 @@ Partial Friend Class frmEditor
             For Each tmp In cmbScene.Items
                 ' Titles are updated in place on the existing combo items, which keeps the current
                 ' selection.
-                If tmp.ID = ID Then tmp.Title = CType(cProject.SceneByID(ID), BelroZa.XMLClasses.clsBase).Title
+                If tmp.ID = ID Then tmp.Title = cProject.SceneByID(ID).Title
             Next
 
             If ID = LocalScID Then
@@ -372,7 +372,7 @@ Partial Friend Class frmEditor
                 If tmp Is Nothing = False Then
                     ' If the saved scene has moved to another chapter, the chapter combo is
                     ' rebuilt.
-                    If CType(cProject.SceneByID(ID), yW5Lib.clsSceneBase).BelongsToChID <> tmp.ID Then
+                    If cProject.SceneByID(ID).BelongsToChID <> tmp.ID Then
                         FillChapterCombo()
                     End If
 
@@ -393,7 +393,7 @@ Partial Friend Class frmEditor
 
         Try
             For Each tmp In cmbChapter.Items
-                If tmp.ID = ID Then tmp.Title = CType(cProject.ChapterByID(ID), BelroZa.XMLClasses.clsBase).Title
+                If tmp.ID = ID Then tmp.Title = cProject.ChapterByID(ID).Title
             Next
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
@@ -406,7 +406,7 @@ Partial Friend Class frmEditor
         Try
             If mnuMarkKnownChar.Checked Then SpellCheck(False)
             FillVPCombo(True)
-            tmp = CType(cProject.CharByID(ID), yW5Lib.clsCharacter)
+            tmp = cProject.CharByID(ID)
             ' Items are looked up by key, so each key must be the ID as a string. A missing key
             ' yields Nothing and the exception is logged. The used list is checked with
             ' ContainsKey first because a character need not be in the scene.
@@ -422,7 +422,7 @@ Partial Friend Class frmEditor
         Dim tmp As yW5Lib.clsLocation
 
         Try
-            tmp = CType(cProject.LocationByID(ID), yW5Lib.clsLocation)
+            tmp = cProject.LocationByID(ID)
             ListLocAll.Items(CStr(ID)).Text = tmp.Title
             If ListLocUsed.Items.ContainsKey(CStr(ID)) Then ListLocUsed.Items(CStr(ID)).Text = tmp.Title
         Catch ex As Exception
@@ -434,7 +434,7 @@ Partial Friend Class frmEditor
         Dim tmp As yW5Lib.clsItem
 
         Try
-            tmp = CType(cProject.ItemByID(ID), yW5Lib.clsItem)
+            tmp = cProject.ItemByID(ID)
             ListItemsAll.Items(CStr(ID)).Text = tmp.Title
             If listItemsUsed.Items.ContainsKey(CStr(ID)) Then listItemsUsed.Items(CStr(ID)).Text = tmp.Title
         Catch ex As Exception

@@ -15,7 +15,7 @@ Partial Friend Class frmMain
 		' Each layout step has its own Try, so one bad or missing setting doesn't stop the later
 		' ones from being restored.
 		Try 'resize or save main form
-            cSettings.ReadWindowSettings(CStr("Main"), Me, True)
+            cSettings.ReadWindowSettings("Main", Me, True)
             'UPDATE Columns settings
             cSettings.ReadColumnSettings("MainChap", ListChapters)
             cSettings.ReadColumnSettings("MainScn", ListScenes)

@@ -438,9 +438,9 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
             ' The grid is roughly square. For 5 editors, Sqrt(5) = 2.24 gives 2 columns, and 5/2 =
             ' 2.5 rounds half-to-even to 2 rows. The next check raises that to 3 rows so every
             ' window gets a cell.
-            lngXCount = CInt(Math.Round(CDbl(Math.Sqrt(lngFormCount))))
+            lngXCount = CInt(Math.Round(Math.Sqrt(lngFormCount)))
             If lngXCount = 0 Then lngXCount += 1
-            lngYCount = CInt(Math.Round(CDbl(lngFormCount / lngXCount)))
+            lngYCount = CInt(Math.Round(lngFormCount / lngXCount))
             ' Math.Round uses banker's rounding, so the rows can come out too few. Adding one row
             ' guarantees columns times rows covers the window count.
             If lngXCount * lngYCount < lngFormCount Then lngYCount += 1

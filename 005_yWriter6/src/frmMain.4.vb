@@ -182,7 +182,7 @@ ErrorHandler:
         End Try
         ' Logging is redirected into DATAPATH before the startup entry, so that entry lands in
         ' that log file.
-        cLog.OverrideLogFilename(CStr(Path.Combine(DATAPATH, "Log.txt")))
+        cLog.OverrideLogFilename(Path.Combine(DATAPATH, "Log.txt"))
         cLog.LogEvent(Lorbeto.App.Title & " " & cSubs.AppVersion() & " startup", True)
 
         Splash = New Lorbeto.frmSplash(My.Resources.yWriter6SplashNew)
@@ -353,7 +353,7 @@ ErrorHandler:
         End If
 
         ' Only the presence of EnableCollab.ini is checked; its contents are not read.
-        If cFile.FileExists(CStr(Path.Combine(DATAPATH, CStr("EnableCollab.ini")))) Then
+        If cFile.FileExists(Path.Combine(DATAPATH, "EnableCollab.ini")) Then
             EnableCollab = True
         Else
             EnableCollab = False

@@ -246,7 +246,7 @@ Friend Class frmStoryBoard
                 If VPID = 0 Then
                     VPName = "NONE"
                 Else
-                    VPName = CType(cProject.CharByID(VPID), clsCharacter).Title
+                    VPName = cProject.CharByID(VPID).Title
                 End If
 
                 iX = 2F                                                     '// location of characters ID 
@@ -263,7 +263,7 @@ Friend Class frmStoryBoard
                 ColIndex = LeftCol + ColVis - 1
 
                 If colSceneIDs.Count >= ColIndex Then
-                    Scene = CType(cProject.SceneByID(CInt(colSceneIDs(ColIndex))), clsScene)
+                    Scene = cProject.SceneByID(CInt(colSceneIDs(ColIndex)))
 
                     ' CurrentChID starts at 0, so the first drawn column always opens a chapter
                     ' header and divider when its chapter ID is non-zero. This happens even if
@@ -272,7 +272,7 @@ Friend Class frmStoryBoard
 
                         ChIndex += 1
                         CurrentChID = Scene.BelongsToChID
-                        Chap = CType(cProject.ChapterByID(CurrentChID), clsChapter)
+                        Chap = cProject.ChapterByID(CurrentChID)
 
                         '// If this is the first scene in a chapter, draw a rectangle containing the chapter title above the card
                         CurrentChapterTitle = Chap.Title

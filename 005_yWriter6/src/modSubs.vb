@@ -214,8 +214,7 @@ L0:
         If TypeOf sender Is ToolStripMenuItem Then
             Dim sndr As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
             Dim mnu As ContextMenuStrip = CType(sndr.Owner, ContextMenuStrip)
-            Dim lv As ListView = mnu.SourceControl
-            Return CType(lv, ListView)
+            Return CType(mnu.SourceControl, ListView)
         ElseIf TypeOf sender Is ContextMenuStrip Then
             Dim mnu As ContextMenuStrip = CType(sender, ContextMenuStrip)
             Return CType(mnu.SourceControl, ListView)

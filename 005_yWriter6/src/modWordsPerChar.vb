@@ -76,7 +76,7 @@ FuncFailed:
 					If scn.Unused = False Then 'ignore unused scenes
 						' All of a scene's words go to its viewpoint character. Other characters
 						' in the scene get none.
-						Character = cProject.CharByID(CInt(scn.ViewPointID))
+						Character = cProject.CharByID(scn.ViewPointID)
 						Character.WordCount += scn.Wordcount
 					End If
 				Next
