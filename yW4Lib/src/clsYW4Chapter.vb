@@ -99,7 +99,7 @@ Public Class clsYW4Chapter
         ' Clear resets only scenes, title and ID. The other fields keep old values until the
         ' extractions below overwrite them.
         Clear()
-        Dim blah(1) As String
+        Dim SceneXML(1) As String
         Dim i As Integer
         Dim s As Integer
         mvarType = cHtml.ExtractInt(XMLData, "<Ver>", "</Ver>")
@@ -110,11 +110,11 @@ Public Class clsYW4Chapter
         mvarTITLE = cHtml.ExtractString(XMLData, "<Title>", "</Title>")
         mvarDesc = cHtml.ExtractString(XMLData, "<Desc>", "</Desc>")
         mvarTags = cHtml.ExtractString(XMLData, "<Tags>", "</Tags>")
-        cHtml.ExtractXMLArray(XMLData, "<SCENES>", "</SCENES>", "</SCID>", blah)
-        For i = 0 To UBound(blah)
+        cHtml.ExtractXMLArray(XMLData, "<SCENES>", "</SCENES>", "</SCID>", SceneXML)
+        For i = 0 To UBound(SceneXML)
             ' Entries without an SCID tag are skipped.
-            If InStr(1, blah(i), "<SCID>", vbTextCompare) > 0 Then
-                s = cHtml.ExtractInt(blah(i), "<SCID>", "</SCID>")
+            If InStr(1, SceneXML(i), "<SCID>", vbTextCompare) > 0 Then
+                s = cHtml.ExtractInt(SceneXML(i), "<SCID>", "</SCID>")
                 ' A repeated scene ID fails here because the key already exists. The handler logs
                 ' it and skips it, so the first occurrence is kept.
                 SceneIDs.Add(s, s)

@@ -44,14 +44,14 @@ Public Class clsYW4Chapters
         ' load. A runtime error jumps to L0 and stops the import with False.
         ImportYW4 = True
         Clear()
-        Dim blah(1) As String
+        Dim ChapterXML(1) As String
         Dim Chap As clsYW4Chapter
         Dim i As Integer
-        cHtml.ExtractXMLArray(XMLData, "<CHAPTERS>", "</CHAPTERS>", "</CHAPTER>", blah)
-        For i = 0 To UBound(blah)
-            If InStr(1, blah(i), "<CHAPTER>", vbTextCompare) > 0 Then
+        cHtml.ExtractXMLArray(XMLData, "<CHAPTERS>", "</CHAPTERS>", "</CHAPTER>", ChapterXML)
+        For i = 0 To UBound(ChapterXML)
+            If InStr(1, ChapterXML(i), "<CHAPTER>", vbTextCompare) > 0 Then
                 Chap = New clsYW4Chapter()
-                Chap.ImportYW4(blah(i))
+                Chap.ImportYW4(ChapterXML(i))
                 ' A missing or non-positive SortOrder becomes the array position plus one. For
                 ' example, the element at i = 2 gets 3. Skipped entries still count, so the
                 ' numbers can have gaps.
@@ -62,7 +62,7 @@ Public Class clsYW4Chapters
                 End If
             End If
         Next i
-        Erase blah
+        Erase ChapterXML
         Exit Function
 L0:
         ImportYW4 = False

@@ -182,24 +182,24 @@ Public Class clsCharacters
         Try
             Dim bRetry As Boolean
             Dim i As Integer
-            Dim iLoc As clsCharacter
-            Dim iNextLoc As clsCharacter
+            Dim iChar As clsCharacter
+            Dim iNextChar As clsCharacter
 
             Do
                 bRetry = True
                 For i = 1 To Count - 1
-                    iLoc = ByIndex(i)
-                    iNextLoc = ByIndex(i + 1)
+                    iChar = ByIndex(i)
+                    iNextChar = ByIndex(i + 1)
 
                     ' Next character has an order less than current
-                    If iNextLoc.SortOrder < iLoc.SortOrder Then
+                    If iNextChar.SortOrder < iChar.SortOrder Then
                         bRetry = False
-                        RemoveByID(iNextLoc.ID)
-                        If Not Inserted(iNextLoc, i) Then
+                        RemoveByID(iNextChar.ID)
+                        If Not Inserted(iNextChar, i) Then
                             ' Put the moved entry back so it isn't lost from the collection before
                             ' giving up.
-                            MyBase.Added(iNextLoc)
-                            clsShared.cLog.AddAction("Error while sorting characters - could not put " & iNextLoc.Title & " back.")
+                            MyBase.Added(iNextChar)
+                            clsShared.cLog.AddAction("Error while sorting characters - could not put " & iNextChar.Title & " back.")
                             Return False
                         End If
                     End If
@@ -209,9 +209,9 @@ Public Class clsCharacters
 
             Dim ThisNewSortOrder As Integer
             ThisNewSortOrder = 0
-            For Each iLoc In colObjects
+            For Each iChar In colObjects
                 ThisNewSortOrder += 1
-                iLoc.SortOrder = ThisNewSortOrder
+                iChar.SortOrder = ThisNewSortOrder
             Next
 
             Return True

@@ -154,23 +154,23 @@ Public Class clsItems
         Try
             Dim bRetry As Boolean
             Dim i As Integer
-            Dim iLoc As clsItem
-            Dim iNextLoc As clsItem
+            Dim iItem As clsItem
+            Dim iNextItem As clsItem
 
             Do
                 bRetry = True
                 For i = 1 To Count - 1
-                    iLoc = ByIndex(i)
-                    iNextLoc = ByIndex(i + 1)
+                    iItem = ByIndex(i)
+                    iNextItem = ByIndex(i + 1)
 
                     ' Next item is less than current
-                    If iNextLoc.Title < iLoc.Title Then
+                    If iNextItem.Title < iItem.Title Then
                         bRetry = False
-                        RemoveByID(iNextLoc.ID)
-                        If Not Inserted(iNextLoc, i) Then
+                        RemoveByID(iNextItem.ID)
+                        If Not Inserted(iNextItem, i) Then
                             ' Put the item back so it isn't lost before giving up.
-                            MyBase.Added(iNextLoc)
-                            clsShared.cLog.AddAction("Error while sorting Items - could not put " & iNextLoc.Title & " back.")
+                            MyBase.Added(iNextItem)
+                            clsShared.cLog.AddAction("Error while sorting Items - could not put " & iNextItem.Title & " back.")
                             Return False
                         End If
                     End If
@@ -181,9 +181,9 @@ Public Class clsItems
 
             Dim ThisNewSortOrder As Integer
             ThisNewSortOrder = 0
-            For Each iLoc In colObjects
+            For Each iItem In colObjects
                 ThisNewSortOrder += 1
-                iLoc.SortOrder = ThisNewSortOrder
+                iItem.SortOrder = ThisNewSortOrder
             Next
 
             Return True
@@ -201,22 +201,22 @@ Public Class clsItems
     Public Sub Resort()
         Dim bRetry As Boolean
         Dim i As Integer
-        Dim iLoc As clsItem
-        Dim iNextLoc As clsItem
+        Dim iItem As clsItem
+        Dim iNextItem As clsItem
 
         Do
             bRetry = True
             For i = 1 To Count - 1
-                iLoc = ByIndex(i)
-                iNextLoc = ByIndex(i + 1)
+                iItem = ByIndex(i)
+                iNextItem = ByIndex(i + 1)
 
                 ' Next item has an order less than current
-                If iNextLoc.SortOrder < iLoc.SortOrder Then
+                If iNextItem.SortOrder < iItem.SortOrder Then
                     bRetry = False
-                    RemoveByID(iNextLoc.ID)
-                    If Not Inserted(iNextLoc, i) Then
-                        MyBase.Added(iNextLoc)
-                        clsShared.cLog.AddAction("Error while sorting - could not put " & iNextLoc.Title & " back.")
+                    RemoveByID(iNextItem.ID)
+                    If Not Inserted(iNextItem, i) Then
+                        MyBase.Added(iNextItem)
+                        clsShared.cLog.AddAction("Error while sorting - could not put " & iNextItem.Title & " back.")
                         Exit Sub
                     End If
                 End If
@@ -227,9 +227,9 @@ Public Class clsItems
 
         Dim ThisNewSortOrder As Integer
         ThisNewSortOrder = 0
-        For Each iLoc In colObjects
+        For Each iItem In colObjects
             ThisNewSortOrder += 1
-            iLoc.SortOrder = ThisNewSortOrder
+            iItem.SortOrder = ThisNewSortOrder
         Next
     End Sub
 
