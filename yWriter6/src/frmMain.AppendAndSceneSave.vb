@@ -168,7 +168,7 @@ Partial Friend Class frmMain
         cTempProject.Load(strAppendProject, True)
 
         Dim lngTempID As Integer
-        Dim intChar As Integer
+        Dim intIndex As Integer
         Dim cTempCharacter As clsCharacter
         Dim cTempScene As clsScene
         Dim cTempItem As clsItem
@@ -274,36 +274,36 @@ Partial Friend Class frmMain
             ' Scene links to characters, items and locations are rewritten from source IDs to the
             ' IDs held in Tags.
             For Each cTempChar In cCharCol
-                intChar = cTempScene.CharCount
+                intIndex = cTempScene.CharCount
                 ' Walks from the last index down to 1 while links are removed and added.
-                Do While intChar >= 1
-                    If cTempScene.CharIDByIndex(intChar) = cTempChar.ID Then
+                Do While intIndex >= 1
+                    If cTempScene.CharIDByIndex(intIndex) = cTempChar.ID Then
                         cTempScene.RemoveCharByID(cTempChar.ID)
                         cTempScene.AddCharByID(CInt(cTempChar.Tags))
                     End If
-                    intChar -= 1
+                    intIndex -= 1
                 Loop
             Next
 
 
             For Each cTempItem2 In cItemCol
-                intChar = cTempScene.ItemCount
-                Do While intChar >= 1
-                    If cTempScene.ItemIDByIndex(intChar) = cTempItem2.ID Then
+                intIndex = cTempScene.ItemCount
+                Do While intIndex >= 1
+                    If cTempScene.ItemIDByIndex(intIndex) = cTempItem2.ID Then
                         cTempScene.RemoveItemByID(cTempItem2.ID)
                         cTempScene.AddItemByID(CInt(cTempItem2.Tags))
                     End If
-                    intChar -= 1
+                    intIndex -= 1
                 Loop
             Next
             For Each cTempLoc In cLocCol
-                intChar = cTempScene.LocationCount
-                Do While intChar >= 1
-                    If cTempScene.LocationIDByIndex(intChar) = cTempLoc.ID Then
+                intIndex = cTempScene.LocationCount
+                Do While intIndex >= 1
+                    If cTempScene.LocationIDByIndex(intIndex) = cTempLoc.ID Then
                         cTempScene.RemoveLocationByID(cTempLoc.ID)
                         cTempScene.AddLocationByID(CInt(cTempLoc.Tags))
                     End If
-                    intChar -= 1
+                    intIndex -= 1
                 Loop
             Next
 

@@ -338,14 +338,14 @@ Partial Friend Class frmMain
   End Sub
 
   Private Sub ctxPasteScenesFromClipboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ctxPasteScenesFromClipboard.Click
-    Dim lngSceneID As Integer
+    Dim lngChID As Integer
     Dim TextInClipboard As String
     Dim MsgResult As MsgBoxResult
     Dim Merge As Boolean
 
-    lngSceneID = SelectedChapterID()
+    lngChID = SelectedChapterID()
 
-    If lngSceneID <= 0 Then Exit Sub
+    If lngChID <= 0 Then Exit Sub
 
     If Not Clipboard.ContainsText Then Exit Sub
 
@@ -367,7 +367,7 @@ Partial Friend Class frmMain
 
     Merge = (MsgResult = MsgBoxResult.Yes)
 
-    cProject.PasteScenes(lngSceneID, TextInClipboard, Merge)
+    cProject.PasteScenes(lngChID, TextInClipboard, Merge)
 
     DisplayProject()
   End Sub
@@ -419,7 +419,7 @@ Partial Friend Class frmMain
     Dim Chapter As clsChapter
     Dim FirstPeriod As Integer
     Dim strFirstLine As String
-    Dim SeenCount As Integer = 0
+    Dim SkippedCount As Integer = 0
 
     Select Case What
       Case eCopyWhat.eAll
@@ -459,7 +459,7 @@ Partial Friend Class frmMain
       Chapter = cProject.ChapterByID(Scene.BelongsToChID)
 
       If Chapter.Unused Or Chapter.Type = ChapterTypes.ChapterNotes Or Chapter.Title.StartsWith("@") Then
-        SeenCount += 1
+        SkippedCount += 1
         Continue For
       End If
 
@@ -495,15 +495,15 @@ Partial Friend Class frmMain
           Scene.Title = strFirstLine
           Scene.Save()
         Else
-          SeenCount += 1
+          SkippedCount += 1
         End If
 
       End If
 
     Next
 
-    If SeenCount > 0 Then
-      cLang.TransMsgBox("Skipped " & SeenCount & " scene(s) due to empty content, marked unused, chapter marked as info or chapter title suppressed (starts with @)")
+    If SkippedCount > 0 Then
+      cLang.TransMsgBox("Skipped " & SkippedCount & " scene(s) due to empty content, marked unused, chapter marked as info or chapter title suppressed (starts with @)")
     End If
 
   End Sub

@@ -51,7 +51,7 @@ ErrHandler:
 	Private Sub ctxAddToSel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ctxAddToAllSel.Click
 		Dim intItemSel As Integer
 		Dim intctxSceneID As Integer
-		Dim intCtr As Integer
+		Dim intRecordID As Integer
 		Dim objScene As clsScene
 		Dim lstRight As ListView
 
@@ -65,16 +65,16 @@ ErrHandler:
 			lstRight = WhichListClicked(sender)
 
 			For intItemSel = 0 To lstRight.SelectedItems.Count - 1
-				intCtr = lstRight.SelectedItems(intItemSel).Tag
+				intRecordID = lstRight.SelectedItems(intItemSel).Tag
 				If lstRight.Equals(ListCharAll) Or lstRight.Equals(ListCharUsed) Then
-					objScene.AddCharByID(intCtr)
+					objScene.AddCharByID(intRecordID)
 					' The first character added to a scene that has no viewpoint becomes its
 					' viewpoint.
-					If objScene.ViewPointID <= 0 Then objScene.SetViewpointByID(intCtr)
+					If objScene.ViewPointID <= 0 Then objScene.SetViewpointByID(intRecordID)
 				ElseIf lstRight.Equals(ListItemsAll) Or lstRight.Equals(ListItemsUsed) Then
-					objScene.AddItemByID(intCtr)
+					objScene.AddItemByID(intRecordID)
 				ElseIf lstRight.Equals(ListLocAll) Or lstRight.Equals(ListLocUsed) Then
-					objScene.AddLocationByID(intCtr)
+					objScene.AddLocationByID(intRecordID)
 				End If
 			Next
 			UpdateListItemFromScene(objList, intctxSceneID)

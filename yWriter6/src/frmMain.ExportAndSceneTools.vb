@@ -622,16 +622,16 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
         End If
 
         Dim lvi As ListViewItem
-        Dim sngChapterID As Integer
+        Dim ChapterID As Integer
         Dim rtfExport As New RichTextBox
         Dim rtfOuterChapter As clsRTF
         Dim o_Chapter As clsChapter
         Dim o_Scene As clsScene
-        Dim sngChapterCount As Integer = 0
+        Dim ExportedScenes As Integer = 0
         For Each lvi In ListChapters.SelectedItems
             rtfOuterChapter = New clsRTF(cLog, cSettings)
-            sngChapterID = lvi.Tag
-            o_Chapter = cProject.ChapterByID(sngChapterID)
+            ChapterID = lvi.Tag
+            o_Chapter = cProject.ChapterByID(ChapterID)
             ' Choosing to include unused content also lets every chapter type through, notes
             ' chapters included. Otherwise unused and notes chapters are skipped.
             If blnIncludeUnused Or (o_Chapter.Unused = False And o_Chapter.Type <> ChapterTypes.ChapterNotes) Then
@@ -646,9 +646,7 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
                         rtfOuterChapter.AppendPlainText("[ScID:" & o_Scene.ID & "]" & vbCrLf)
                         rtfOuterChapter.AppendRTF(o_Scene.TextRTF & vbCrLf)
                         rtfOuterChapter.AppendPlainText("[/ScID]" & vbCrLf)
-                        ' Despite its name, this counts exported scenes. The final message reports
-                        ' it as the scene count.
-                        sngChapterCount += 1
+                        ExportedScenes += 1
                     End If
                 Next
                 rtfOuterChapter.AppendPlainText("[/ChID]" & vbCrLf)
@@ -666,7 +664,7 @@ L0:     cLog.AddAction(Err, MethodInfo.GetCurrentMethod)
         If sFilename <> "" Then
             cFile.WriteAsciiForced(sFilename, rtfExport.Rtf)
             ' The chapter figure is the number selected, not the number that passed the filter.
-            MsgBox("Exported " & ListChapters.SelectedItems.Count & " selected chapter(s) containing " & sngChapterCount & " scene(s).")
+            MsgBox("Exported " & ListChapters.SelectedItems.Count & " selected chapter(s) containing " & ExportedScenes & " scene(s).")
             cFile.RunFile(cFile.PathOnly(sFilename))
         End If
     End Sub

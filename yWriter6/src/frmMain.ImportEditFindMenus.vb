@@ -72,18 +72,18 @@ Partial Friend Class frmMain
 
                     Dim viewID As Integer
                     Dim ViewName As String
-                    Dim c As Integer
-                    Dim ch As Integer
-                    c = Scene.BelongsToChID
-                    ' Inserts start just after the source scene in its chapter. ch rises after
+                    Dim ChID As Integer
+                    Dim InsertAt As Integer
+                    ChID = Scene.BelongsToChID
+                    ' Inserts start just after the source scene in its chapter. InsertAt rises after
                     ' each insert, so the new scenes follow the source in yW2 order.
-                    ch = cProject.ChapterByID(c).SceneIndex(SID) + 1
+                    InsertAt = cProject.ChapterByID(ChID).SceneIndex(SID) + 1
 
                     If cYW2.SceneCount >= 1 Then
                         For sc As Integer = 1 To cYW2.SceneCount
                             Dim s1 As New yW5Lib.clsScene
                             s1.V6 = cProject.V6File
-                            s1.BelongsToChID = c
+                            s1.BelongsToChID = ChID
                             s1.Conflict = cYW2.Scene(sc).Conflict
                             s1.Day_Renamed = cYW2.Scene(sc).Day_Renamed
                             ' A missing LongDesc or "N/A" falls back to the description chosen
@@ -146,11 +146,11 @@ Partial Friend Class frmMain
                                 viewID = ch3.ID
                             End If
                             s1.SetViewpointByID(viewID)
-                            cProject.AddSceneToProjectAndChapter(s1, c, ch)
+                            cProject.AddSceneToProjectAndChapter(s1, ChID, InsertAt)
                             ' The RTF is written only after the scene has been added to the
                             ' project and chapter.
                             s1.SaveRTFV5(cProject.ProjectPath)
-                            ch += 1
+                            InsertAt += 1
                         Next
                     End If
 

@@ -98,17 +98,17 @@ HandleErr:
 
     Private Sub ListCharUsed_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListCharUsed.DragDrop
         On Error GoTo HandleErr
-        Dim LocKeys As String()
+        Dim CharKeys As String()
         Dim i As Integer
         Dim Sc As clsScene
         Dim li As ListViewItem
         If e.Effect <> DragDropEffects.Copy Then Exit Sub
         e.Effect = DragDropEffects.None
-        LocKeys = e.Data.GetData(DataFormats.StringFormat)
+        CharKeys = e.Data.GetData(DataFormats.StringFormat)
         For Each li In ListScenes.SelectedItems
             Sc = cProject.SceneByID(li.Tag)
-            For i = 0 To LocKeys.Length - 1
-                Sc.AddCharByID(LocKeys(i))
+            For i = 0 To CharKeys.Length - 1
+                Sc.AddCharByID(CharKeys(i))
             Next
             Sc.TriggerSaveEvent()
         Next
@@ -277,22 +277,22 @@ HandleErr:
 
     Private Sub ListCharAll_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles ListCharAll.DragDrop
         On Error GoTo HandleErr
-        Dim LocKeys As String()
+        Dim CharKeys As String()
         Dim i As Integer
         Dim Sc As clsScene
         Dim li As ListViewItem
-        Dim LocID As Integer
+        Dim CharID As Integer
         Dim ScID As Integer
         ' Only a Move drop, which comes from the "Used" list, removes characters. Each removal
         ' refreshes and saves the scene. With 2 characters and 3 selected scenes, that is 6 saves.
         If e.Effect <> DragDropEffects.Move Then Exit Sub
-        LocKeys = e.Data.GetData(DataFormats.StringFormat)
-        For i = 0 To LocKeys.Length - 1
-            LocID = LocKeys(i)
+        CharKeys = e.Data.GetData(DataFormats.StringFormat)
+        For i = 0 To CharKeys.Length - 1
+            CharID = CharKeys(i)
             For Each li In ListScenes.SelectedItems
                 ScID = li.Tag
                 Sc = cProject.SceneByID(ScID)
-                Sc.RemoveCharByID(LocID)
+                Sc.RemoveCharByID(CharID)
                 ' Scene list items are keyed by the scene ID as a string.
                 UpdateListItemFromScene(ListScenes.Items(CStr(ScID)), ScID)
                 Sc.TriggerSaveEvent()

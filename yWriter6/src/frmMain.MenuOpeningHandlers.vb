@@ -488,7 +488,7 @@ Partial Friend Class frmMain
             nIdx = nIdx + 1
             nFile = IO.Path.Combine(sFolder, "ExportedScenes_" & Format(nIdx, "000") & ".ywc5")
         Loop
-        Dim Chapters As Collection
+        Dim SelectedSceneIDs As Collection
         Dim Locations As Collection
         Dim Items As Collection
         Dim Chars As Collection
@@ -498,17 +498,17 @@ Partial Friend Class frmMain
         Dim SceneID As Integer
         Dim ChapID As Integer
         Dim i As Integer
-        Dim ChID As Integer
+        Dim RecordID As Integer
         Dim s As String = ""
-        Chapters = New Collection
+        SelectedSceneIDs = New Collection
         Locations = New Collection
         Items = New Collection
         Chars = New Collection
         For Each lvi In ListScenes.SelectedItems
-            ' Despite its name, Chapters holds the Tag of each selected scene, keyed by that same
+            ' SelectedSceneIDs holds the Tag of each selected scene, keyed by that same
             ' Tag. Keys are compared as strings, so the integer SceneID checked below matches a
             ' Tag holding the same number.
-            Chapters.Add(lvi.Tag, lvi.Tag)
+            SelectedSceneIDs.Add(lvi.Tag, lvi.Tag)
         Next
         ' TmpProj is read back from disk, so it reflects the SaveProject call above. If Load
         ' fails, nothing is exported and no message is shown.
@@ -532,7 +532,7 @@ Partial Friend Class frmMain
             While pos >= 1
                 SceneID = TmpProj.Scenes.SceneByIndex(pos).ID
                 ' A scene survives only if its ID was among the selected list items.
-                If Chapters.Contains(SceneID) = False Then
+                If SelectedSceneIDs.Contains(SceneID) = False Then
                     TmpProj.RemoveSceneByID(SceneID)
                 End If
                 pos = pos - 1
@@ -557,29 +557,28 @@ Partial Friend Class frmMain
                     If Items.Contains(s) = False Then Items.Add(s, s)
                 Next
             Next
-            ' Any character, location or item no surviving scene refers to is removed. ChID is
-            ' reused for all three kinds.
+            ' Any character, location or item no surviving scene refers to is removed.
             pos = TmpProj.CharCount
             While pos >= 1
-                ChID = TmpProj.Chars.CharByIndex(pos).ID
-                If Chars.Contains(ChID) = False Then
-                    TmpProj.RemoveCharByID(ChID)
+                RecordID = TmpProj.Chars.CharByIndex(pos).ID
+                If Chars.Contains(RecordID) = False Then
+                    TmpProj.RemoveCharByID(RecordID)
                 End If
                 pos = pos - 1
             End While
             pos = TmpProj.LocationCount
             While pos >= 1
-                ChID = TmpProj.Locations.LocationByIndex(pos).ID
-                If Locations.Contains(ChID) = False Then
-                    TmpProj.RemoveLocationByID(ChID)
+                RecordID = TmpProj.Locations.LocationByIndex(pos).ID
+                If Locations.Contains(RecordID) = False Then
+                    TmpProj.RemoveLocationByID(RecordID)
                 End If
                 pos = pos - 1
             End While
             pos = TmpProj.ItemCount
             While pos >= 1
-                ChID = TmpProj.Items.ItemByIndex(pos).ID
-                If Items.Contains(ChID) = False Then
-                    TmpProj.RemoveItemByID(ChID)
+                RecordID = TmpProj.Items.ItemByIndex(pos).ID
+                If Items.Contains(RecordID) = False Then
+                    TmpProj.RemoveItemByID(RecordID)
                 End If
                 pos = pos - 1
             End While
