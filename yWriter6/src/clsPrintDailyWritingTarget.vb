@@ -16,7 +16,7 @@ Public Class clsPrintDailyWritingTarget
     Dim CumulativeTotal As Integer
     Dim DailyTarget As Integer
     Dim DaysLeft As Integer
-    Dim WordsLeft As Integer
+    Dim WordsWritten As Integer
     Dim TotalWords As Integer
     Dim Percentage As Single
     clsShared.cSubs.BusyMouse()
@@ -41,14 +41,13 @@ Public Class clsPrintDailyWritingTarget
     Else
       DaysLeft = EndDate.Subtract(StartDate).Days + 1
     End If
-    ' Despite its name, WordsLeft holds the words written since the starting count.
-    WordsLeft = Wordcount - WordcountStart
+    WordsWritten = Wordcount - WordcountStart
     TotalWords = Target
     ' The 0.0001 keeps a zero target from dividing by zero.
-    Percentage = CSng(WordsLeft / (TotalWords + 0.0001))
+    Percentage = CSng(WordsWritten / (TotalWords + 0.0001))
     ' For example, a 50000 target with 5000 written and 10 days gives 4500 a day. A DaysLeft of 0
     ' makes CInt raise, so DailyTarget stays 0.
-    DailyTarget = CInt((TotalWords - WordsLeft) / DaysLeft)
+    DailyTarget = CInt((TotalWords - WordsWritten) / DaysLeft)
     ' Runs from 0 to DaysLeft-1, so the table has DaysLeft rows.
     For I = 0 To DaysLeft - 1
       CumulativeTotal += DailyTarget

@@ -29,7 +29,7 @@ Public Class clsPrintScenesPerLocation
         xReport.SetTableBorder(1)
         xReport.OpenTable("cellpadding=5")
 
-        Dim infoList As XMLClasses.clsCollection(Of Integer) = cProject.SceneIDsInOrder(False)
+        Dim SceneIDsOrdered As XMLClasses.clsCollection(Of Integer) = cProject.SceneIDsInOrder(False)
 
         For Each cLoc As clsLocation In cProject.Locations
 
@@ -39,8 +39,8 @@ Public Class clsPrintScenesPerLocation
             xReport.OpenRow("")
             xReport.AddCell(xReport.Bold(cLoc.Title), "colspan=2 align=left")
             xReport.CloseRow()
-            For Each infoItemID As Integer In infoList
-                cScene = cProject.SceneByID(infoItemID)
+            For Each ScID As Integer In SceneIDsOrdered
+                cScene = cProject.SceneByID(ScID)
                 If cScene.ContainsLocID(cLoc.ID) Then
                     cChapter = cProject.ChapterByID(cScene.BelongsToChID)
                     x += 1

@@ -45,7 +45,7 @@ Public Class clsPrintScenesPerTag
         xReport.SetTableBorder(1)
         xReport.OpenTable("cellpadding=5")
 
-        Dim infoList As XMLClasses.clsCollection(Of Integer) = cProject.SceneIDsInOrder(False)
+        Dim SceneIDsOrdered As XMLClasses.clsCollection(Of Integer) = cProject.SceneIDsInOrder(False)
 
         Dim x As Integer
         For Each sTag As String In colTaggedScenes
@@ -53,9 +53,9 @@ Public Class clsPrintScenesPerTag
             xReport.OpenRow("")
             xReport.AddCell(xReport.Bold(sTag), "colspan=2 align=left")
             xReport.CloseRow()
-            infoList = cProject.SceneIDsInOrder(False)
-            For Each infoItemID As Integer In infoList
-                cScene = cProject.SceneByID(infoItemID)
+            SceneIDsOrdered = cProject.SceneIDsInOrder(False)
+            For Each ScID As Integer In SceneIDsOrdered
+                cScene = cProject.SceneByID(ScID)
                 cChapter = cProject.ChapterByID(cScene.BelongsToChID)
                 ' Each section is filtered on its own tag alone, so the same scene can appear in
                 ' several sections.

@@ -19,8 +19,8 @@ Partial Friend Class frmEditor
 
     Private Sub DoSplit(ByVal SplitMarker As String)
         Dim AtPoint As Integer
-        Dim ChaptersCombo As Integer
-        Dim ScenesCombo As Integer
+        Dim ChID As Integer
+        Dim ScenePos As Integer
         Dim NewScene As yW5Lib.clsScene
         Dim tRTF As clsRTF
 
@@ -41,9 +41,9 @@ Partial Friend Class frmEditor
         Dirty = True
         tRTF = New clsRTF(cLog, cSettings)
         'Work out where the first new scene's going in the project
-        ChaptersCombo = cProject.SceneByID(LocalScID).BelongsToChID
+        ChID = cProject.SceneByID(LocalScID).BelongsToChID
         ' This is the current scene's 1-based position, taken from the scene combo.
-        ScenesCombo = cmbScene.SelectedIndex + 1
+        ScenePos = cmbScene.SelectedIndex + 1
 modJump:
         ' Each pass takes the last remaining marker, so the text before it stays in txtMain and
         ' the loop ends once no marker is left.
@@ -80,7 +80,7 @@ modJump:
             ' splits from the end backwards, so each insert pushes the earlier-inserted ones down
             ' and the final order matches the text. For "A#B#C", C is inserted first, then B goes
             ' ahead of it, giving A, B, C.
-            cProject.AddSceneToProjectAndChapter(NewScene, ChaptersCombo, ScenesCombo + 1)
+            cProject.AddSceneToProjectAndChapter(NewScene, ChID, ScenePos + 1)
             NewScene.SaveRTFV5(cProject.ProjectPath)
             GoTo modJump
         End If

@@ -76,15 +76,15 @@ Public Class frmExportCustom
 	End Sub
 
 	Private Sub StartDrag(ByRef List As ListView)
-		Dim [string] As String = ""
+		Dim IDList As String = ""
 		Dim intID As Integer
 		For Each item As ListViewItem In List.SelectedItems
 			intID = CType(item.Name, Integer)
-			[string] &= intID & vbTab
+			IDList &= intID & vbTab
 		Next
 		' IDs are tab-joined with a trailing tab, e.g. chapters 3 and 7 give "3<tab>7<tab>", which
 		' splits to "3", "7" and "". The drop handlers skip that empty last element.
-		DoDragDrop(New DataObject(DataFormats.StringFormat, [string]), DragDropEffects.Move)
+		DoDragDrop(New DataObject(DataFormats.StringFormat, IDList), DragDropEffects.Move)
 	End Sub
 
 	Private Sub frmExportCustom_Load(sender As Object, e As System.EventArgs) Handles Me.Load

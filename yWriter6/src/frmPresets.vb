@@ -90,12 +90,12 @@ Public Class frmPresets
     ''' "3&lt;tab&gt;7&lt;tab&gt;". The drop handlers skip the empty piece after the last tab.
     ''' </summary>
     Private Sub StartDrag(ByRef List As ListView)
-        Dim CharString As String = ""
+        Dim ChapIDString As String = ""
         For Each ListItem As ListViewItem In List.SelectedItems
             Dim I As Integer = CInt(ListItem.Name)
-            CharString &= CStr(I) & vbTab
+            ChapIDString &= CStr(I) & vbTab
         Next
-        DoDragDrop(New DataObject(DataFormats.StringFormat, CharString), DragDropEffects.Move)
+        DoDragDrop(New DataObject(DataFormats.StringFormat, ChapIDString), DragDropEffects.Move)
     End Sub
 
     ''' <summary>

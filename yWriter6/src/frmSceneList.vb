@@ -388,12 +388,12 @@ dodgy_code:
             ' Each dragged scene leaves its own chapter and is inserted before the drop target, in
             ' selection order.
             For i = 0 To items.Length - 1
-                Dim iItem As Integer = CInt(items(i)) ' This is the scene being moved
-                iOldChap = cProject.SceneByID(iItem).BelongsToChID
-                cProject.ChapterByID(iOldChap).RemoveSceneByID(iItem)
-                cProject.ChapterByID(iNewChap).InsertSceneBeforeID(iItem, iNewID)
-                cProject.SceneByID(iItem).BelongsToChID = iNewChap
-                cProject.SceneByID(iItem).MarkUpdated(Now)
+                Dim MovedScID As Integer = CInt(items(i))
+                iOldChap = cProject.SceneByID(MovedScID).BelongsToChID
+                cProject.ChapterByID(iOldChap).RemoveSceneByID(MovedScID)
+                cProject.ChapterByID(iNewChap).InsertSceneBeforeID(MovedScID, iNewID)
+                cProject.SceneByID(MovedScID).BelongsToChID = iNewChap
+                cProject.SceneByID(MovedScID).MarkUpdated(Now)
             Next
             'Mark chapters as updated 
             cProject.ChapterByID(iNewChap).Save()
