@@ -97,24 +97,35 @@ Public Class ProjectJobTests
         End Using
     End Sub
 
+    ' A test project (.yw6 with V6) whose password is "secret".
+    Private Shared Function MakeGuarded(ByVal V6 As Boolean) As String
+        Dim Guarded As String = MakeNovel(V6)
+        Dim cGuarded As New clsProject
+        cGuarded.Load(Guarded, True)
+        cGuarded.UsePassword = True
+        cGuarded.Password = "secret"
+        cGuarded.CriticalSave()
+        Return Guarded
+    End Function
+
+    ' Opens a project from Project, Open and types Password when it is asked for.
+    Private Shared Sub OpenGuarded(ByVal Program As ProgramWindow, ByVal Guarded As String, ByVal Password As String)
+        Program.AnswerFile(Guarded)
+        Program.Answer(Of Lorbeto.frmPasswordEntry)(Sub(f)
+                                                       f.Controls.OfType(Of TextBox).Single.Text = Password
+                                                       ProgramWindow.Press(f, "OK")
+                                                   End Sub)
+        Program.Main.mnuLoadProj.PerformClick()
+    End Sub
+
     <Fact>
     Public Sub OpenRefusesALockedProjectAWrongPasswordAndAnotherEncodingDeclined()
         Dim ProjectFile As String = MakeNovel()
         Dim Locked As String = MakeNovel()
         Dim Holder As New clsProject
         Assert.True(Holder.Load(Locked, False))
-        Dim Guarded As String = MakeNovel()
-        Dim cGuarded As New clsProject
-        cGuarded.Load(Guarded, True)
-        cGuarded.UsePassword = True
-        cGuarded.Password = "secret"
-        cGuarded.CriticalSave()
-        Dim GuardedV6 As String = MakeNovel(True)
-        Dim cGuardedV6 As New clsProject
-        cGuardedV6.Load(GuardedV6, True)
-        cGuardedV6.UsePassword = True
-        cGuardedV6.Password = "secret"
-        cGuardedV6.CriticalSave()
+        Dim Guarded As String = MakeGuarded(False)
+        Dim GuardedV6 As String = MakeGuarded(True)
         Dim OtherEncoding As String = MakeNovel()
         File.WriteAllText(OtherEncoding, File.ReadAllText(OtherEncoding).Replace("encoding=""utf-8""", "encoding=""windows-1252"""))
         Using Program As New ProgramWindow(ProjectFile)
@@ -124,20 +135,10 @@ Public Class ProjectJobTests
             Assert.Contains(Program.Messages, Function(m) m.Contains("already open in another copy"))
             Assert.True(Program.Project.IsEmpty)
             Holder.UnlockProject(Locked)
-            Program.AnswerFile(Guarded)
-            Program.Answer(Of Lorbeto.frmPasswordEntry)(Sub(f)
-                                                           f.Controls.OfType(Of TextBox).Single.Text = "guess"
-                                                           ProgramWindow.Press(f, "OK")
-                                                       End Sub)
-            Program.Main.mnuLoadProj.PerformClick()
+            OpenGuarded(Program, Guarded, "guess")
             Assert.Contains(Program.Messages, Function(m) m.Contains("Project load cancelled"))
             Assert.True(Program.Project.IsEmpty)
-            Program.AnswerFile(Guarded)
-            Program.Answer(Of Lorbeto.frmPasswordEntry)(Sub(f)
-                                                           f.Controls.OfType(Of TextBox).Single.Text = "secret"
-                                                           ProgramWindow.Press(f, "OK")
-                                                       End Sub)
-            Program.Main.mnuLoadProj.PerformClick()
+            OpenGuarded(Program, Guarded, "secret")
             Assert.Equal(Guarded, Program.Project.FileWithPath)
             Program.AnswerMessage("different project", "OK")
             Program.AnswerFile(OtherEncoding)
@@ -145,12 +146,7 @@ Public Class ProjectJobTests
             Program.Main.mnuLoadProj.PerformClick()
             Assert.True(Program.Project.IsEmpty)
             ' A .yw6 project asks for its password too.
-            Program.AnswerFile(GuardedV6)
-            Program.Answer(Of Lorbeto.frmPasswordEntry)(Sub(f)
-                                                           f.Controls.OfType(Of TextBox).Single.Text = "guess"
-                                                           ProgramWindow.Press(f, "OK")
-                                                       End Sub)
-            Program.Main.mnuLoadProj.PerformClick()
+            OpenGuarded(Program, GuardedV6, "guess")
             Assert.True(Program.Project.IsEmpty)
         End Using
     End Sub

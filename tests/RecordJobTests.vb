@@ -704,25 +704,18 @@ Public Class RecordJobTests
             Assert.Contains("Hero", Written)
             Assert.Contains("Tom Baker", Written)
             Assert.Contains("Villain", Written)
-            Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
-                                                              f.ListVar.SelectedItems.Clear()
-                                                              f.ListVar.SelectedIndex = f.ListVar.FindStringExact("Hero")
-                                                              ProgramWindow.Press(f, "Delete Selected")
-                                                              ProgramWindow.Press(f, "Cancel")
-                                                          End Sub)
-            ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
-            Done()
-            Assert.DoesNotContain("Hero", File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML")))
-            ' Okay after a deletion keeps it deleted.
-            Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
-                                                              f.ListVar.SelectedItems.Clear()
-                                                              f.ListVar.SelectedIndex = f.ListVar.FindStringExact("Villain")
-                                                              ProgramWindow.Press(f, "Delete Selected")
-                                                              ProgramWindow.Press(f, "Okay")
-                                                          End Sub)
-            ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
-            Done()
-            Assert.DoesNotContain("Villain", File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML")))
+            ' A deletion is kept whether the window is left with Cancel or with Okay.
+            For Each Deletion As String() In {New String() {"Hero", "Cancel"}, New String() {"Villain", "Okay"}}
+                Script(Of yWriter6.frmEditVariables)(Program, Sub(f)
+                                                                  f.ListVar.SelectedItems.Clear()
+                                                                  f.ListVar.SelectedIndex = f.ListVar.FindStringExact(Deletion(0))
+                                                                  ProgramWindow.Press(f, "Delete Selected")
+                                                                  ProgramWindow.Press(f, Deletion(1))
+                                                              End Sub)
+                ClickHidden(Program.Main, Program.Main.GlobalVariablesToolStripMenuItem)
+                Done()
+                Assert.DoesNotContain(Deletion(0), File.ReadAllText(Path.Combine(Program.DataPath, "GlobalVars.XML")))
+            Next
         End Using
     End Sub
 

@@ -398,15 +398,11 @@ err_Handler:
                 mvarV6 = True
                 blnFinalLoadOK = LoadProjectFromXML(TempXML)
                 ' A wrong or cancelled password fails the load as a user cancel, as in LoadYW5.
-                If blnFinalLoadOK AndAlso UsePassword Then
-                    Dim Frm As New Lorbeto.frmPasswordEntry(Password)
-                    Frm.ShowDialog()
-                    If Frm.PasswordOk = False Then
-                        blnFinalLoadOK = False
-                        blnUserCancelledLoad = True
-                        cLog.AddAction("Project load cancelled - password protected, user did not enter the password.", "", "")
-                        MsgBox("Project load cancelled.")
-                    End If
+                If blnFinalLoadOK AndAlso UsePassword AndAlso Not cProjectIO.PasswordOk(Password) Then
+                    blnFinalLoadOK = False
+                    blnUserCancelledLoad = True
+                    cLog.AddAction("Project load cancelled - password protected, user did not enter the password.", "", "")
+                    MsgBox("Project load cancelled.")
                 End If
             End If
 
