@@ -370,8 +370,8 @@ err_Handler:
         mvarV6 = True
         Clear(True)
         Dim LockAlreadyExists As Boolean
+        Dim blnUserCancelledLoad As Boolean = False
         Try
-            Dim blnUserCancelledLoad As Boolean = False
             Dim mProjectPath As String
 
             cSubs.BusyMouse()
@@ -415,42 +415,36 @@ err_Handler:
                     End If
                 End If
             End If
-            If Not blnFinalLoadOK Then
-                If Not IgnoreLock AndAlso Not LockAlreadyExists Then
-                    ' Something's gone wrong - Better unlock the project!
-                    UnlockProject(ProjectFilename)
-                End If
-                Clear(True)
-                cSubs.NormalMouse()
-                If LockAlreadyExists Then
-                    MsgBox("This project is already open in another copy of yWriter." & vbCrLf &
-                           "If you don't think this is the case, please close ALL instances of yWriter and try again. " &
-                           "(If you are certain, manually delete the LOCK file in the project folder before reloading your project.)",
-                           MsgBoxStyle.Exclamation, "Unable to load " & ProjectFilename)
-                Else
-                    RaiseEvent HideSplash()
-                    If Not blnUserCancelledLoad Then
-                        cShowError.ShowErr("There was an error loading this project. " &
-                                           "Please submit an error report - and if " &
-                                           "possible, email your YW6 project file to support @ mail.example", System.Reflection.MethodBase.GetCurrentMethod, "")
-                    End If
-                End If
-            End If
-            mvarLoading = False
-            cSubs.NormalMouse()
 
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
-            ' Any exception counts as a failed load. The project is cleared and an error report is asked for.
+            ' Any exception counts as a failed load, and the failure branch below runs for it.
             blnFinalLoadOK = False
-            mvarLoading = False
-            cSubs.NormalMouse()
-            Clear(True)
-            RaiseEvent HideSplash()
-            cShowError.ShowErr("There was an error loading this project. " &
-                               "Please submit an error report - and if " &
-                               "possible, email your YW6 project file to support @ mail.example", System.Reflection.MethodBase.GetCurrentMethod, "")
         End Try
+
+        If Not blnFinalLoadOK Then
+            If Not IgnoreLock AndAlso Not LockAlreadyExists Then
+                ' Something's gone wrong - Better unlock the project!
+                UnlockProject(ProjectFilename)
+            End If
+            Clear(True)
+            cSubs.NormalMouse()
+            If LockAlreadyExists Then
+                MsgBox("This project is already open in another copy of yWriter." & vbCrLf &
+                       "If you don't think this is the case, please close ALL instances of yWriter and try again. " &
+                       "(If you are certain, manually delete the LOCK file in the project folder before reloading your project.)",
+                       MsgBoxStyle.Exclamation, "Unable to load " & ProjectFilename)
+            Else
+                RaiseEvent HideSplash()
+                If Not blnUserCancelledLoad Then
+                    cShowError.ShowErr("There was an error loading this project. " &
+                                       "Please submit an error report - and if " &
+                                       "possible, email your YW6 project file to support @ mail.example", System.Reflection.MethodBase.GetCurrentMethod, "")
+                End If
+            End If
+        End If
+        mvarLoading = False
+        cSubs.NormalMouse()
 
         Return blnFinalLoadOK
     End Function
