@@ -517,6 +517,20 @@ Partial Friend Class frmMain
         ExportYW5Chapters(True)
     End Sub
 
+    ''' <summary>
+    ''' Prefix, a random number 0 to 99 in three digits and ".ywc5" in Folder, the number raised
+    ''' past any name already there.
+    ''' </summary>
+    Private Function UnusedExportName(ByVal Folder As String, ByVal Prefix As String) As String
+        Dim nIdx As Integer = Int(Rnd() * 100)
+        Dim nFile As String = IO.Path.Combine(Folder, Prefix & Format(nIdx, "000") & ".ywc5")
+        Do While IO.File.Exists(nFile)
+            nIdx = nIdx + 1
+            nFile = IO.Path.Combine(Folder, Prefix & Format(nIdx, "000") & ".ywc5")
+        Loop
+        Return nFile
+    End Function
+
     Private Sub ExportYW5Chapters(ToFile As Boolean)
         Dim ExportPath As String
         Dim NewFile As String
@@ -539,12 +553,7 @@ Partial Friend Class frmMain
         Randomize(myRandomID.ToOADate)
         ' Int(Rnd() * 100) gives 0 to 99, padded to three digits. For example, 42 becomes
         ' "ExportedChapters_042.ywc5"; the number is raised past any name already in the folder.
-        Dim nIdx As Integer = Int(Rnd() * 100)
-        NewFile = IO.Path.Combine(ExportPath, "ExportedChapters_" & Format(nIdx, "000") & ".ywc5")
-        Do While IO.File.Exists(NewFile)
-            nIdx = nIdx + 1
-            NewFile = IO.Path.Combine(ExportPath, "ExportedChapters_" & Format(nIdx, "000") & ".ywc5")
-        Loop
+        NewFile = UnusedExportName(ExportPath, "ExportedChapters_")
         Dim ChapterIDs As New Collection
         Dim SceneIDs As New Collection
         Dim LocationIDs As New Collection

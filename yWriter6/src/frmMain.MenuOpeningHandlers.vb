@@ -482,12 +482,7 @@ Partial Friend Class frmMain
         ' Int(Rnd() * 100) is 0 to 99 and is padded to three digits, so 0.4237 gives
         ' "ExportedScenes_042.ywc5"; the number is raised past any name already in the folder.
         ' The generator is seeded from the current time on the line above.
-        Dim nIdx As Integer = Int(Rnd() * 100)
-        Dim nFile As String = IO.Path.Combine(sFolder, "ExportedScenes_" & Format(nIdx, "000") & ".ywc5")
-        Do While IO.File.Exists(nFile)
-            nIdx = nIdx + 1
-            nFile = IO.Path.Combine(sFolder, "ExportedScenes_" & Format(nIdx, "000") & ".ywc5")
-        Loop
+        Dim nFile As String = UnusedExportName(sFolder, "ExportedScenes_")
         Dim SelectedSceneIDs As Collection
         Dim Locations As Collection
         Dim Items As Collection
