@@ -71,10 +71,7 @@ L0:
             StrmFile.Close()
         Catch
         End Try
-        Try
-            System.IO.File.Delete(Filename)
-        Catch
-        End Try
+        clsShared.cFile.EraseFile(Filename)
     End Sub
 
 End Class
