@@ -128,6 +128,36 @@ Public Class ModelTests
         cSecond.UnlockProject(File)
     End Sub
 
+    ' Two writers of one project share a collaboration folder: one's saved changes and deletions
+    ' reach the other, but the project's password stays out of the shared files.
+    <Fact>
+    Public Sub CollaboratorReceivesChangesAndDeletionsButNotThePassword()
+        Dim Folder As String = NewFolder()
+        Dim Mine As clsProject = NewProject(Path.Combine(NewFolder(), "Novel.yw5"), False)
+        Dim Theirs As clsProject = NewProject(Path.Combine(NewFolder(), "Novel.yw5"), False)
+        For Each cProject As clsProject In {Mine, Theirs}
+            cProject.AddBook(New clsBook With {.Title = "Book One"})
+            Assert.True(cProject.CriticalSave)
+        Next
+        SJVars.clsShared.cSettings.sSet("CollabUser", "Me")
+        Dim cCollab As New clsCollab(Mine.FileWithPath) With {.CollabProject = True, .CollabFolder = Folder}
+        Mine.UsePassword = True
+        Mine.Password = "secret"
+        Mine.AddBook(New clsBook With {.Title = "Book Two"})
+        Assert.True(Mine.CriticalSave)
+        Assert.True(cCollab.CreateDiff(Mine, Mine.FileWithPath))
+        cCollab.DeleteLocation(Mine.Locations.Cast(Of clsLocation).First.ID, "New Location")
+        Assert.DoesNotContain("<Password>", File.ReadAllText(Directory.GetFiles(Folder, "*.xml").Single))
+
+        SJVars.clsShared.cSettings.sSet("CollabUser", "Them")
+        cCollab = New clsCollab(Theirs.FileWithPath) With {.CollabProject = True, .CollabFolder = Folder}
+        cCollab.ApplyDiffs(Theirs)
+        cCollab.ApplyDeletes(Theirs)
+        Assert.Equal({"Book One", "Book Two"}, Theirs.Books.Cast(Of clsBook).Select(Function(b) b.Title))
+        Assert.Equal(0, Theirs.Locations.Count)
+        SJVars.clsShared.cSettings.sSet("CollabUser", "")
+    End Sub
+
     <Fact>
     Public Sub FullBackupZipHoldsTheProjectAndItsSceneFiles()
         Dim cProject As clsProject = NewProject(Path.Combine(NewFolder(), "Novel.yw5"), False)

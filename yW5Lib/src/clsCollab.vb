@@ -127,10 +127,12 @@ Public Class clsCollab
 
         '// PROJECT has a single record only.
         Dim blnStarted = False
-        ' PROJECT is emitted whole, with its tags, and without record-by-record comparison.
-        If Tag = "PROJECT" Then
+        ' PROJECT, and the expression, book and part lists, which are only ever read whole, are
+        ' emitted whole, with their tags, and without record-by-record comparison.
+        If Tag = "PROJECT" OrElse Tag = "PROJECTEXPS" OrElse Tag = "PROJECTBOOKS" OrElse Tag = "PROJECTPARTS" Then
             If NewXML <> OldXML Then
                 sbDiffs.AppendLine(strSTag)
+                FilterUnwanted(NewXML)
                 sbDiffs.Append(NewXML)
                 sbDiffs.AppendLine(strETag)
             End If
@@ -603,6 +605,20 @@ Public Class clsCollab
             cProject.cVars.UpdateFromXML(strXML)
         End If
 
+        '// PROJECTEXPS, PROJECTBOOKS AND PROJECTPARTS SECTIONS - each arrives whole
+        strFindString = "<PROJECTEXPS>"
+        If strXML.Contains(strFindString) Then
+            cProject.cExports.CreateFromXML(strXML)
+        End If
+        strFindString = "<PROJECTBOOKS>"
+        If strXML.Contains(strFindString) Then
+            cProject.Books.CreateFromXML(strXML)
+        End If
+        strFindString = "<PROJECTPARTS>"
+        If strXML.Contains(strFindString) Then
+            cProject.Parts.CreateFromXML(strXML)
+        End If
+
         '// SCENES SECTION
         strFindString = "<SCENES>"
         If strXML.Contains(strFindString) Then
@@ -763,7 +779,7 @@ Public Class clsCollab
         DeleteSomething("Chapter", ID, Title)
     End Sub
     Public Sub DeleteLocation(ID As Integer, Title As String)
-        DeleteSomething("Loc", ID, Title)
+        DeleteSomething("Location", ID, Title)
     End Sub
     Public Sub DeleteItem(ID As Integer, Title As String)
         DeleteSomething("Item", ID, Title)
