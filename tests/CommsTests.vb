@@ -154,11 +154,34 @@ Public Class CommsTests
             Assert.True(tJoin.Result)
 
             cHost.StartServer(nPort)
+            ' The restarted server waits for a client of its own.
+            Assert.False(cHost.clientConnected.WaitOne(0))
             tJoin = Task.Run(Function() New WelvoTix.clsNetClient("127.0.0.1", nPort, "partner", "guess").JoinServer())
             Dim ex = Assert.Throws(Of AggregateException)(Function() tJoin.Wait(10000))
             Assert.Equal("Name not accepted", ex.InnerException.Message)
         Finally
             cHost.StopServer()
         End Try
+    End Sub
+
+    ' A multi-line command answered by an error status line alone, which has no body.
+    <Fact>
+    Public Sub SocketTakesAnErrorReplyWithoutWaitingForABody()
+        Dim Listener As New TcpListener(IPAddress.Loopback, 0)
+        Listener.Start()
+        Dim tServe = Task.Run(Sub()
+                                  Using Client As TcpClient = Listener.AcceptTcpClient(), Writer As New StreamWriter(Client.GetStream)
+                                      Writer.Write("+ERROR" & vbCrLf)
+                                      Writer.Flush()
+                                      Threading.Thread.Sleep(5000)
+                                  End Using
+                              End Sub)
+        Dim cSocket As New WelvoTix.clsSocket
+        cSocket.Connect("", "", "127.0.0.1", CType(Listener.LocalEndpoint, IPEndPoint).Port)
+        Dim tReply = Task.Run(Function() cSocket.GetMultiLineResponse())
+        Assert.True(tReply.Wait(2000))
+        Assert.Equal("+ERROR", tReply.Result.TrimEnd)
+        tServe.Wait()
+        Listener.Stop()
     End Sub
 End Class

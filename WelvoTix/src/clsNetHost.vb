@@ -45,6 +45,8 @@ Public Class clsNetHost
         mvarPort = Port
         Try
             StopServer()
+            ' A client of the previous run no longer counts as connected.
+            clientConnected.Reset()
 
             TCP1 = New TcpListener(IPAddress.Any, Port)
 

@@ -198,6 +198,8 @@ Public Class clsSocket
         ' The first line is the status line, and it is kept in the result.
         LastResponse = Reader.ReadLine
         sb.AppendLine(LastResponse)
+        ' An error status line comes alone, with no body and no terminator.
+        If LastResponse IsNot Nothing AndAlso LastResponse.StartsWith(ErrorString) Then Return sb.ToString
         While ProcessMultiLineResponse(LastResponse)
             sb.AppendLine(LastResponse)
         End While
