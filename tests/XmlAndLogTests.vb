@@ -22,6 +22,10 @@ Public Class XmlAndLogTests
         Assert.True(cXml.ExtractBool(Record, "Major"))
         Assert.Equal(2.5, cXml.ExtractFloat(Record, "Rating"))
         Assert.Equal(Stamp, cXml.ExtractDate(Record, "Updated"))
+        ' RemoveChar strips from the caller's own string.
+        Dim Title As String = "Tom & Jerry"
+        cXml.RemoveChar(Title, "&")
+        Assert.Equal("Tom  Jerry", Title)
     End Sub
 
     <Fact>

@@ -152,9 +152,9 @@ Public Class clsXml
         Return strReturn
     End Function
 
-    Public Sub RemoveChar(ByVal StringtoStrip As String, Character As String)
+    Public Sub RemoveChar(ByRef StringtoStrip As String, Character As String)
         If Character <> "" Then
-            StringtoStrip = Replace(StringtoStrip, Character, "", -1, -1, CompareMethod.Text)
+            StringtoStrip = Replace(StringtoStrip, Character, "", 1, -1, CompareMethod.Text)
         End If
     End Sub
 
