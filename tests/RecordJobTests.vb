@@ -315,6 +315,10 @@ Public Class RecordJobTests
             RightClick(Program.Main.ListCharAll, Program.Main.ctxRemoveFromAllSel)
             Assert.Equal(0, Arrival.CharCount)
             Assert.Equal(0, Storm.CharCount)
+            Pick(Program.Main.ListItemsAll, "Lantern")
+            RightClick(Program.Main.ListItemsAll, Program.Main.ctxRemoveFromAllSel)
+            Assert.Equal(0, Arrival.ItemCount)
+            Assert.Equal(0, Storm.ItemCount)
         End Using
     End Sub
 
@@ -333,6 +337,17 @@ Public Class RecordJobTests
             Pick(Program.Main.ListCharUsed, "Ann")
             RightClick(Program.Main.ListCharUsed, Program.Main.ctxRemoveFromScene)
             Assert.Equal("Tom", Program.Project.CharByID(Arrival.ViewPointID).Title)
+            Assert.Equal(1, Arrival.CharCount)
+            ' With Tom and Mary picked apart from each other, Ann, left between them, takes over.
+            Dim Mary As Integer = Program.Project.AddNewChar()
+            Program.Project.CharByID(Mary).Title = "Mary"
+            Arrival.AddCharByID(Program.Project.Chars.Cast(Of clsCharacter).ElementAt(1).ID)
+            Arrival.AddCharByID(Mary)
+            EditorJobTests.SelectScene(Program, "Storm")
+            EditorJobTests.SelectScene(Program, "Arrival")
+            Pick(Program.Main.ListCharUsed, "Tom", "Mary")
+            RightClick(Program.Main.ListCharUsed, Program.Main.ctxRemoveFromScene)
+            Assert.Equal("Ann", Program.Project.CharByID(Arrival.ViewPointID).Title)
             Assert.Equal(1, Arrival.CharCount)
             Pick(Program.Main.ListLocUsed, "Harbour")
             Program.Answer(Of yWriter6.frmEditLocation)(Sub(f)

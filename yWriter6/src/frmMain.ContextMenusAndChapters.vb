@@ -90,18 +90,24 @@ ErrHandler:
 
 	Private Sub ctxRemoveFromSel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ctxRemoveFromAllSel.Click
 		Dim intScene As Integer
-		Dim intChar As Integer
+		Dim intRecordID As Integer
 
 		If ListScenes.FocusedItem Is Nothing Then Exit Sub
 		On Error GoTo ErrHandler
 
+		' The records selected in the list that opened the menu are removed.
+		Dim lstRight As ListView = WhichListClicked(sender)
 		For Each ctx As ListViewItem In ListScenes.SelectedItems
 			intScene = ctx.Tag
-			' Only characters selected in the all-characters list are removed, whatever list
-			' opened the menu.
-			For Each lSel As ListViewItem In ListCharAll.SelectedItems
-				intChar = lSel.Tag
-				cProject.SceneByID(intScene).RemoveCharByID(intChar)
+			For Each lSel As ListViewItem In lstRight.SelectedItems
+				intRecordID = lSel.Tag
+				If lstRight.Equals(ListCharAll) Then
+					cProject.SceneByID(intScene).RemoveCharByID(intRecordID)
+				ElseIf lstRight.Equals(ListItemsAll) Then
+					cProject.SceneByID(intScene).RemoveItemByID(intRecordID)
+				ElseIf lstRight.Equals(ListLocAll) Then
+					cProject.SceneByID(intScene).RemoveLocationByID(intRecordID)
+				End If
 			Next
 
 			cProject.SceneByID(intScene).Save()
@@ -146,15 +152,15 @@ ErrHandler:
 			End If
 
 			Dim lstRight As ListView = WhichListClicked(sender)
-			' Runs backwards because RemoveAt shifts later indexes down; going forwards would skip
-			' or overrun items.
+			' Runs backwards because removing a row shifts the later selected indexes down; going
+			' forwards would skip or overrun items.
 			For intItemSel = lstRight.SelectedItems.Count - 1 To 0 Step -1
 				intCtxRemoveID = Val(lstRight.SelectedItems(intItemSel).Tag)
 
 				If lstRight.Equals(ListCharAll) Or lstRight.Equals(ListCharUsed) Then
 					If cProject.SceneByID(intCurScene).ViewPointID = intCtxRemoveID Then booChangedVP = True
 					cProject.SceneByID(intCurScene).RemoveCharByID(intCtxRemoveID)
-					lstRight.Items.RemoveAt(intItemSel)
+					lstRight.SelectedItems(intItemSel).Remove()
 				ElseIf lstRight.Equals(ListItemsAll) Or lstRight.Equals(ListItemsUsed) Then
 					cProject.SceneByID(intCurScene).RemoveItemByID(intCtxRemoveID)
 				ElseIf lstRight.Equals(ListLocAll) Or lstRight.Equals(ListLocUsed) Then
