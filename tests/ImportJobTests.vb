@@ -256,6 +256,15 @@ Public Class ImportJobTests
             Assert.Equal("Tom came to the harbour at dawn.", Program.Project.SceneByID(1).ConvertedToPlainText.Trim)
             Assert.Equal("The storm broke over the town.", Program.Project.SceneByID(2).ConvertedToPlainText.Trim)
             Assert.Contains("Imported content for 2 scene(s)", Program.Messages.Last)
+            ' With the last closing scene tag lost, the scenes before it still come back.
+            Dim Text As String = File.ReadAllText(Proof).Replace("dawn", "noon")
+            File.WriteAllText(Proof, Text.Remove(Text.LastIndexOf("[/ScID]"), 7))
+            Program.AnswerMessage("exported from the same project", "Yes")
+            Program.AnswerFile(Proof)
+            Program.Main.ImportChapterToolStripMenuItem.PerformClick()
+            Assert.Equal("Tom came to the harbour at noon.", Program.Project.SceneByID(1).ConvertedToPlainText.Trim)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Closing scene tag not found"))
+            Assert.Contains("Imported content for 1 scene(s)", Program.Messages.Last)
         End Using
     End Sub
 

@@ -67,6 +67,8 @@ Partial Friend Class frmMain
             ScIDLoc = TempString.IndexOf("[/ScID]", LastScIDLoc)
             If ScIDLoc <= 0 Then
               MsgBox("Closing scene tag not found in imported chapters file. Cannot import content for " & Scene.Title)
+              ' No closing tag is left further on either, so no later scene can be read.
+              Exit Do
             Else
 
               ScIDText = TempString.Substring(LastScIDLoc + 1, ScIDLoc - LastScIDLoc - 1)
