@@ -54,8 +54,8 @@ Public Class ImportJobTests
             Dim cProject As New clsProject
             Assert.True(cProject.Load(NewProject, True))
             Assert.Equal({"Prologue", "Chapter 1", "Chapter 2"}, Titles(cProject))
-            ' The prologue's first line (the title) and each chapter's heading line are left out.
-            Assert.Equal(If(V6, "", "Opening words."), SceneText(cProject, 1, 1))
+            ' Each chapter's heading line is left out; the prologue, with no heading, keeps all.
+            Assert.Equal(If(V6, "", "The Work" & vbLf & "Opening words."), SceneText(cProject, 1, 1).Replace(vbCr, ""))
             Assert.Equal("First scene.", SceneText(cProject, 2, 1))
             Assert.Equal("Second scene.", SceneText(cProject, 2, 2))
             Assert.Equal("Third scene.", SceneText(cProject, 3, 1))

@@ -170,7 +170,8 @@ Public Class clsImportWorkInProgress
                         'Add the last scene...
                         sc = New clsScene
                         sc.V6 = cProject.V6File
-                        ' Removes the first line up to its break. If neither break is present,
+                        ' Removes the first line, the chapter heading, up to its break; the
+                        ' prologue has no heading and keeps it. If neither break is present,
                         ' InStr gives 0 and nothing is selected. Mono keeps a stale selection
                         ' after the text is loaded or cut, so the caret goes to the start first.
                         rtfC.Select(0, 0)
@@ -179,7 +180,7 @@ Public Class clsImportWorkInProgress
                         Else
                             rtfC.Select(0, InStr(rtfC.Text, vbLf))
                         End If
-                        rtfC.SelectedText = ""
+                        If ActNum > 1 Then rtfC.SelectedText = ""
                         sc.SetMarkup(imported.RTFToMarkup(rtfC.Rtf))
                         sc.Title = "Scene"
                         sc.SetViewpointByID(1)
