@@ -425,6 +425,7 @@ Public Class PrintJobTests
     Public Sub StoryboardPreviewsPrintsAndTakesThePageSetup()
         Dim ProjectFile As String = MakeNovel()
         Using Program As New ProgramWindow(ProjectFile)
+            Program.Project.SceneByID(Program.Project.AddNewScene(Program.Project.Chapters.ChapterByIndex(2).ID)).Title = "Dawn"
             Program.Main.mnuStoryboard.PerformClick()
             ProgramWindow.Wait(300)
             Dim Storyboard As yWriter6.frmStoryBoard = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Single
@@ -450,8 +451,9 @@ Public Class PrintJobTests
                                                   End Sub)
             Storyboard.PrintPreviewToolStripMenuItem.PerformClick()
 
-            ' Three scenes in three viewpoint rows fit one page.
-            Assert.Equal({True, False, False, True}, Pages)
+            ' Four scenes in three viewpoint rows: inside the margins an upright page holds three
+            ' columns, so it takes two pages, and a page across holds five.
+            Assert.Equal({True, True, False, False, False, True}, Pages)
             Dim Jobs As List(Of String()) = Printed(Before, 2)
             ' Image only, no text; the first upright, the second across the page.
             Dim Across As Func(Of String(), Boolean) = Function(j) Val(j(1)) > Val(j(1).Split("x"c)(1))

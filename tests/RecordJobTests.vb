@@ -505,6 +505,9 @@ Public Class RecordJobTests
             Assert.Equal(3, Rows())
             Board.AllCharactersToolStripMenuItem.PerformClick()
             Board.SmallerToolStripMenuItem.PerformClick()
+            ' Small cards are 114 pixels apart from x 94: x 180 is on Arrival's card, Tom's scene.
+            Mouse(Board.picStoryBoard, "OnMouseMove", 180, 180)
+            Assert.Contains("Tom", Board.tssChar.Text)
             Board.Close()
             Program.Main.mnuStoryboard.PerformClick()
             ProgramWindow.Wait(300)
@@ -521,12 +524,14 @@ Public Class RecordJobTests
                                                    End Sub)
             Board.SelectFontToolStripMenuItem.PerformClick()
             Assert.Equal(10, CInt(CType(Field(Board, "CardFont"), Drawing.Font).Size))
-            ' Cards are 164 pixels apart from x 94 and rows 130 apart from y 40: the middle of the
-            ' card in column c, row r is at 75 + 164c, 100 + 130(r - 1). Row 1 is "no viewpoint",
-            ' then Tom, Ann, Mary. Arrival (Tom) is dragged onto Escape in Ann's row.
+            ' Cards are 164 pixels apart from x 94 and rows 130 apart from y 40: x 75 + 164c is on
+            ' the card in column c, and y 100 + 130(r - 1) in row r. Row 1 is "no viewpoint",
+            ' then Tom, Ann, Mary. Arrival (Tom) is dragged onto Escape in Ann's row; the board
+            ' stays in view while it moves.
             Dim Picture As Control = Board.picStoryBoard
             Mouse(Picture, "OnMouseMove", 75 + 164, 230)
             Mouse(Picture, "OnMouseDown", 75 + 164, 230)
+            Assert.Equal(Picture.ClientSize.Width, Board.picStoryBoard.Image.Width)
             Mouse(Picture, "OnMouseMove", 75 + 3 * 164, 360)
             Mouse(Picture, "OnMouseUp", 75 + 3 * 164, 360)
             Dim Arrival As clsScene = Program.Project.Scenes.Cast(Of clsScene).First(Function(s) s.Title = "Arrival")
@@ -548,6 +553,16 @@ Public Class RecordJobTests
             Dim Editor As yWriter6.frmEditor = OpenEditor()
             Assert.Equal("Storm", Editor.txtTitle.Text)
             Editor.Close()
+            Board.Close()
+            ' With no characters, the "no viewpoint" row still gets its colour bar, seen in the
+            ' gap before the first card.
+            For Each Character As clsCharacter In Program.Project.Chars.Cast(Of clsCharacter).ToList
+                Program.Project.Chars.RemoveByID(Character.ID)
+            Next
+            Program.Main.mnuStoryboard.PerformClick()
+            ProgramWindow.Wait(300)
+            Board = Application.OpenForms.OfType(Of yWriter6.frmStoryBoard).Last(Function(f) f.Visible)
+            Assert.Equal(Lorbeto.cColours.BlueInk.ToArgb, CType(Board.picStoryBoard.Image, Drawing.Bitmap).GetPixel(85, 100).ToArgb)
             Board.Close()
         End Using
     End Sub

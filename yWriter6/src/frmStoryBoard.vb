@@ -655,7 +655,7 @@ Friend Class frmStoryBoard
     ''' Appends the 11-colour palette in whole blocks until the list is longer than the character
     ''' count. That leaves a colour for every character row plus the "NONE" row, and row N gets
     ''' entry ((N - 1) Mod 11) + 1. With 12 characters, two blocks give 22 entries. With no
-    ''' characters the loop does not run and the list stays empty.
+    ''' characters one block still gives the "NONE" row its colour.
     ''' </summary>
     Private Sub SetupColours()
         '// Ensure there is enough colours available for all characters
@@ -667,7 +667,7 @@ Friend Class frmStoryBoard
         Try
 
 
-            For I = 1 To cProject.CharCount
+            For I = 0 To cProject.CharCount
 
                 colColours.Add(Lorbeto.cColours.BlueInk)
                 colColours.Add(Lorbeto.cColours.DarkRedInk)
@@ -766,7 +766,7 @@ Friend Class frmStoryBoard
                     RectCard.X = CInt(iCardX)
                     RectCard.Y = CInt(iCardY)
                     procDibGfx.FillRectangle(ShadowBrush, RectCard)
-                    picStoryBoard.Image = procDibBmp
+                    picStoryBoard.Invalidate()
                     procDibGfx.Dispose()
 
                     CardXOffset = e.X
@@ -813,17 +813,18 @@ Friend Class frmStoryBoard
     End Sub
 
     ''' <summary>
-    ''' Rounds to the nearest column and row, which lines up with the card layout. With normal cards
-    ''' (ColWidth 164, RowHeight 130) the first card spans x 94 to 244, giving 0.57 to 1.49 and so
-    ''' column 1. Its y span of 40 to 160 gives (75 to 195) / 130 and so row 1. X in the name margin
-    ''' rounds to column 0. Col is a visible column, so callers add LeftCol - 1.
+    ''' Column c spans the gap and card after LeftMargin + (c - 1) * ColWidth, at every card size:
+    ''' with normal cards (ColWidth 164, RowHeight 130) the first card's x 94 to 243 gives 0.09 to
+    ''' 0.99 and so column 1. Rows round to the nearest: its y span of 40 to 160 gives (75 to 195) /
+    ''' 130 and so row 1. X in the name margin gives column 0. Col is a visible column, so callers
+    ''' add LeftCol - 1.
     ''' </summary>
     Private Sub XYToColRow(ByVal X As Single, ByVal Y As Single, ByRef Col As Integer, ByRef Row As Integer)
         '  Translate pixel co-ordinates to column and row co-ordinates
         '=============================================================
 
         Try
-            Col = CInt((X) / ColWidth)
+            Col = CInt(Int((X - LeftMargin) / ColWidth)) + 1
             Row = CInt(((Y + (RowHeight / 2)) - TopMargin) / RowHeight)
         Catch ex As Exception
             cLog.AddAction(ex, MethodBase.GetCurrentMethod())
@@ -1026,15 +1027,15 @@ Friend Class frmStoryBoard
 
     ''' <summary>
     ''' Each call prints one page, a block of rows and columns. Pages go across all columns for one
-    ''' band of rows, then down to the next band. PageBounds is in hundredths of an inch, so a
-    ''' landscape page 1100 wide and 850 high fits (1100 - 80) \ 164 = 6 columns and (850 - 30) \
-    ''' 130 = 6 rows. Twenty scenes then take four pages per band, starting at columns 1, 7, 13 and
-    ''' 19.
+    ''' band of rows, then down to the next band. The drawing starts at the margins, so the page is
+    ''' the area inside them, in hundredths of an inch: a landscape page 1100 wide and 850 high with
+    ''' inch margins fits (900 - 80) \ 164 = 5 columns and (650 - 30) \ 130 = 4 rows. Twenty scenes
+    ''' then take four pages per band, starting at columns 1, 6, 11 and 16.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Try
-            PrinterHeight = e.PageBounds.Height
-            PrinterWidth = e.PageBounds.Width
+            PrinterHeight = e.MarginBounds.Height
+            PrinterWidth = e.MarginBounds.Width
             PrinterColsVisible = (PrinterWidth - LeftMargin) \ ColWidth
             PrinterRowsVisible = (PrinterHeight - TopMargin) \ RowHeight
             Dim procDibBmp As New Bitmap(PrinterWidth, PrinterHeight)
