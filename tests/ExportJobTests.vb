@@ -119,14 +119,23 @@ Public Class ExportJobTests
     <Fact>
     Public Sub LaTeXThatCompiles()
         Using Program As New ProgramWindow(MakeNovel())
+            ' A scene appended to Storm, with an ellipsis before a word, and one of raw LaTeX.
+            Dim Calm As clsScene = Program.Project.SceneByID(Program.Project.AddNewScene(Program.Project.Chapters.ChapterByIndex(1).ID))
+            Calm.TextRTF = SceneRTF("Wait...then calm.")
+            Calm.AppendToPrevious = True
+            Program.Project.SceneByID(Program.Project.AddNewScene(Program.Project.Chapters.ChapterByIndex(2).ID)).TextRTF = SceneRTF("<TEX>\\textit\{Raw\}</TEX>")
             PickAll(Program)
             Program.Main.tsbExportToLaTeX.PerformClick()
             Dim TexFile As String = Path.Combine(Program.Project.ProjectPath, "Novel.tex")
             Dim Tex As String = File.ReadAllText(TexFile)
             InOrder(Tex, "\documentclass", "\author{A. Writer}", "\title{Novel}", "\begin{document}", "\mainmatter", "\chapter{Chapter 1}",
-                    Arrival & "\par", Storm & "\par", "\chapter{Chapter 2}", Escape & "\par", "\end{document}")
-            ' Main matter starts once, so page numbers do not restart at each chapter.
+                    Arrival & "\par", "\subsection*", Storm & "\par", "Wait\ldots{}then calm.", "\chapter{Chapter 2}", Escape & "\par",
+                    "\subsection*", "\textit{Raw}", "\end{document}")
+            ' Main matter starts once, so page numbers do not restart at each chapter; the appended
+            ' scene gets no divider of its own, and the raw scene's tags are gone.
             Assert.Single(Tex.Split(CChar(vbLf)), Function(l) l.Trim = "\mainmatter")
+            Assert.Equal(2, Tex.Split(CChar(vbLf)).Count(Function(l) l.StartsWith("\subsection*")))
+            Assert.DoesNotContain("TEX>", Tex)
             Dim Latex As New ProcessStartInfo("latexmk", "-pdf -interaction=nonstopmode -halt-on-error Novel.tex") With {
                 .WorkingDirectory = Program.Project.ProjectPath, .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
             Using Run As Process = Process.Start(Latex)

@@ -160,6 +160,8 @@ Public Class clsExportRTFToLaTeX
                         cSc = cProject.SceneByID(i)
 
                         If Not cSc.Unused Then
+                            ' Each scene starts a section only by its own flag.
+                            sectionStart = False
 
                             If MainMatterStarted Then
                                 If ScIncluded Then
@@ -186,6 +188,7 @@ Public Class clsExportRTFToLaTeX
                                     End If
                                 End If
                                 tmp = Mid(tmp, Len(OpenTex) + 1)
+                                tmp = Replace(tmp, CloseTex, "")
                                 tmp = Replace(tmp, Chr(169), "\copyright")
                                 SB.AppendLine(tmp)
 
@@ -347,7 +350,7 @@ ErrHandler:
             Markup = Replace(Markup, "œ", "\oe ")
             Markup = Replace(Markup, "ï", "\" & ControlChars.Quote & "i ")
 
-            Markup = Replace(Markup, "...", "\ldots")
+            Markup = Replace(Markup, "...", "\ldots{}")
             ConvertMarkupFormatting(Markup, "[i]", "[/i]", "\emph{", "}")
             ConvertMarkupFormatting(Markup, "[b]", "[/b]", "\textbf{", "}")
             ConvertMarkupFormatting(Markup, "[u]", "[/u]", "\underline{", "}")
