@@ -72,8 +72,8 @@ Partial Public Class clsProject
 
 #Region "YW5 Load and Save (2009)"
     Private Function LoadYW5(ByVal ProjectFilename As String, ByVal IgnoreLock As Boolean) As Boolean
-        ' Any runtime error is logged and execution resumes at the next statement, so a failed
-        ' step does not end the load by itself. Only the LoadOK checks stop the later steps.
+        ' Any runtime error is logged and fails the load: execution resumes at the next statement
+        ' with LoadOK False, so the LoadOK checks stop the later steps.
         On Error GoTo err_Handler
 
         ' Empties the current project before the new one is read.
@@ -354,6 +354,7 @@ Partial Public Class clsProject
 
 err_Handler:
         cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
+        LoadOK = False
         Resume Next
         LoadYW5 = False
     End Function
