@@ -169,17 +169,21 @@ Public Class CommsTests
     Public Sub SocketTakesAnErrorReplyWithoutWaitingForABody()
         Dim Listener As New TcpListener(IPAddress.Loopback, 0)
         Listener.Start()
+        ' The connection stays open until the reply is read, as a server waiting for the next command.
+        Dim Read As New Threading.ManualResetEventSlim
         Dim tServe = Task.Run(Sub()
                                   Using Client As TcpClient = Listener.AcceptTcpClient(), Writer As New StreamWriter(Client.GetStream)
                                       Writer.Write("+ERROR" & vbCrLf)
                                       Writer.Flush()
-                                      Threading.Thread.Sleep(5000)
+                                      Read.Wait(5000)
                                   End Using
                               End Sub)
         Dim cSocket As New WelvoTix.clsSocket
         cSocket.Connect("", "", "127.0.0.1", CType(Listener.LocalEndpoint, IPEndPoint).Port)
         Dim tReply = Task.Run(Function() cSocket.GetMultiLineResponse())
-        Assert.True(tReply.Wait(2000))
+        Dim Answered As Boolean = tReply.Wait(2000)
+        Read.Set()
+        Assert.True(Answered)
         Assert.Equal("+ERROR", tReply.Result.TrimEnd)
         tServe.Wait()
         Listener.Stop()
